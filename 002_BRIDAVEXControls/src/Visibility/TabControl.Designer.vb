@@ -1,0 +1,24 @@
+Namespace Visibility
+
+    Partial Class TabControl
+        Inherits BRIDAVEX.Controls.WinWrap.TabControl
+
+#Region "Disegnatore di codice"
+
+        <System.Diagnostics.DebuggerStepThrough()>
+        Private Sub InitializeComponent()
+            Me.components = New System.ComponentModel.Container()
+        End Sub
+        Private components As System.ComponentModel.IContainer
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
+
+#End Region
+
+    End Class
+
+End Namespace
