@@ -1,0 +1,17 @@
+''' <summary>
+''' Host example: starts the Bulk Part Adder or the database manager the way a host application does.
+''' Modes: database | addparts | extend &lt;catId&gt; &lt;docId&gt;...
+''' </summary>
+Module Program
+
+    Function Main(ByVal args As String()) As Integer
+        Dim mode As String = If(args.Length > 0, args(0).ToLowerInvariant(), "")
+        Application.EnableVisualStyles()
+        Select Case mode
+            Case Else
+                Console.WriteLine("usage: BRIDAVEXHost.exe database | addparts | extend <catId> <docId>...")
+                Return 2
+        End Select
+    End Function
+
+End Module

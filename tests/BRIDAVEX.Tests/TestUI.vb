@@ -1,0 +1,20 @@
+Imports System.Reflection
+
+''' <summary>
+''' Drives first-commit controls as a user would: raises the protected On* event methods of a control, so that
+''' the handlers the designer joined run as they do in the program.
+''' </summary>
+Public Module TestUI
+
+    ''' <summary>Calls the protected method <paramref name="name"/> (such as OnKeyDown or OnClick) of a control.</summary>
+    Public Sub Raise(ByVal target As Object, ByVal name As String, ByVal e As EventArgs)
+        Dim t As Type = target.GetType()
+        Dim m As MethodInfo = Nothing
+        While m Is Nothing AndAlso t IsNot Nothing
+            m = t.GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, New Type() {e.GetType()}, Nothing)
+            t = t.BaseType
+        End While
+        m.Invoke(target, New Object() {e})
+    End Sub
+
+End Module
