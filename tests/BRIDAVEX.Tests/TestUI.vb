@@ -1,5 +1,8 @@
 Imports System.Reflection
 
+' Windows Forms under Mono is not thread-safe: test classes that make forms must not run side by side.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Drives first-commit controls as a user would: raises the protected On* event methods of a control, so that
 ''' the handlers the designer joined run as they do in the program.
