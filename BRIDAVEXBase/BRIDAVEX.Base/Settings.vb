@@ -1,0 +1,281 @@
+Imports System.IO
+Imports CADTeam.Common
+
+Namespace BRIDAVEX.Base
+
+    ''' <summary>
+    ''' The settings of the user, kept as key=value lines in the file Settings.txt in the folder BRIDAVEX of the
+    ''' user's application data (or in the file that the environment variable BRIDAVEX_SETTINGS names). A setting
+    ''' that is not in the file has its default; the folders default to subfolders of the folder that the
+    ''' environment variable BRIDAVEX_DATA names, or else of the folder of the settings file. Each change is
+    ''' written to the file at once.
+    ''' </summary>
+    Partial Public Class Settings
+
+        ''' <summary>The document store the database's documents belong to.</summary>
+        Public Enum eTargetPlatform
+            none = 0
+            localhost = 1
+            Bridavex = 2
+            TcAdapter = 3
+            Talbetro = 4
+            Edmt = 5
+        End Enum
+
+        ''' <summary>Where a new part's name is written.</summary>
+        Public Enum eWritePartNameIn
+            neverWritePartName = 0
+            inCustomProp = 1
+            inStandardProp = 2
+        End Enum
+
+        ''' <summary>Which category versions are shown: all, or those on one side of VersionToDisplay.</summary>
+        Public Enum eDisplayVersionMode
+            ALL = 0
+            DSP = 1
+        End Enum
+
+        Private Shared m_values As Dictionary(Of String, String)
+
+        ''' <summary>The settings file.</summary>
+        Public Shared ReadOnly Property SettingsFile() As String
+            Get
+                Dim s As String = Environment.GetEnvironmentVariable("BRIDAVEX_SETTINGS")
+                If String.IsNullOrEmpty(s) Then s = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "BRIDAVEX", "Settings.txt")
+                Return s
+            End Get
+        End Property
+
+        ''' <summary>The folder the data folders default to.</summary>
+        Public Shared ReadOnly Property DataFolder() As String
+            Get
+                Dim s As String = Environment.GetEnvironmentVariable("BRIDAVEX_DATA")
+                If String.IsNullOrEmpty(s) Then s = Path.GetDirectoryName(SettingsFile)
+                Return s
+            End Get
+        End Property
+
+        ''' <summary>The text of a setting, or <paramref name="strDefault"/> when the file does not hold it.</summary>
+        Public Shared Function GetValue(ByVal key As String, ByVal strDefault As String) As String
+            If m_values Is Nothing Then
+                m_values = New Dictionary(Of String, String)
+                If File.Exists(SettingsFile) Then
+                    For Each line As String In File.ReadAllLines(SettingsFile)
+                        Dim i As Integer = line.IndexOf("="c)
+                        If i > 0 Then m_values(line.Substring(0, i)) = line.Substring(i + 1)
+                    Next
+                End If
+            End If
+            Dim s As String = Nothing
+            If m_values.TryGetValue(key, s) Then Return s
+            Return strDefault
+        End Function
+
+        ''' <summary>Sets a setting and writes the file.</summary>
+        Public Shared Sub SetValue(ByVal key As String, ByVal value As String)
+            GetValue(key, Nothing)
+            m_values(key) = If(value, "").Replace(vbCr, "").Replace(vbLf, "")
+            Directory.CreateDirectory(Path.GetDirectoryName(SettingsFile))
+            File.WriteAllLines(SettingsFile, m_values.Select(Function(kv) kv.Key & "=" & kv.Value).ToArray())
+        End Sub
+
+        Private Shared Function GetEnum(Of T)(ByVal key As String, ByVal def As T) As T
+            Return CType([Enum].Parse(GetType(T), GetValue(key, def.ToString())), T)
+        End Function
+
+        Public Shared Property DBServer() As String
+            Get
+                Return GetValue("DBServer", "")
+            End Get
+            Set(ByVal value As String)
+                SetValue("DBServer", value)
+            End Set
+        End Property
+
+        Public Shared Property DBName() As String
+            Get
+                Return GetValue("DBName", "")
+            End Get
+            Set(ByVal value As String)
+                SetValue("DBName", value)
+            End Set
+        End Property
+
+        Public Shared Property DBServerUser() As String
+            Get
+                Return GetValue("DBServerUser", "")
+            End Get
+            Set(ByVal value As String)
+                SetValue("DBServerUser", value)
+            End Set
+        End Property
+
+        Public Shared Property DBServerPwd() As String
+            Get
+                Return GetValue("DBServerPwd", "")
+            End Get
+            Set(ByVal value As String)
+                SetValue("DBServerPwd", value)
+            End Set
+        End Property
+
+        ''' <summary>The file of the database of an older version (its folder holds the old GUID files).</summary>
+        Public Shared Property OldDBName() As String
+            Get
+                Return GetValue("OldDBName", "")
+            End Get
+            Set(ByVal value As String)
+                SetValue("OldDBName", value)
+            End Set
+        End Property
+
+        Public Shared Property TargetPlatform() As eTargetPlatform
+            Get
+                Return GetEnum("TargetPlatform", eTargetPlatform.none)
+            End Get
+            Set(ByVal value As eTargetPlatform)
+                SetValue("TargetPlatform", value.ToString())
+            End Set
+        End Property
+
+        ''' <summary>The default language of the database.</summary>
+        Public Shared Property DefaultLanguage() As Language
+            Get
+                Return GetEnum("DefaultLanguage", Language.English)
+            End Get
+            Set(ByVal value As Language)
+                SetValue("DefaultLanguage", value.ToString())
+            End Set
+        End Property
+
+        ''' <summary>The languages of the database, kept as their ids separated by commas.</summary>
+        Public Shared Property SupportedLanguages() As IEnumerable(Of Language)
+            Get
+                Dim s As String = GetValue("SupportedLanguages", CInt(DefaultLanguage).ToString())
+                Return s.Split(","c).Where(Function(x) x.Trim() <> "").Select(Function(x) CType(CInt(x), Language)).ToList()
+            End Get
+            Set(ByVal value As IEnumerable(Of Language))
+                SetValue("SupportedLanguages", String.Join(",", value.Select(Function(l) CInt(l).ToString())))
+            End Set
+        End Property
+
+        ''' <summary>True when the documents live on a managed platform, which keeps an identity in each file.</summary>
+        Public Shared Property ManagedPlatform() As Boolean
+            Get
+                Return CBool(GetValue("ManagedPlatform", "False"))
+            End Get
+            Set(ByVal value As Boolean)
+                SetValue("ManagedPlatform", value.ToString())
+            End Set
+        End Property
+
+        ''' <summary>True adds "_v" and the part version to generated file names.</summary>
+        Public Shared Property AddVersion() As Boolean
+            Get
+                Return CBool(GetValue("AddVersion", "False"))
+            End Get
+            Set(ByVal value As Boolean)
+                SetValue("AddVersion", value.ToString())
+            End Set
+        End Property
+
+        ''' <summary>The folder of generated parts.</summary>
+        Public Shared Property GenFolder() As String
+            Get
+                Return GetValue("GenFolder", Path.Combine(DataFolder, "Gen"))
+            End Get
+            Set(ByVal value As String)
+                SetValue("GenFolder", value)
+            End Set
+        End Property
+
+        ''' <summary>True checks files uploaded to the folder of generated parts in to the library.</summary>
+        Public Shared Property GenFolderManage() As Boolean
+            Get
+                Return CBool(GetValue("GenFolderManage", "True"))
+            End Get
+            Set(ByVal value As Boolean)
+                SetValue("GenFolderManage", value.ToString())
+            End Set
+        End Property
+
+        ''' <summary>The folder of the product's files.</summary>
+        Public Shared Property SMAPFolder() As String
+            Get
+                Return GetValue("SMAPFolder", Path.Combine(DataFolder, "SMAP"))
+            End Get
+            Set(ByVal value As String)
+                SetValue("SMAPFolder", value)
+            End Set
+        End Property
+
+        ''' <summary>The folder of the standard parts.</summary>
+        Public Shared Property StandardFolder() As String
+            Get
+                Return GetValue("StandardFolder", Path.Combine(DataFolder, "Standard"))
+            End Get
+            Set(ByVal value As String)
+                SetValue("StandardFolder", value)
+            End Set
+        End Property
+
+        Public Shared Property WritePartNameIn() As eWritePartNameIn
+            Get
+                Return GetEnum("WritePartNameIn", eWritePartNameIn.neverWritePartName)
+            End Get
+            Set(ByVal value As eWritePartNameIn)
+                SetValue("WritePartNameIn", value.ToString())
+            End Set
+        End Property
+
+        ''' <summary>The name of the custom property the part name is written in.</summary>
+        Public Shared Property WritePartNameInCustom() As String
+            Get
+                Return GetValue("WritePartNameInCustom", "")
+            End Get
+            Set(ByVal value As String)
+                SetValue("WritePartNameInCustom", value)
+            End Set
+        End Property
+
+        ''' <summary>The number of the standard property the part name is written in (0: none).</summary>
+        Public Shared Property WritePartNameInStandard() As Integer
+            Get
+                Return CInt(GetValue("WritePartNameInStandard", "0"))
+            End Get
+            Set(ByVal value As Integer)
+                SetValue("WritePartNameInStandard", value.ToString())
+            End Set
+        End Property
+
+        Public Shared Property DisplayVersionMode() As eDisplayVersionMode
+            Get
+                Return GetEnum("DisplayVersionMode", eDisplayVersionMode.ALL)
+            End Get
+            Set(ByVal value As eDisplayVersionMode)
+                SetValue("DisplayVersionMode", value.ToString())
+            End Set
+        End Property
+
+        ''' <summary>"&lt;" shows the versions below VersionToDisplay; any other sign those from it up.</summary>
+        Public Shared Property VersionSign() As String
+            Get
+                Return GetValue("VersionSign", "<")
+            End Get
+            Set(ByVal value As String)
+                SetValue("VersionSign", value)
+            End Set
+        End Property
+
+        Public Shared Property VersionToDisplay() As String
+            Get
+                Return GetValue("VersionToDisplay", "")
+            End Get
+            Set(ByVal value As String)
+                SetValue("VersionToDisplay", value)
+            End Set
+        End Property
+
+    End Class
+
+End Namespace
