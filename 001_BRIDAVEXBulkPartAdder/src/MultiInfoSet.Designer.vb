@@ -624,6 +624,1024 @@ Partial Public Class MultiInfoSet
         <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "15.0.0.0")>  _
         Public Event HeaderRowDeleted As HeaderRowChangeEventHandler
         
+        Friend Sub New(ByVal table As Global.System.Data.DataTable)
+            MyBase.New
+            Me.TableName = table.TableName
+        End Sub
+        
+        Public Default ReadOnly Property Item(ByVal index As Integer) As HeaderRow
+            Get
+                Return CType(Me.Rows(index),HeaderRow)
+            End Get
+        End Property
+        
+        Public Function AddHeaderRow(ByVal partVersion As String, ByVal partDate As String, ByVal strCatalog As String, ByVal strNorm As String, ByVal guidCat As String, ByVal strVNC As String, ByVal strPreviewCode As String) As HeaderRow
+            Return CType(Me.Rows.Add(partVersion, partDate, strCatalog, strNorm, guidCat, strVNC, strPreviewCode),HeaderRow)
+        End Function
+        
+        Public Overrides Function Clone() As Global.System.Data.DataTable
+            Dim cln As HeaderDataTable = CType(MyBase.Clone,HeaderDataTable)
+            cln.InitVars
+            Return cln
+        End Function
+        
+        Friend Sub InitVars()
+            Me.columnpartVersion = MyBase.Columns("partVersion")
+            Me.columnpartDate = MyBase.Columns("partDate")
+            Me.columnstrCatalog = MyBase.Columns("strCatalog")
+            Me.columnstrNorm = MyBase.Columns("strNorm")
+            Me.columnguidCat = MyBase.Columns("guidCat")
+            Me.columnstrVNC = MyBase.Columns("strVNC")
+            Me.columnstrPreviewCode = MyBase.Columns("strPreviewCode")
+        End Sub
+        
+        Private Sub InitClass()
+            For Each name As String In New String() {"partVersion", "partDate", "strCatalog", "strNorm", "guidCat", "strVNC", "strPreviewCode"}
+                MyBase.Columns.Add(name, GetType(String))
+            Next
+            Me.InitVars
+        End Sub
+        
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New HeaderRow(builder)
+        End Function
+        
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(HeaderRow)
+        End Function
+        
+        Protected Overrides Sub OnRowChanged(ByVal e As Global.System.Data.DataRowChangeEventArgs)
+            MyBase.OnRowChanged(e)
+            RaiseEvent HeaderRowChanged(Me, New HeaderRowChangeEvent(CType(e.Row,HeaderRow), e.Action))
+        End Sub
+        
+        Protected Overrides Sub OnRowChanging(ByVal e As Global.System.Data.DataRowChangeEventArgs)
+            MyBase.OnRowChanging(e)
+            RaiseEvent HeaderRowChanging(Me, New HeaderRowChangeEvent(CType(e.Row,HeaderRow), e.Action))
+        End Sub
+        
+        Protected Overrides Sub OnRowDeleted(ByVal e As Global.System.Data.DataRowChangeEventArgs)
+            MyBase.OnRowDeleted(e)
+            RaiseEvent HeaderRowDeleted(Me, New HeaderRowChangeEvent(CType(e.Row,HeaderRow), e.Action))
+        End Sub
+        
+        Protected Overrides Sub OnRowDeleting(ByVal e As Global.System.Data.DataRowChangeEventArgs)
+            MyBase.OnRowDeleting(e)
+            RaiseEvent HeaderRowDeleting(Me, New HeaderRowChangeEvent(CType(e.Row,HeaderRow), e.Action))
+        End Sub
     End Class
     
+    '''<summary>
+    '''The property definitions: one row per property of the parts, keyed by idProp.
+    '''</summary>
+    Partial Public Class PropDefDataTable
+        Inherits Global.System.Data.TypedTableBase(Of PropDefRow)
+        
+        Private columnidProp As Global.System.Data.DataColumn
+        
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "PropDef"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+        
+        Friend Sub New(ByVal table As Global.System.Data.DataTable)
+            MyBase.New
+            Me.TableName = table.TableName
+        End Sub
+        
+        Public ReadOnly Property idPropColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnidProp
+            End Get
+        End Property
+        
+        Public Function AddPropDefRow(ByVal idProp As Integer, ByVal nPropClass As Integer, ByVal strUnitClass As String, ByVal strUnit As String, ByVal strVariable As String, ByVal strLabel As String, ByVal guidProp As String, ByVal strDescription As String, ByVal nFlags As Integer) As PropDefRow
+            Return CType(Me.Rows.Add(idProp, nPropClass, strUnitClass, strUnit, strVariable, strLabel, guidProp, strDescription, nFlags),PropDefRow)
+        End Function
+        
+        Public Function FindByidProp(ByVal idProp As Integer) As PropDefRow
+            Return CType(Me.Rows.Find(idProp),PropDefRow)
+        End Function
+        
+        Public Overrides Function Clone() As Global.System.Data.DataTable
+            Dim cln As PropDefDataTable = CType(MyBase.Clone,PropDefDataTable)
+            cln.InitVars
+            Return cln
+        End Function
+        
+        Friend Sub InitVars()
+            Me.columnidProp = MyBase.Columns("idProp")
+        End Sub
+        
+        Private Sub InitClass()
+            MyBase.Columns.Add("idProp", GetType(Integer))
+            MyBase.Columns.Add("nPropClass", GetType(Integer))
+            For Each name As String In New String() {"strUnitClass", "strUnit", "strVariable", "strLabel", "guidProp", "strDescription"}
+                MyBase.Columns.Add(name, GetType(String))
+            Next
+            MyBase.Columns.Add("nFlags", GetType(Integer))
+            Me.InitVars
+            Me.PrimaryKey = New Global.System.Data.DataColumn() {Me.columnidProp}
+        End Sub
+        
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New PropDefRow(builder)
+        End Function
+        
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(PropDefRow)
+        End Function
+    End Class
+    
+    '''<summary>
+    '''The name of each property in each language, keyed by idProp and idLang.
+    '''</summary>
+    Partial Public Class PropNamesDataTable
+        Inherits Global.System.Data.TypedTableBase(Of PropNamesRow)
+        
+        Private columnidProp As Global.System.Data.DataColumn
+        
+        Private columnidLang As Global.System.Data.DataColumn
+        
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "PropNames"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+        
+        Friend Sub New(ByVal table As Global.System.Data.DataTable)
+            MyBase.New
+            Me.TableName = table.TableName
+        End Sub
+        
+        Public ReadOnly Property idPropColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnidProp
+            End Get
+        End Property
+        
+        Public ReadOnly Property idLangColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnidLang
+            End Get
+        End Property
+        
+        Public Function AddPropNamesRow(ByVal parentPropDefRowByPropDefPropNames As PropDefRow, ByVal parentLangDefRowByLangDefPropNames As LangDefRow, ByVal strName As String) As PropNamesRow
+            Return CType(Me.Rows.Add(parentPropDefRowByPropDefPropNames.idProp, parentLangDefRowByLangDefPropNames.idLang, strName),PropNamesRow)
+        End Function
+        
+        Public Function FindByidPropidLang(ByVal idProp As Integer, ByVal idLang As Integer) As PropNamesRow
+            Return CType(Me.Rows.Find(New Object() {idProp, idLang}),PropNamesRow)
+        End Function
+        
+        Public Overrides Function Clone() As Global.System.Data.DataTable
+            Dim cln As PropNamesDataTable = CType(MyBase.Clone,PropNamesDataTable)
+            cln.InitVars
+            Return cln
+        End Function
+        
+        Friend Sub InitVars()
+            Me.columnidProp = MyBase.Columns("idProp")
+            Me.columnidLang = MyBase.Columns("idLang")
+        End Sub
+        
+        Private Sub InitClass()
+            MyBase.Columns.Add("idProp", GetType(Integer))
+            MyBase.Columns.Add("idLang", GetType(Integer))
+            MyBase.Columns.Add("strName", GetType(String))
+            Me.InitVars
+            Me.PrimaryKey = New Global.System.Data.DataColumn() {Me.columnidProp, Me.columnidLang}
+        End Sub
+        
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New PropNamesRow(builder)
+        End Function
+        
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(PropNamesRow)
+        End Function
+    End Class
+    
+    '''<summary>
+    '''The variants, one row per part to write, keyed by idVar. strPath is the source file and
+    '''strOutputPath the file written for it.
+    '''</summary>
+    Partial Public Class VarDefDataTable
+        Inherits Global.System.Data.TypedTableBase(Of VarDefRow)
+        
+        Private columnidVar As Global.System.Data.DataColumn
+        
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "VarDef"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+        
+        Friend Sub New(ByVal table As Global.System.Data.DataTable)
+            MyBase.New
+            Me.TableName = table.TableName
+        End Sub
+        
+        Public ReadOnly Property idVarColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnidVar
+            End Get
+        End Property
+        
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return Me.Rows.Count
+            End Get
+        End Property
+        
+        Public Default ReadOnly Property Item(ByVal index As Integer) As VarDefRow
+            Get
+                Return CType(Me.Rows(index),VarDefRow)
+            End Get
+        End Property
+        
+        Public Function AddVarDefRow(ByVal idVar As Integer, ByVal strPriority As String, ByVal guidPart As String, ByVal strPath As String, ByVal strOutputPath As String) As VarDefRow
+            Return CType(Me.Rows.Add(idVar, strPriority, guidPart, strPath, strOutputPath),VarDefRow)
+        End Function
+        
+        Public Function FindByidVar(ByVal idVar As Integer) As VarDefRow
+            Return CType(Me.Rows.Find(idVar),VarDefRow)
+        End Function
+        
+        Public Overrides Function Clone() As Global.System.Data.DataTable
+            Dim cln As VarDefDataTable = CType(MyBase.Clone,VarDefDataTable)
+            cln.InitVars
+            Return cln
+        End Function
+        
+        Friend Sub InitVars()
+            Me.columnidVar = MyBase.Columns("idVar")
+        End Sub
+        
+        Private Sub InitClass()
+            MyBase.Columns.Add("idVar", GetType(Integer))
+            For Each name As String In New String() {"strPriority", "guidPart", "strPath", "strOutputPath"}
+                MyBase.Columns.Add(name, GetType(String))
+            Next
+            Me.InitVars
+            Me.PrimaryKey = New Global.System.Data.DataColumn() {Me.columnidVar}
+        End Sub
+        
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New VarDefRow(builder)
+        End Function
+        
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(VarDefRow)
+        End Function
+    End Class
+    
+    '''<summary>
+    '''The value of each property for each variant, keyed by idProp and idVar.
+    '''</summary>
+    Partial Public Class PropValsDataTable
+        Inherits Global.System.Data.TypedTableBase(Of PropValsRow)
+        
+        Private columnidProp As Global.System.Data.DataColumn
+        
+        Private columnidVar As Global.System.Data.DataColumn
+        
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "PropVals"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+        
+        Friend Sub New(ByVal table As Global.System.Data.DataTable)
+            MyBase.New
+            Me.TableName = table.TableName
+        End Sub
+        
+        Public ReadOnly Property idPropColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnidProp
+            End Get
+        End Property
+        
+        Public ReadOnly Property idVarColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnidVar
+            End Get
+        End Property
+        
+        Public Function AddPropValsRow(ByVal parentPropDefRowByPropDefPropVals As PropDefRow, ByVal parentVarDefRowByVarDefPropVals As VarDefRow, ByVal strVal As String) As PropValsRow
+            Return CType(Me.Rows.Add(parentPropDefRowByPropDefPropVals.idProp, parentVarDefRowByVarDefPropVals.idVar, strVal),PropValsRow)
+        End Function
+        
+        Public Function FindByidPropidVar(ByVal idProp As Integer, ByVal idVar As Integer) As PropValsRow
+            Return CType(Me.Rows.Find(New Object() {idProp, idVar}),PropValsRow)
+        End Function
+        
+        Public Overrides Function Clone() As Global.System.Data.DataTable
+            Dim cln As PropValsDataTable = CType(MyBase.Clone,PropValsDataTable)
+            cln.InitVars
+            Return cln
+        End Function
+        
+        Friend Sub InitVars()
+            Me.columnidProp = MyBase.Columns("idProp")
+            Me.columnidVar = MyBase.Columns("idVar")
+        End Sub
+        
+        Private Sub InitClass()
+            MyBase.Columns.Add("idProp", GetType(Integer))
+            MyBase.Columns.Add("idVar", GetType(Integer))
+            MyBase.Columns.Add("strVal", GetType(String))
+            Me.InitVars
+            Me.PrimaryKey = New Global.System.Data.DataColumn() {Me.columnidProp, Me.columnidVar}
+        End Sub
+        
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New PropValsRow(builder)
+        End Function
+        
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(PropValsRow)
+        End Function
+    End Class
+    
+    '''<summary>
+    '''The folder, file and part name of each variant in each language, keyed by idVar and idLang.
+    '''</summary>
+    Partial Public Class VarNamesDataTable
+        Inherits Global.System.Data.TypedTableBase(Of VarNamesRow)
+        
+        Private columnidVar As Global.System.Data.DataColumn
+        
+        Private columnidLang As Global.System.Data.DataColumn
+        
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "VarNames"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+        
+        Friend Sub New(ByVal table As Global.System.Data.DataTable)
+            MyBase.New
+            Me.TableName = table.TableName
+        End Sub
+        
+        Public ReadOnly Property idVarColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnidVar
+            End Get
+        End Property
+        
+        Public ReadOnly Property idLangColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnidLang
+            End Get
+        End Property
+        
+        Public Function AddVarNamesRow(ByVal parentVarDefRowByVarDefVarNames As VarDefRow, ByVal parentLangDefRowByLangDefVarNames As LangDefRow, ByVal strFolder As String, ByVal strFile As String, ByVal strName As String) As VarNamesRow
+            Return CType(Me.Rows.Add(parentVarDefRowByVarDefVarNames.idVar, parentLangDefRowByLangDefVarNames.idLang, strFolder, strFile, strName),VarNamesRow)
+        End Function
+        
+        Public Function FindByidVaridLang(ByVal idVar As Integer, ByVal idLang As Integer) As VarNamesRow
+            Return CType(Me.Rows.Find(New Object() {idVar, idLang}),VarNamesRow)
+        End Function
+        
+        Public Overrides Function Clone() As Global.System.Data.DataTable
+            Dim cln As VarNamesDataTable = CType(MyBase.Clone,VarNamesDataTable)
+            cln.InitVars
+            Return cln
+        End Function
+        
+        Friend Sub InitVars()
+            Me.columnidVar = MyBase.Columns("idVar")
+            Me.columnidLang = MyBase.Columns("idLang")
+        End Sub
+        
+        Private Sub InitClass()
+            MyBase.Columns.Add("idVar", GetType(Integer))
+            MyBase.Columns.Add("idLang", GetType(Integer))
+            For Each name As String In New String() {"strFolder", "strFile", "strName"}
+                MyBase.Columns.Add(name, GetType(String))
+            Next
+            Me.InitVars
+            Me.PrimaryKey = New Global.System.Data.DataColumn() {Me.columnidVar, Me.columnidLang}
+        End Sub
+        
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New VarNamesRow(builder)
+        End Function
+        
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(VarNamesRow)
+        End Function
+    End Class
+    
+    '''<summary>
+    '''The languages, with the category name and specification in each, keyed by idLang.
+    '''</summary>
+    Partial Public Class LangDefDataTable
+        Inherits Global.System.Data.TypedTableBase(Of LangDefRow)
+        
+        Private columnidLang As Global.System.Data.DataColumn
+        
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "LangDef"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+        
+        Friend Sub New(ByVal table As Global.System.Data.DataTable)
+            MyBase.New
+            Me.TableName = table.TableName
+        End Sub
+        
+        Public ReadOnly Property idLangColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnidLang
+            End Get
+        End Property
+        
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return Me.Rows.Count
+            End Get
+        End Property
+        
+        Public Default ReadOnly Property Item(ByVal index As Integer) As LangDefRow
+            Get
+                Return CType(Me.Rows(index),LangDefRow)
+            End Get
+        End Property
+        
+        Public Function AddLangDefRow(ByVal idLang As Integer, ByVal strCatName As String, ByVal strCatSpec As String) As LangDefRow
+            Return CType(Me.Rows.Add(idLang, strCatName, strCatSpec),LangDefRow)
+        End Function
+        
+        Public Function FindByidLang(ByVal idLang As Integer) As LangDefRow
+            Return CType(Me.Rows.Find(idLang),LangDefRow)
+        End Function
+        
+        Public Overrides Function Clone() As Global.System.Data.DataTable
+            Dim cln As LangDefDataTable = CType(MyBase.Clone,LangDefDataTable)
+            cln.InitVars
+            Return cln
+        End Function
+        
+        Friend Sub InitVars()
+            Me.columnidLang = MyBase.Columns("idLang")
+        End Sub
+        
+        Private Sub InitClass()
+            MyBase.Columns.Add("idLang", GetType(Integer))
+            MyBase.Columns.Add("strCatName", GetType(String))
+            MyBase.Columns.Add("strCatSpec", GetType(String))
+            Me.InitVars
+            Me.PrimaryKey = New Global.System.Data.DataColumn() {Me.columnidLang}
+        End Sub
+        
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New LangDefRow(builder)
+        End Function
+        
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(LangDefRow)
+        End Function
+    End Class
+    
+    '''<summary>
+    '''Settings of the feature type (BC class, piping pair count) as text, keyed by the property
+    '''class and a number within it.
+    '''</summary>
+    Partial Public Class FeatPropsDataTable
+        Inherits Global.System.Data.TypedTableBase(Of FeatPropsRow)
+        
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "FeatProps"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+        
+        Friend Sub New(ByVal table As Global.System.Data.DataTable)
+            MyBase.New
+            Me.TableName = table.TableName
+        End Sub
+        
+        Public Function AddFeatPropsRow(ByVal idPropClass As Integer, ByVal idFeatProp As Integer, ByVal strVal As String) As FeatPropsRow
+            Return CType(Me.Rows.Add(idPropClass, idFeatProp, strVal),FeatPropsRow)
+        End Function
+        
+        Public Function FindByidPropClassidFeatProp(ByVal idPropClass As Integer, ByVal idFeatProp As Integer) As FeatPropsRow
+            Return CType(Me.Rows.Find(New Object() {idPropClass, idFeatProp}),FeatPropsRow)
+        End Function
+        
+        '''<summary>
+        '''This table keeps no column fields; the data set calls this for every table.
+        '''</summary>
+        Friend Sub InitVars()
+        End Sub
+        
+        Private Sub InitClass()
+            MyBase.Columns.Add("idPropClass", GetType(Integer))
+            MyBase.Columns.Add("idFeatProp", GetType(Integer))
+            MyBase.Columns.Add("strVal", GetType(String))
+            Me.PrimaryKey = New Global.System.Data.DataColumn() {MyBase.Columns("idPropClass"), MyBase.Columns("idFeatProp")}
+        End Sub
+        
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New FeatPropsRow(builder)
+        End Function
+        
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(FeatPropsRow)
+        End Function
+    End Class
+    
+    '''<summary>
+    '''The input of each variant from a worksheet or a family master: idVar plus one String column
+    '''per sheet column or family variable, added at run time.
+    '''</summary>
+    Partial Public Class InputMapDataTable
+        Inherits Global.System.Data.TypedTableBase(Of InputMapRow)
+        
+        Private columnidVar As Global.System.Data.DataColumn
+        
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "InputMap"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+        
+        Friend Sub New(ByVal table As Global.System.Data.DataTable)
+            MyBase.New
+            Me.TableName = table.TableName
+        End Sub
+        
+        Public ReadOnly Property idVarColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnidVar
+            End Get
+        End Property
+        
+        Public Function AddInputMapRow(ByVal parentVarDefRowByVarDef_InputMap As VarDefRow) As InputMapRow
+            Return CType(Me.Rows.Add(parentVarDefRowByVarDef_InputMap.idVar),InputMapRow)
+        End Function
+        
+        Public Function NewInputMapRow() As InputMapRow
+            Return CType(Me.NewRow,InputMapRow)
+        End Function
+        
+        Public Function FindByidVar(ByVal idVar As Integer) As InputMapRow
+            Return CType(Me.Rows.Find(idVar),InputMapRow)
+        End Function
+        
+        Public Overrides Function Clone() As Global.System.Data.DataTable
+            Dim cln As InputMapDataTable = CType(MyBase.Clone,InputMapDataTable)
+            cln.InitVars
+            Return cln
+        End Function
+        
+        Friend Sub InitVars()
+            Me.columnidVar = MyBase.Columns("idVar")
+        End Sub
+        
+        Private Sub InitClass()
+            MyBase.Columns.Add("idVar", GetType(Integer))
+            Me.InitVars
+            Me.PrimaryKey = New Global.System.Data.DataColumn() {Me.columnidVar}
+        End Sub
+        
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New InputMapRow(builder)
+        End Function
+        
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(InputMapRow)
+        End Function
+    End Class
+    
+    '''<summary>
+    '''Represents strongly named DataRow class.
+    '''</summary>
+    Partial Public Class HeaderRow
+        Inherits Global.System.Data.DataRow
+        
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+        
+        Public Property partVersion() As String
+            Get
+                Return CType(Me("partVersion"),String)
+            End Get
+            Set
+                Me("partVersion") = value
+            End Set
+        End Property
+        
+        Public Property partDate() As String
+            Get
+                Return CType(Me("partDate"),String)
+            End Get
+            Set
+                Me("partDate") = value
+            End Set
+        End Property
+        
+        Public Property strCatalog() As String
+            Get
+                Return CType(Me("strCatalog"),String)
+            End Get
+            Set
+                Me("strCatalog") = value
+            End Set
+        End Property
+        
+        Public Property strNorm() As String
+            Get
+                Return CType(Me("strNorm"),String)
+            End Get
+            Set
+                Me("strNorm") = value
+            End Set
+        End Property
+        
+        Public Property guidCat() As String
+            Get
+                Return CType(Me("guidCat"),String)
+            End Get
+            Set
+                Me("guidCat") = value
+            End Set
+        End Property
+        
+        Public Property strVNC() As String
+            Get
+                Return CType(Me("strVNC"),String)
+            End Get
+            Set
+                Me("strVNC") = value
+            End Set
+        End Property
+        
+        Public Property strPreviewCode() As String
+            Get
+                Return CType(Me("strPreviewCode"),String)
+            End Get
+            Set
+                Me("strPreviewCode") = value
+            End Set
+        End Property
+    End Class
+    
+    '''<summary>
+    '''Represents strongly named DataRow class.
+    '''</summary>
+    Partial Public Class PropDefRow
+        Inherits Global.System.Data.DataRow
+        
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+        
+        Public Property idProp() As Integer
+            Get
+                Return CType(Me("idProp"),Integer)
+            End Get
+            Set
+                Me("idProp") = value
+            End Set
+        End Property
+        
+        Public Property nPropClass() As Integer
+            Get
+                Return CType(Me("nPropClass"),Integer)
+            End Get
+            Set
+                Me("nPropClass") = value
+            End Set
+        End Property
+        
+        Public Property strUnitClass() As String
+            Get
+                Return CType(Me("strUnitClass"),String)
+            End Get
+            Set
+                Me("strUnitClass") = value
+            End Set
+        End Property
+        
+        Public Property strUnit() As String
+            Get
+                Return CType(Me("strUnit"),String)
+            End Get
+            Set
+                Me("strUnit") = value
+            End Set
+        End Property
+        
+        Public Property strVariable() As String
+            Get
+                Return CType(Me("strVariable"),String)
+            End Get
+            Set
+                Me("strVariable") = value
+            End Set
+        End Property
+        
+        Public Property strLabel() As String
+            Get
+                Return CType(Me("strLabel"),String)
+            End Get
+            Set
+                Me("strLabel") = value
+            End Set
+        End Property
+        
+        Public Property guidProp() As String
+            Get
+                Return CType(Me("guidProp"),String)
+            End Get
+            Set
+                Me("guidProp") = value
+            End Set
+        End Property
+        
+        Public Property nFlags() As Integer
+            Get
+                Return CType(Me("nFlags"),Integer)
+            End Get
+            Set
+                Me("nFlags") = value
+            End Set
+        End Property
+    End Class
+    
+    '''<summary>
+    '''Represents strongly named DataRow class.
+    '''</summary>
+    Partial Public Class PropNamesRow
+        Inherits Global.System.Data.DataRow
+        
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+        
+        Public Property idProp() As Integer
+            Get
+                Return CType(Me("idProp"),Integer)
+            End Get
+            Set
+                Me("idProp") = value
+            End Set
+        End Property
+        
+        Public Property strName() As String
+            Get
+                Return CType(Me("strName"),String)
+            End Get
+            Set
+                Me("strName") = value
+            End Set
+        End Property
+    End Class
+    
+    '''<summary>
+    '''Represents strongly named DataRow class.
+    '''</summary>
+    Partial Public Class VarDefRow
+        Inherits Global.System.Data.DataRow
+        
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+        
+        Public Property idVar() As Integer
+            Get
+                Return CType(Me("idVar"),Integer)
+            End Get
+            Set
+                Me("idVar") = value
+            End Set
+        End Property
+        
+        Public Property strPriority() As String
+            Get
+                Return CType(Me("strPriority"),String)
+            End Get
+            Set
+                Me("strPriority") = value
+            End Set
+        End Property
+        
+        Public Property guidPart() As String
+            Get
+                Return CType(Me("guidPart"),String)
+            End Get
+            Set
+                Me("guidPart") = value
+            End Set
+        End Property
+        
+        Public Property strPath() As String
+            Get
+                Return CType(Me("strPath"),String)
+            End Get
+            Set
+                Me("strPath") = value
+            End Set
+        End Property
+        
+        Public Property strOutputPath() As String
+            Get
+                Return CType(Me("strOutputPath"),String)
+            End Get
+            Set
+                Me("strOutputPath") = value
+            End Set
+        End Property
+    End Class
+    
+    '''<summary>
+    '''Represents strongly named DataRow class.
+    '''</summary>
+    Partial Public Class PropValsRow
+        Inherits Global.System.Data.DataRow
+        
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+        
+        Public Property strVal() As String
+            Get
+                Return CType(Me("strVal"),String)
+            End Get
+            Set
+                Me("strVal") = value
+            End Set
+        End Property
+    End Class
+    
+    '''<summary>
+    '''Represents strongly named DataRow class.
+    '''</summary>
+    Partial Public Class VarNamesRow
+        Inherits Global.System.Data.DataRow
+        
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+        
+        Public Property strFolder() As String
+            Get
+                Return CType(Me("strFolder"),String)
+            End Get
+            Set
+                Me("strFolder") = value
+            End Set
+        End Property
+        
+        Public Property strFile() As String
+            Get
+                Return CType(Me("strFile"),String)
+            End Get
+            Set
+                Me("strFile") = value
+            End Set
+        End Property
+        
+        Public Property strName() As String
+            Get
+                Return CType(Me("strName"),String)
+            End Get
+            Set
+                Me("strName") = value
+            End Set
+        End Property
+    End Class
+    
+    '''<summary>
+    '''Represents strongly named DataRow class.
+    '''</summary>
+    Partial Public Class LangDefRow
+        Inherits Global.System.Data.DataRow
+        
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+        
+        Public Property idLang() As Integer
+            Get
+                Return CType(Me("idLang"),Integer)
+            End Get
+            Set
+                Me("idLang") = value
+            End Set
+        End Property
+        
+        Public Property strCatName() As String
+            Get
+                Return CType(Me("strCatName"),String)
+            End Get
+            Set
+                Me("strCatName") = value
+            End Set
+        End Property
+        
+        Public Property strCatSpec() As String
+            Get
+                Return CType(Me("strCatSpec"),String)
+            End Get
+            Set
+                Me("strCatSpec") = value
+            End Set
+        End Property
+    End Class
+    
+    '''<summary>
+    '''Represents strongly named DataRow class.
+    '''</summary>
+    Partial Public Class FeatPropsRow
+        Inherits Global.System.Data.DataRow
+        
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+        
+        Public Property strVal() As String
+            Get
+                Return CType(Me("strVal"),String)
+            End Get
+            Set
+                Me("strVal") = value
+            End Set
+        End Property
+    End Class
+    
+    '''<summary>
+    '''Represents strongly named DataRow class.
+    '''</summary>
+    Partial Public Class InputMapRow
+        Inherits Global.System.Data.DataRow
+        
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+        
+        Public Property idVar() As Integer
+            Get
+                Return CType(Me("idVar"),Integer)
+            End Get
+            Set
+                Me("idVar") = value
+            End Set
+        End Property
+    End Class
+    
+    '''<summary>
+    '''Row event argument class
+    '''</summary>
+    Public Class HeaderRowChangeEvent
+        Inherits Global.System.EventArgs
+        
+        Private eventRow As HeaderRow
+        
+        Private eventAction As Global.System.Data.DataRowAction
+        
+        Public Sub New(ByVal row As HeaderRow, ByVal action As Global.System.Data.DataRowAction)
+            MyBase.New
+            Me.eventRow = row
+            Me.eventAction = action
+        End Sub
+        
+        Public ReadOnly Property Row() As HeaderRow
+            Get
+                Return Me.eventRow
+            End Get
+        End Property
+        
+        Public ReadOnly Property Action() As Global.System.Data.DataRowAction
+            Get
+                Return Me.eventAction
+            End Get
+        End Property
+    End Class
+    
+    Public Delegate Sub HeaderRowChangeEventHandler(ByVal sender As Object, ByVal e As HeaderRowChangeEvent)
 End Class
