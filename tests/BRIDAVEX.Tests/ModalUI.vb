@@ -1,0 +1,36 @@
+Imports System.Reflection
+
+''' <summary>
+''' Answers the modal windows the code under test opens: a timer on the same thread finds the window among the
+''' open forms while it is shown and acts on it, so that the test does not wait for a user.
+''' </summary>
+Public Module ModalUI
+
+    ''' <summary>The texts of the message boxes answered so far.</summary>
+    Public ReadOnly Answered As New List(Of String)
+
+    ''' <summary>Runs <paramref name="act"/> on the next shown form that <paramref name="isIt"/> accepts.</summary>
+    Public Sub WhenShown(ByVal isIt As Func(Of Form, Boolean), ByVal act As Action(Of Form))
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.Visible AndAlso isIt(f) Then
+                                       t.Dispose()
+                                       act(f)
+                                       Return
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    ''' <summary>Answers the next message box with <paramref name="result"/> and keeps its text in Answered.</summary>
+    Public Sub AnswerMessageBox(ByVal result As DialogResult)
+        WhenShown(Function(f) f.GetType().Name = "MessageBoxForm",
+                  Sub(f)
+                      Answered.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
+                      f.DialogResult = result
+                  End Sub)
+    End Sub
+
+End Module
