@@ -849,8 +849,8 @@ Public Class MultiInfo
             If langCurrent <> langDefault Then
                 'synchronize part names
                 Dim lh As CADTeam.Common.Streams.LangData = si.ss.LD(langDefault)
-                If lh.strPartName.Length = 0 Then lh.strPartName = si.ss.LD.strPartName
-                If lh.strPartFileName.Length = 0 Then lh.strPartFileName = si.ss.LD.strPartFileName
+                If lh.strPartName.Length = 0 Then lh.strPartName = si.ss.LD(langCurrent).strPartName
+                If lh.strPartFileName.Length = 0 Then lh.strPartFileName = si.ss.LD(langCurrent).strPartFileName
                 lh = Nothing
 
                 'check for empty names and synchronize
