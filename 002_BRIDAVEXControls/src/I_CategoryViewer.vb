@@ -5,4 +5,14 @@ Public Interface I_CategoryViewer
     ''' </summary>
     Function ContainsID(ByVal catID As Integer) As Boolean
 
+    ''' <summary>
+    ''' Raised when the selection may have moved to another branch.
+    ''' </summary>
+    Event TopBranchChanged As EventHandler
+
+    ''' <summary>
+    ''' The branch of the selected category ("" when none is selected).
+    ''' </summary>
+    ReadOnly Property SelectedTopBranch() As String
+
 End Interface

@@ -83,7 +83,11 @@ Inherits System.Windows.Forms.ListView
         SetIconSpace()
     End Sub
 
+    Private isPainting As Boolean
+
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+        ' Under Mono the inherited WM_PAINT handling paints the list and calls OnPaint again.
+        If isPainting Then MyBase.OnPaint(e) : Return
         Dim m As New Message
         With m
             .HWnd = Me.Handle
@@ -91,7 +95,9 @@ Inherits System.Windows.Forms.ListView
         End With
         ' The native painting must run first; the selection frames are then drawn on top, so
         ' swapping these two lines would paint over the frames.
+        isPainting = True
         MyBase.WndProc(m)             'PERFORM inh. form funcionality
+        isPainting = False
         DrawIconSelections(e)         'PAINT on top of it
     End Sub
 
