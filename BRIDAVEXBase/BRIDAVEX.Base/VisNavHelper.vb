@@ -132,7 +132,7 @@ Namespace BRIDAVEX.Base
         End Function
 
         Private Shared Sub StoreImage(ByVal vnc As String, ByVal file As String)
-            Dim target As String = If(file = "", "", GetNodeImagePath(vnc, FileServer.GetExtensionName(file).ToLowerInvariant()))
+            Dim target As String = If(file = "", Nothing, GetNodeImagePath(vnc, FileServer.GetExtensionName(file).ToLowerInvariant()))
             If String.Equals(target, file, StringComparison.OrdinalIgnoreCase) Then Return
             For Each ext As String In IMAGE_EXTENSIONS
                 FileServer.DeleteFile(GetNodeImagePath(vnc, ext), True)
