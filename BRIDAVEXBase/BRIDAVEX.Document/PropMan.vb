@@ -8,7 +8,7 @@ Namespace BRIDAVEX.Document
     ''' (CAD_ID) and the custom properties (by name). ReadFile and WriteFile read and write the standard and
     ''' custom ones in the part file; the CAD system reads and writes the CAD ones. Enumerates all as PropValTwin.
     ''' </summary>
-    Public Class PropMan
+    Partial Public Class PropMan
         Implements IEnumerable
 
         ''' <summary>The streams of the part file that hold the standard and the custom properties.</summary>

@@ -12,6 +12,16 @@ Imports BRIDAVEX.Document
 ''' </summary>
 Public Class StreamsTests
 
+    ''' <summary>A log that keeps its messages instead of showing them.</summary>
+    Private Class RecordLog
+        Inherits FileLogMan
+        Public ReadOnly Texts As New List(Of String)
+        Public Overrides Function Log(ByVal text As String, ByVal style As MsgBoxStyle, ByVal mode As LogMan.LOG_MODE, ByVal title As String) As MsgBoxResult
+            Texts.Add(text)
+            Return MsgBoxResult.Ok
+        End Function
+    End Class
+
     Private Shared Function NewPartFile() As String
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "h5_" & Guid.NewGuid().ToString("N") & ".par")
         StreamFile.CreateFile(path)
@@ -38,8 +48,10 @@ Public Class StreamsTests
         Dim lh As LangHeader = si.ss.LH(Language.English)
         If Len(lh.strCatSpec) < 1 Then lh.strCatSpec = lh.getCatLevels(lh.getCatLevelSum - 1)
         Assert.True(si.Check)
+        ' The property keeps the catalog's GUID; the category and the part, which lack one, get theirs.
         Dim guid As String = "{6B29FC40-CA47-1067-B31D-00DD010662DA}"
         si.pm.guidProp(0) = guid
+        GUIDS.DataGuide.dg.AssignGUIDs(si, New RecordLog)
         si.Write(path)
 
         ' As WizExtPartNames reads it.
@@ -51,6 +63,8 @@ Public Class StreamsTests
         Assert.Equal("Hex", back.ss.LH(Language.English).strCatSpec)
         Assert.Equal(NORM_ID.DIN, back.ss.SH.nNormID)
         Assert.Equal("2", back.ss.SH.strPartVersion)
+        Assert.False(Guids.IsEmptyGuid(back.ss.SH.guidCat))
+        Assert.False(Guids.IsEmptyGuid(back.ids.PartInfo.Rows(0)("guidPart").ToString()))
         Dim item As PropItem = back.pm(back.pm.FindPropGUID(guid.ToLower()), 0, back.nAnyLang())
         Assert.Equal("25", item.strDisplayValue)
         Assert.Equal("Length", item.strName)
@@ -122,6 +136,12 @@ Public Class StreamsTests
         Assert.Equal("7850 kg/m^3", back.Cad(CAD_ID.CAD_MDL_DENSITY))
         Dim custom As String() = back.Cast(Of PropValTwin).Where(Function(p) p.SmapTyp = PROP_CLASS.PCLS_CUSTOM AndAlso Document.Document.IsReportableProp(p.Name)).Select(Function(p) p.Name & "=" & p.strVal).ToArray()
         Assert.Equal({"Supplier=ACME"}, custom)
+        ' As EditPropGrid checks a new custom property's name.
+        Dim lm As New RecordLog
+        Assert.True(PropMan.CheckCustomName("Supplier", lm))
+        Assert.False(PropMan.CheckCustomName("Title", lm))
+        Assert.False(PropMan.CheckCustomName(" ", lm))
+        Assert.Equal(2, lm.Texts.Count)
         File.Delete(path)
     End Sub
 

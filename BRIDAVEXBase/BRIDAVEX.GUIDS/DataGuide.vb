@@ -1,0 +1,44 @@
+Imports CADTeam.Common
+Imports CADTeam.Common.Streams
+Imports BRIDAVEX.Base
+
+Namespace BRIDAVEX
+
+    ''' <summary>
+    ''' The product's GUIDs: the common library's (the empty GUID and its test) and the data guide. A class rather than
+    ''' a namespace, so that Guids.EMPTY_GUID and Guids.IsEmptyGuid still resolve in the namespaces under BRIDAVEX.
+    ''' </summary>
+    Public Class GUIDS
+        Inherits CADTeam.Common.Streams.Guids
+
+        ''' <summary>Gives the parts of a metadata stream their identities.</summary>
+        Public Class DataGuide
+
+            Public Shared ReadOnly dg As New DataGuide
+
+            ''' <summary>
+            ''' Gives a new GUID to the category, each property and each part of the stream that has none; a GUID that
+            ''' cannot be read counts as none, and is logged through <paramref name="lm"/>.
+            ''' </summary>
+            Public Sub AssignGUIDs(ByVal si As SMAPInfo, ByVal lm As LogMan)
+                si.ss.SH.guidCat = Assigned(si.ss.SH.guidCat, lm)
+                For ip As Integer = 0 To si.pm.nPropSum - 1
+                    si.pm.guidProp(ip) = Assigned(si.pm.guidProp(ip), lm)
+                Next
+                For Each r As DataRow In si.ids.PartInfo.Rows
+                    r("guidPart") = Assigned(r("guidPart").ToString(), lm)
+                Next
+            End Sub
+
+            Private Shared Function Assigned(ByVal guid As String, ByVal lm As LogMan) As String
+                Dim g As System.Guid
+                If Not IsEmptyGuid(guid) AndAlso System.Guid.TryParse(guid, g) Then Return guid
+                If Not IsEmptyGuid(guid) Then lm.Log(String.Format(Singleton(Of LRS).Instance("strInvalidGuid", "'{0}' is not a GUID; a new one is given."), guid))
+                Return System.Guid.NewGuid().ToString("B").ToUpper()
+            End Function
+
+        End Class
+
+    End Class
+
+End Namespace
