@@ -69,7 +69,8 @@ Public Class ctrCADFilter
             If TypeOf Me.Controls.Item(i) Is CheckBox Then
                 ctl = CType(Me.Controls.Item(i), CheckBox)
                 ' Case 1. 統計所有 Control Is CheckBox
-                If InStr(ctl.Name.ToUpper, "CHKTYPE") <> 0 And (ctl.Checked Or chkAll.Checked) Then
+                ' Only the boxes SetByCAD gave a file type (Tag "Y") count; the unused ones are checked along with "All".
+                If InStr(ctl.Name.ToUpper, "CHKTYPE") <> 0 And CStr(ctl.Tag) = "Y" And (ctl.Checked Or chkAll.Checked) Then
                     ' The upper-cased text is also the key, so two boxes with the same text make
                     ' Add throw.
                     cColl.Add(ctl.Text.ToUpper, ctl.Text.ToUpper, Nothing, Nothing)
