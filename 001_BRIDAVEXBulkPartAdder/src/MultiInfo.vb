@@ -755,10 +755,11 @@ Public Class MultiInfo
             Dim idProp As Int32 = DirectCast(drv.Row, MultiInfoSet.PropDefRow).idProp
             Dim pv As MultiInfoSet.PropValsRow = Me.PropVals.FindByidPropidVar(idProp, idVar)
             If Not pv Is Nothing Then
-                ' Custom properties are written under their name in the database language. A
-                ' property with no name in that language is skipped.
+                ' Custom properties are written under their name in the database language, also over
+                ' the source file's own (ReadFileProps read those in). A property with no name in that
+                ' language is skipped.
                 Dim pnr As MultiInfoSet.PropNamesRow = Me.PropNames.FindByidPropidLang(idProp, Base.Core.DbLanguage)
-                If Not pnr Is Nothing Then pm.NewCustom(pnr.strName, pv.strVal)
+                If Not pnr Is Nothing Then pm.Custom(pnr.strName) = pv.strVal
             End If
         Next
         Return pm
