@@ -606,7 +606,7 @@ Namespace C1.Win.C1FlexGrid
             Dim x As Integer = view.Left + mColLeft(col) - If(col >= mCols.Fixed, mScrollX, 0)
             Dim w As Integer = mCols(col).Width
             If ExtendLastCol AndAlso col = mLastCol Then w = Math.Max(w, view.Right - x)
-            Return New Rectangle(x, view.Top + mRowTop(row) - If(row >= mRows.Fixed, mScrollY, 0), w, mRows(row).Height)
+            Return New Rectangle(x, view.Top + mRowTop(row) - If(row >= mRows.Fixed, mScrollY, 0), w, mRows(row).Size)
         End Function
 
         ''' <summary>
@@ -1070,6 +1070,7 @@ Namespace C1.Win.C1FlexGrid
                 Case Keys.Left : col = NextCol(col, -1)
                 Case Keys.Right : col = NextCol(col, 1)
                 Case Keys.Tab
+                    If KeyActionTab = KeyActionEnum.None Then Return
                     If KeyActionTab = KeyActionEnum.MoveDown Then row = NextRow(row, If(e.Shift, -1, 1), 1) Else col = NextCol(col, If(e.Shift, -1, 1))
                 Case Keys.F2 : StartEditing()
                 Case Keys.Space : If IsBooleanCell(mRow, mCol) Then StartEditing()

@@ -215,19 +215,19 @@ Namespace C1.Win.C1FlexGrid
             End Get
         End Property
 
-        Public ReadOnly Property Fixed() As CellStyle
+        Friend ReadOnly Property Fixed() As CellStyle
             Get
                 Return mStyles("Fixed")
             End Get
         End Property
 
-        Public ReadOnly Property Highlight() As CellStyle
+        Friend ReadOnly Property Highlight() As CellStyle
             Get
                 Return mStyles("Highlight")
             End Get
         End Property
 
-        Public ReadOnly Property EmptyArea() As CellStyle
+        Friend ReadOnly Property EmptyArea() As CellStyle
             Get
                 Return mStyles("EmptyArea")
             End Get

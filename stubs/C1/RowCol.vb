@@ -92,15 +92,6 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property Height() As Integer
-            Get
-                Return Size
-            End Get
-            Set(ByVal value As Integer)
-                Size = value
-            End Set
-        End Property
-
         ''' <summary>
         ''' Whether the row is selected: in ListBox mode each row on its own, otherwise the rows of the selection.
         ''' </summary>
