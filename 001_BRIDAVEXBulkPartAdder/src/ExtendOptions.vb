@@ -8,6 +8,15 @@ Partial Public Class ExtendOptions
     Inherits System.Windows.Forms.UserControl
     Implements I_SingleLangConsumer
 
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+        Singleton(Of LRS).Instance.Load(lrExtendOptions)
+        catRep = New TableReportCat
+        docRep = New TableReport
+        stdDocs = New MultiDocArray
+    End Sub
+
     Protected WithEvents er As SingleLangEditReport
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _

@@ -39,6 +39,7 @@ Public Class FamilyOptions
     End Sub
 
     Public Enum FAM_STATUS
+        UNCHECKED = -2
         NO_CHECKED = -1
         NOT_UPTODATE = 0
         OK = 1
@@ -156,6 +157,7 @@ Public Class FamilyOptions
             ' in funzione dello stato di aggiornamento dei componenti. 
             ' Se uno dei componenti ha e sommario non aggiornato allora
             ' lo stato della Fop è non aggiornato.
+            If fi Is Nothing Then Return FAM_STATUS.UNCHECKED
             Dim atLeastOneChecked As Boolean = False
             For m As Integer = 0 To fi.Members.Length - 1
                 Dim fli As New ListViewItem

@@ -16,7 +16,7 @@ Public Class InputMethod
 #Region " Data Binding "
     Protected WithEvents er As SingleLangEditReport
 
-    <System.ComponentModel.DesignerSerialization.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden), System.ComponentModel.Browsable(False)> _
+    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden), System.ComponentModel.Browsable(False)> _
     Public Overridable Property Report() As SingleLangEditReport Implements I_SingleLangConsumer.Report
         Get
             Return er

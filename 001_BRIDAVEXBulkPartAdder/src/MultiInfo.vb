@@ -286,7 +286,7 @@ Public Class MultiInfo
         Me.OnPropsChanged()
     End Sub
 
-    ReadOnly Property IsMandatoryProp(ByVal id As Integer) As Boolean
+    Default ReadOnly Property IsMandatoryProp(ByVal id As Integer) As Boolean
         Get
             ' File, CAD and custom props are optional. Every other class, including
             ' characteristics, BC and piping, is mandatory. An unknown id throws.

@@ -38,7 +38,7 @@ Partial Class VisNavEditor
     Friend WithEvents btnPreviewCode As System.Windows.Forms.Button
     Friend WithEvents lblPreviewCode As System.Windows.Forms.Label
     Friend WithEvents txtPreviewCode As System.Windows.Forms.TextBox
-    Friend WithEvents ctrVisNav As BRIDAVEX.PartEditor.EditVisNavControl
+    Friend WithEvents ctrVisNav As BRIDAVEX.BulkPartAdder.EditVisNavControl
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
@@ -46,7 +46,7 @@ Partial Class VisNavEditor
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Me.grbParentCat = New System.Windows.Forms.GroupBox()
-        Me.ctrVisNav = New BRIDAVEX.PartEditor.EditVisNavControl()
+        Me.ctrVisNav = New BRIDAVEX.BulkPartAdder.EditVisNavControl()
         Me.grbEndCat = New System.Windows.Forms.GroupBox()
         Me.txtVisNavCatParent = New System.Windows.Forms.TextBox()
         Me.lblVisNavCat = New System.Windows.Forms.Label()

@@ -20,7 +20,7 @@ Public Class WriteLog
     Protected WithEvents er As SingleLangEditReport
 
 #Region " I_SingleLangConsumer Members "
-    <ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
+    <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
     Public Overridable Property Report() As SingleLangEditReport Implements I_SingleLangConsumer.Report
         Get
             Return er

@@ -274,7 +274,7 @@ Public Class SingleLangEditReport
                 If dlgres = DialogResult.Yes Then
                     'load ext info if possible or create new one if not
                     ext = New ExtPropSet
-                    ReadXML(ext, strExtXML, XmlReadMode.Auto)
+                    FileServer.ReadXML(ext, strExtXML, XmlReadMode.Auto)
                     'check if ext file is for this category
                     Dim id_cat As Integer = DBCat.GetCatID_byGUIDver(ext.Header.FirstOrDefault().guidCat, New SmapVersion(ext.Header.FirstOrDefault().partVersion).ToInteger)
                     If id_cat > 0 Then
@@ -289,9 +289,9 @@ Public Class SingleLangEditReport
                     'all new custom ones will get also id=-x for adjusting. Later they can be inserted also into not smap files.
                     'PropValTwin.idProp can be updated by tracking index of matching PropsRow because PropMan will become obsolete.
                     For Each propRow As ExtPropSet.PropsRow In ext.Props.Rows
-                        Dim propDef As MultiInfoSet.PropDefRow = DataSource.FindPropByName(propRow.strName, DataSource.Lang, propRow._nPropClass)
+                        Dim propDef As MultiInfoSet.PropDefRow = DataSource.FindPropByName(propRow.strName, Lang, propRow._nPropClass)
                         If propDef Is Nothing Then
-                            DataSource.AddChar()
+                            propDef = DataSource.AddChar()
                             propDef.strUnit = propRow.strUnit
                             propDef.strUnitClass = propRow.strUnitClass
                             propDef.strVariable = propRow.strVariable

@@ -28,6 +28,8 @@ Public Class CatViewer
         MergeHighest
         MergeLowest
         Join
+        ''' <summary>One node stands for all versions of a category (its ID the lowest version's).</summary>
+        SingleBranch = Join
     End Enum
 
 #Region " Events "
