@@ -84,17 +84,17 @@ Partial Class FeatureSelect
         Me.lblCSPairs.Location = New System.Drawing.Point(244, 78)
         Me.lrFeatureSelect.SetLRSable(Me.lblCSPairs, CADTeam.Common.LRSOption.LRS)
         Me.lblCSPairs.Name = "lblCSPairs"
-        Me.lblCSPairs.Size = New System.Drawing.Size(124, 20)
+        Me.lblCSPairs.Size = New System.Drawing.Size(150, 20)
         Me.lblCSPairs.Text = "Coordinate system pairs"
         '
         'nudCSPairs
         '
         Me.nudCSPairs.Enabled = False
-        Me.nudCSPairs.Location = New System.Drawing.Point(372, 75)
+        Me.nudCSPairs.Location = New System.Drawing.Point(396, 75)
         Me.nudCSPairs.Maximum = New Decimal(New Integer() {9, 0, 0, 0})
         Me.nudCSPairs.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.nudCSPairs.Name = "nudCSPairs"
-        Me.nudCSPairs.Size = New System.Drawing.Size(56, 20)
+        Me.nudCSPairs.Size = New System.Drawing.Size(40, 20)
         Me.nudCSPairs.TabIndex = 4
         Me.nudCSPairs.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '

@@ -50,6 +50,10 @@ Public Class WriteLog
     End Sub
 
     Public Sub RebindReport() Implements I_SingleLangConsumer.RebindReport
+        ' Rebinding again must not hook the progress bar twice.
+        RemoveHandler er.DataSource.VarStart, AddressOf OnVarStart
+        RemoveHandler er.DataSource.VarStop, AddressOf OnVarStop
+        RemoveHandler er.DataSource.VarIncrement, AddressOf OnVarIncrement
         AddHandler er.DataSource.VarStart, AddressOf OnVarStart
         AddHandler er.DataSource.VarStop, AddressOf OnVarStop
         AddHandler er.DataSource.VarIncrement, AddressOf OnVarIncrement
