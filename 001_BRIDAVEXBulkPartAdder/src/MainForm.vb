@@ -85,6 +85,8 @@ Public Class MainForm
         lblStep.Text = s.StepNumber & ". " & s.Name
         lblHelp.Text = s.HelpText
         btnBack.Enabled = Not s.IsFirst OrElse s.GetPrevStep(sht) IsNot Nothing
+        ' Finish takes Next's place (a hidden button does not follow the form's size under Mono).
+        btnFinish.Location = btnNext.Location
         btnNext.Visible = Not s.IsLast
         btnFinish.Visible = s.IsLast
         btnFinish.Enabled = False

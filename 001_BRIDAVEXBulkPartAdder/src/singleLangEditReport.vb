@@ -310,7 +310,7 @@ Public Class SingleLangEditReport
                     For Each extPropValRow As ExtPropSet.ExtPropValRow In ext.ExtPropVal.Rows
                         extPropValRow._idProp = -extPropValRow._idProp
                     Next
-                    RaiseEvent PropsChanged()
+                    OnPropsChanged()
                     'standard and CAD pictures should be handled automatically. SyncStd should happen anyway
                     res = True
                 End If
