@@ -39,9 +39,10 @@ Partial Public Class ManualOptions
         colFiles.Clear()
         For Each pvr As SingleLangEditSet.PartValRow In er.PartVal
             ' Only rows with a file name and a non-negative part id are listed. Len of Nothing is
-            ' 0 in VB, so a missing name is skipped too.
+            ' 0 in VB, so a missing name is skipped too. The list holds the part's path, as the
+            ' grid's file name has no folder.
             If Len(pvr.strFileName) > 0 And pvr._idPart >= 0 Then
-                colFiles.Add(pvr.strFileName)
+                colFiles.Add(er.DataSource.VarDef.FindByidVar(pvr._idPart).strPath)
             End If
         Next
     End Sub
