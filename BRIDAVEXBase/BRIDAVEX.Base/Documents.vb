@@ -17,11 +17,10 @@ Namespace BRIDAVEX.Base
 
     ''' <summary>A list that can only be read.</summary>
     Public Interface IReadList
-        Inherits IEnumerable
         ReadOnly Property Count() As Integer
         Default ReadOnly Property Item(ByVal index As Integer) As Object
         Function Contains(ByVal value As Object) As Boolean
-        Shadows Function GetEnumerator() As IEnumerator
+        Function GetEnumerator() As IEnumerator
     End Interface
 
     ''' <summary>The attributes of a document that filters and sorts name; a report shows them as "DOC_" columns.</summary>

@@ -115,10 +115,13 @@ Namespace BRIDAVEX.Document
             Next
         End Sub
 
-        ''' <summary>The documents of the database that fit <paramref name="where"/>, a condition on Documents d.</summary>
-        Friend Shared Function Query(ByVal where As String, ByVal values As List(Of Object)) As List(Of DBDocument)
+        ''' <summary>
+        ''' The documents of the database that fit <paramref name="where"/>, a condition on Documents d, ordered by
+        ''' an attribute and then by id.
+        ''' </summary>
+        Friend Shared Function Query(ByVal where As String, ByVal order As DOCATTRIB, ByVal values As List(Of Object)) As List(Of DBDocument)
             Dim docs As New List(Of DBDocument)
-            For Each r As DataRow In DBCon.Table("SELECT " & COLUMNS & " FROM Documents d LEFT JOIN Categories c ON c.id_cat = d.id_cat WHERE " & where, values.ToArray()).Rows
+            For Each r As DataRow In DBCon.Table("SELECT " & COLUMNS & " FROM Documents d LEFT JOIN Categories c ON c.id_cat = d.id_cat WHERE " & where & " ORDER BY " & DBFilter.ColumnOf(order) & ", d.id_doc", values.ToArray()).Rows
                 docs.Add(New DBDocument(r))
             Next
             Return docs
