@@ -16,6 +16,13 @@ Namespace BRIDAVEX.Base.Controls.ToolTip
             m_tip.SetToolTip(ctrl, text)
         End Sub
 
+        ''' <summary>
+        ''' Gives a button the image its ImageKey names by its index: Mono draws a button's image from ImageIndex only.
+        ''' </summary>
+        Friend Shared Sub UseImageKey(ByVal b As ButtonBase)
+            If b.ImageList IsNot Nothing AndAlso b.ImageKey <> "" Then b.ImageIndex = b.ImageList.Images.IndexOfKey(b.ImageKey)
+        End Sub
+
     End Class
 
     ''' <summary>A button with a tooltip.</summary>
@@ -24,6 +31,11 @@ Namespace BRIDAVEX.Base.Controls.ToolTip
         Implements IToolTip
 
         Private m_text As String
+
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            Tips.UseImageKey(Me)
+            MyBase.OnPaint(e)
+        End Sub
 
         Public Property ToolTipText() As String Implements IToolTip.ToolTipText
             Get
@@ -43,6 +55,11 @@ Namespace BRIDAVEX.Base.Controls.ToolTip
         Implements IToolTip
 
         Private m_text As String
+
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            Tips.UseImageKey(Me)
+            MyBase.OnPaint(e)
+        End Sub
 
         Public Property ToolTipText() As String Implements IToolTip.ToolTipText
             Get

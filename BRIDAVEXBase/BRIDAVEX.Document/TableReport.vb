@@ -110,7 +110,7 @@ Namespace BRIDAVEX.Document
                 If p Is Nothing Then Continue For
                 Dim unit As String = If(p.UnitClass = UNIT_CLASS.UCLS_NONE OrElse p.UnitClass = UNIT_CLASS.TEXT_U, "", UnitMan.UnitToString(p.UnitClass, p.Unit))
                 t.Columns.Add(CStr(id), GetType(String)).Caption = p.Name & If(DisplayUnits AndAlso unit <> "", " [" & unit & "]", "")
-                t.Columns.Add(NUM_PREFIX & id, GetType(Boolean))
+                t.Columns.Add(NUM_PREFIX & id, GetType(Boolean)).DefaultValue = False
             Next
             If m_Data Is Nothing OrElse Not SameColumns(m_Data, t) Then m_Data = t
             RaiseEvent BeginLoadData()
