@@ -1,3 +1,4 @@
+Imports CADTeam.Common
 Imports BRIDAVEX.Base
 
 Namespace BRIDAVEX.Document
@@ -107,8 +108,8 @@ Namespace BRIDAVEX.Document
                 Me.Columns.Add("id_prop", GetType(Integer))
                 Me.Columns.Add("GUID", GetType(String))
                 Me.Columns.Add("SMAPType", GetType(Integer))
-                Me.Columns.Add("DisplayName", GetType(String))
-                Me.Columns.Add("Visible", GetType(Boolean))
+                Me.Columns.Add("DisplayName", GetType(String)).Caption = Singleton(Of LRS).Instance("strProperty", "Property")
+                Me.Columns.Add("Visible", GetType(Boolean)).Caption = Singleton(Of LRS).Instance("strVisible", "Visible")
                 Me.Columns.Add("Order", GetType(Integer))
                 Me.PrimaryKey = New DataColumn() {Me.Columns("id_prop")}
             End Sub

@@ -271,8 +271,9 @@ Namespace C1.Win.C1FlexGrid
             End Get
         End Property
 
+        ''' <summary>True when a column has that name; no column is named by an empty name.</summary>
         Public Function Contains(ByVal name As String) As Boolean
-            Return List.Exists(Function(c) String.Equals(c.Name, name, StringComparison.OrdinalIgnoreCase))
+            Return Not String.IsNullOrEmpty(name) AndAlso List.Exists(Function(c) String.Equals(c.Name, name, StringComparison.OrdinalIgnoreCase))
         End Function
 
         ''' <summary>Drops the cells and cell styles the rows keep for removed columns.</summary>
