@@ -61,7 +61,6 @@ Partial Class frmDBSrv
         '
         'btnOk
         '
-        Me.btnOk.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnOk.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.btnOk.Location = New System.Drawing.Point(336, 172)
         Me.lrServer.SetLRSable(Me.btnOk, CADTeam.Common.LRSOption.Nothing)

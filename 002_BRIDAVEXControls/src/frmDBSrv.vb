@@ -29,8 +29,8 @@ Public Class frmDBSrv
 
 #End Region
     Private Sub frmDBSrv_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        ' The OK button's DialogResult makes every click close the form, so a failed check (Retry)
-        ' cancels the close here to keep the dialog open.
+        ' Setting DialogResult closes the form, so a failed check (Retry) cancels the close here to
+        ' keep the dialog open.
         If DialogResult = Windows.Forms.DialogResult.Retry Then
             e.Cancel = True
         End If
