@@ -1,4 +1,7 @@
+Imports System.Data.SqlClient
 Imports System.IO
+Imports BRIDAVEX.Base.DB
+Imports BRIDAVEX.Base.DB.Executive
 
 ''' <summary>
 ''' Starts the SQL Server stand-in (stubs/SqlServer, copied beside the tests) on a free port with a new data folder
@@ -26,6 +29,22 @@ Public Class SqlServerFixture
         BRIDAVEX.Base.Settings.DBServer = Server
         BRIDAVEX.Base.Settings.DBServerUser = ""
         BRIDAVEX.Base.Settings.DBServerPwd = ""
+    End Sub
+
+    ''' <summary>
+    ''' Makes the database <paramref name="name"/> of the version <paramref name="prefix"/> and
+    ''' <paramref name="version"/> name, holding English (its default language) and Italian.
+    ''' </summary>
+    Public Sub MakeDatabase(ByVal name As String, ByVal prefix As String, ByVal version As String)
+        Assert.True(msSqlDBCreator.CreateDatabase(Server, name, "", ""))
+        Using c = DBCon.Open(MSSQL.GetConnStr(Server, "xse221_" & name, "", ""), DBType.MSSQL)
+            DBCon.Command(c, "UPDATE DatabaseInfo SET version = @p0; INSERT INTO Languages (id_lang, isdefault) VALUES (9, 1), (16, 0)", version).ExecuteNonQuery()
+        End Using
+        If prefix = "xse221_" Then Return
+        SqlConnection.ClearAllPools()
+        Using c = DBCon.Open(MSSQL.GetConnStr(Server, "master", "", ""), DBType.MSSQL)
+            DBCon.Command(c, "ALTER DATABASE [xse221_" & name & "] MODIFY NAME = [" & prefix & name & "]").ExecuteNonQuery()
+        End Using
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
