@@ -50,7 +50,11 @@ Public Class DxfViewer
             End If
             Dim img As New System.Drawing.Bitmap(nWidth, nHeight, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
             Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(img)
-            If Not dxfDrawView(g.GetHdc(), 0, 0, 1) Then
+            ' The device context is released before the Graphics is disposed (an unreleased one fails there).
+            Dim dc As IntPtr = g.GetHdc()
+            Dim bDrawn As Boolean = dxfDrawView(dc, 0, 0, 1)
+            g.ReleaseHdc(dc)
+            If Not bDrawn Then
                 Return Nothing
             End If
             dxfClose()

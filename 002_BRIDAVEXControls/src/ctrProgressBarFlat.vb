@@ -138,12 +138,14 @@ Public Class ctrProgressBarFlat
         Green = 3
         Blue = 4
         Violet = 5
+        WhiteWave = 6
     End Enum
 
     Public Enum CounterColors As Integer
         Standard = 0
         Same = 1
         Automatic = 2
+        DefaultForeColor = 0
     End Enum
 
 #End Region
@@ -165,6 +167,8 @@ Public Class ctrProgressBarFlat
                     ProgressColor = ProgressColors.Blue
                 Case System.Drawing.Color.Thistle.Name
                     ProgressColor = ProgressColors.Violet
+                Case System.Drawing.Color.WhiteSmoke.Name
+                    ProgressColor = ProgressColors.WhiteWave
             End Select
         End Get
 
@@ -182,6 +186,8 @@ Public Class ctrProgressBarFlat
                     lblProgress.BackColor = System.Drawing.Color.LightSteelBlue
                 Case ProgressColors.Violet
                     lblProgress.BackColor = System.Drawing.Color.Thistle
+                Case ProgressColors.WhiteWave
+                    lblProgress.BackColor = System.Drawing.Color.WhiteSmoke
             End Select
 
             ' Under Standard the counter keeps its own colour.
@@ -251,6 +257,8 @@ Public Class ctrProgressBarFlat
                 lblCounter.BackColor = System.Drawing.Color.PowderBlue
             Case ProgressColors.Violet
                 lblCounter.BackColor = System.Drawing.Color.MistyRose
+            Case ProgressColors.WhiteWave
+                lblCounter.BackColor = System.Drawing.Color.Gainsboro
         End Select
     End Sub
 

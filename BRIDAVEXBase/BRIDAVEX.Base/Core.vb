@@ -82,7 +82,8 @@ Namespace BRIDAVEX.Base
 
         ''' <summary>
         ''' Carries out a window message on the control of <paramref name="hWnd"/> through its managed members:
-        ''' a list view scrolls an item into view (LVM_ENSUREVISIBLE) or edits an item's label (LVM_EDITLABELW).
+        ''' a list view scrolls an item into view (LVM_ENSUREVISIBLE) or, when labels may be edited, edits an
+        ''' item's label (LVM_EDITLABELW).
         ''' Other messages have no managed form and are left. With <paramref name="bSend"/> the message is
         ''' carried out before the call returns; else it is posted to the control's thread.
         ''' </summary>
@@ -94,7 +95,7 @@ Namespace BRIDAVEX.Base
                 Case LVM_ENSUREVISIBLE
                     act = Sub() lv.EnsureVisible(wParam)
                 Case LVM_EDITLABELW
-                    act = Sub() lv.Items(wParam).BeginEdit()
+                    If lv.LabelEdit Then act = Sub() lv.Items(wParam).BeginEdit()
             End Select
             If act Is Nothing Then Exit Sub
             If bSend Then act() Else lv.BeginInvoke(act)

@@ -20,4 +20,46 @@ Public Module TestUI
         m.Invoke(target, New Object() {e})
     End Sub
 
+    ''' <summary>
+    ''' Points the settings, kept placements and web library of BRIDAVEX.Base at a folder of the tests in the temp
+    ''' folder, so that no test reads or writes the user's own.
+    ''' </summary>
+    Public Function UseTestFolders() As String
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "BRIDAVEX.Tests")
+        Environment.SetEnvironmentVariable("BRIDAVEX_SETTINGS", IO.Path.Combine(folder, "Settings.txt"))
+        Environment.SetEnvironmentVariable("BRIDAVEX_WEB", IO.Path.Combine(folder, "Web"))
+        Return folder
+    End Function
+
+    ''' <summary>
+    ''' Closes, until disposed, each modal window (such as a message box) that the code under test opens on the
+    ''' thread of <paramref name="ctrl"/>, answering it with Cancel; Count tells how many were closed.
+    ''' </summary>
+    Public Class ModalCloser
+        Implements IDisposable
+
+        Public Count As Integer
+        Private ReadOnly m_timer As Threading.Timer
+
+        Public Sub New(ByVal ctrl As Control)
+            Dim h As IntPtr = ctrl.Handle ' BeginInvoke needs the window of the control.
+            m_timer = New Threading.Timer(Sub() ctrl.BeginInvoke(New MethodInvoker(AddressOf CloseOne)), Nothing, 200, 200)
+        End Sub
+
+        Private Sub CloseOne()
+            For Each f As Form In Application.OpenForms
+                If f.Modal Then
+                    Count += 1
+                    f.Close()
+                    Exit Sub
+                End If
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            m_timer.Dispose()
+        End Sub
+
+    End Class
+
 End Module

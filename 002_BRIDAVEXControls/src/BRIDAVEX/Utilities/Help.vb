@@ -18,6 +18,8 @@ Public Class Help
         ' Any failure to open the help is caught and shown in a message box with the file path;
         ' the exception does not reach the caller.
         Try
+            ' Mono's Help.ShowHelp shows nothing, so a missing help file is reported here.
+            If Not FileServer.FileExists(sHelpPath) Then Throw New IO.FileNotFoundException(sHelpPath)
             ' The numeric topic ID is passed as text with the TopicId navigator.
             System.Windows.Forms.Help.ShowHelp(ctrl, sHelpPath, HelpNavigator.TopicId, topicID.ToString())
         Catch ex As Exception
@@ -29,6 +31,7 @@ Public Class Help
     'Common Method for using help
     Public Sub ShowHelp(ByVal ctrl As Control, ByVal urlTopic As String)
         Try
+            If Not FileServer.FileExists(sHelpPath) Then Throw New IO.FileNotFoundException(sHelpPath)
             ' urlTopic names a topic page inside the help file.
             System.Windows.Forms.Help.ShowHelp(ctrl, sHelpPath, HelpNavigator.Topic, urlTopic)
         Catch ex As Exception
