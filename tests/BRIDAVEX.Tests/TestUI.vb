@@ -47,13 +47,10 @@ Public Module TestUI
         End Sub
 
         Private Sub CloseOne()
-            For Each f As Form In Application.OpenForms
-                If f.Modal Then
-                    Count += 1
-                    f.Close()
-                    Exit Sub
-                End If
-            Next
+            Dim f As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Modal)
+            If f Is Nothing Then Exit Sub
+            Count += 1
+            f.Close()
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
