@@ -84,6 +84,8 @@ Public Class ExportTableHTML
         bHeader = True ' if after "Start Line" header(caption) start
     End Sub
     Protected Overrides Sub writeCell(ByVal text As String)
+        ' The text is encoded, so that "<" or "&" in a cell cannot break the page.
+        text = System.Net.WebUtility.HtmlEncode(text)
         If bHeader Then
             sw.WriteLine("<th> " & text & " </th>")
         Else

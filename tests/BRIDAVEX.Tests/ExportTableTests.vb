@@ -11,7 +11,7 @@ Public Class ExportTableTests
         t.Columns.Add("tmpID")
         t.Columns.Add("Length", GetType(Integer))
         t.Rows.Add("Bolt", "1", 20)
-        t.Rows.Add("Nut", "2", DBNull.Value)
+        t.Rows.Add("Nut <M6>", "2", DBNull.Value)
         Return t
     End Function
 
@@ -20,7 +20,7 @@ Public Class ExportTableTests
         Dim p As String = Path.GetTempFileName()
         Dim ex As New ExportTableTXT With {.HideColPrefix = New StringCollection From {"TMP"}}
         ex.ExportData(p, Parts())
-        Assert.Equal(New String() {"Name" & vbTab & "Length", "Bolt" & vbTab & "20", "Nut" & vbTab}, File.ReadAllLines(p))
+        Assert.Equal(New String() {"Name" & vbTab & "Length", "Bolt" & vbTab & "20", "Nut <M6>" & vbTab}, File.ReadAllLines(p))
     End Sub
 
     <Fact>
@@ -29,7 +29,7 @@ Public Class ExportTableTests
         Call New ExportTableHTML().ExportData(p, New DataView(Parts(), "", "Name DESC", DataViewRowState.CurrentRows))
         Dim html As String = File.ReadAllText(p)
         Assert.Contains("<th> tmpID </th>", html)
-        Assert.True(html.IndexOf("<td>Nut</td>") < html.IndexOf("<td>Bolt</td>"))
+        Assert.True(html.IndexOf("<td>Nut &lt;M6&gt;</td>") < html.IndexOf("<td>Bolt</td>"))
         Assert.EndsWith("</table></body></html>", html.Trim())
     End Sub
 
