@@ -68,4 +68,12 @@ Public Class DialogTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Help_WithoutAHelpFileSaysSo()
+        Using f As New Form, boxes As New ModalCloser(f)
+            Call New BRIDAVEX.Utilities.Help().ShowHelp(f, "Database_Manager.htm")
+            Assert.Equal(1, boxes.Count)
+        End Using
+    End Sub
+
 End Class

@@ -71,6 +71,14 @@ Public Class OptionPanelTests
             bpOut.GetSet()
             Assert.Equal("/data/in.xls", bpIn.txtPath.Text)
             Assert.Equal("/data/out", bpOut.txtPath.Text)
+            ' A cancelled file dialog leaves the path as it was.
+            Using boxes As New ModalCloser(f)
+                bpIn.bStyle = ctrBrowsePath.browseStyle.bpFileSave
+                bpIn.Fire()
+                Assert.Equal(1, boxes.Count)
+            End Using
+            Assert.False(bpIn.bOK)
+            Assert.Equal("/data/in.xls", bpIn.Text)
         End Using
     End Sub
 

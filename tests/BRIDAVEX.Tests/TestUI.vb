@@ -43,7 +43,15 @@ Public Module TestUI
 
         Public Sub New(ByVal ctrl As Control)
             Dim h As IntPtr = ctrl.Handle ' BeginInvoke needs the window of the control.
-            m_timer = New Threading.Timer(Sub() ctrl.BeginInvoke(New MethodInvoker(AddressOf CloseOne)), Nothing, 200, 200)
+            m_timer = New Threading.Timer(AddressOf Tick, ctrl, 200, 200)
+        End Sub
+
+        Private Sub Tick(ByVal ctrl As Object)
+            Try
+                CType(ctrl, Control).BeginInvoke(New MethodInvoker(AddressOf CloseOne))
+            Catch ex As InvalidOperationException
+                ' The control is gone: the test has ended.
+            End Try
         End Sub
 
         Private Sub CloseOne()
