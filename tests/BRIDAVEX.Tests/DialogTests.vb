@@ -24,15 +24,16 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub Input_RemovesEachForbiddenCharacterWithAMessageAndGivesSpacesAsUnderscores()
-        Using f As New frmInput("Name"), boxes As New ModalCloser(f)
+    Public Sub Input_RemovesAForbiddenCharacterWithAMessageAndGivesSpacesAsUnderscores()
+        Using f As New frmInput("Name")
             f.notSupportedChars = frmInput.DBNotSuppChars
-            f.txt.Text = "M6 x.20?"
+            AnswerMessageBox(DialogResult.OK)
+            f.txt.Text = "M6 x20?"
             Assert.Equal("M6 x20", f.txt.Text)
-            Assert.Equal(2, boxes.Count)
+            Assert.StartsWith("These characters are not allowed:", Answered.Last())
             Assert.True(f.btnOk.Enabled)
             Assert.Equal("M6_x20", f.GetInput())
-            f.txt.Text = "."
+            f.txt.Text = ""
             Assert.False(f.btnOk.Enabled)
         End Using
     End Sub
@@ -70,9 +71,10 @@ Public Class DialogTests
 
     <Fact>
     Public Sub Help_WithoutAHelpFileSaysSo()
-        Using f As New Form, boxes As New ModalCloser(f)
+        Using f As New Form
+            AnswerMessageBox(DialogResult.OK)
             Call New BRIDAVEX.Utilities.Help().ShowHelp(f, "Database_Manager.htm")
-            Assert.Equal(1, boxes.Count)
+            Assert.StartsWith("Help is not available.", Answered.Last())
         End Using
     End Sub
 

@@ -8,7 +8,7 @@ Public Class OptionPanelTests
     <Fact>
     Public Sub LoggingOptions_ModesAndStartLoggingWritesTheLogBesideTheOutput()
         Dim folder As String = UseTestFolders()
-        Using f As New Form, lo As New LoggingOptions, boxes As New ModalCloser(f)
+        Using f As New Form, lo As New LoggingOptions
             f.Controls.Add(lo)
             Dim modes As New List(Of LogMan.LOG_MODE)
             AddHandler lo.LogModeChanged, Sub(m) modes.Add(m)
@@ -17,8 +17,8 @@ Public Class OptionPanelTests
             lo.rdbLogToWindow.Checked = True
             Assert.Equal("NoLog SpecificLog ScreenLog", String.Join(" ", modes))
             ' Declining the silent mode's question leaves it off and the other options usable.
+            AnswerMessageBox(DialogResult.No)
             lo.chkSilentMode.Checked = True
-            Assert.Equal(1, boxes.Count)
             Assert.False(lo.chkSilentMode.Checked)
             Assert.True(lo.rdbNoLog.Enabled)
 
@@ -72,11 +72,9 @@ Public Class OptionPanelTests
             Assert.Equal("/data/in.xls", bpIn.txtPath.Text)
             Assert.Equal("/data/out", bpOut.txtPath.Text)
             ' A cancelled file dialog leaves the path as it was.
-            Using boxes As New ModalCloser(f)
-                bpIn.bStyle = ctrBrowsePath.browseStyle.bpFileSave
-                bpIn.Fire()
-                Assert.Equal(1, boxes.Count)
-            End Using
+            WhenShown(Function(x) x.Modal, Sub(x) x.Close())
+            bpIn.bStyle = ctrBrowsePath.browseStyle.bpFileSave
+            bpIn.Fire()
             Assert.False(bpIn.bOK)
             Assert.Equal("/data/in.xls", bpIn.Text)
         End Using

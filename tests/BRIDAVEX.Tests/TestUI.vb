@@ -31,40 +31,4 @@ Public Module TestUI
         Return folder
     End Function
 
-    ''' <summary>
-    ''' Closes, until disposed, each modal window (such as a message box) that the code under test opens on the
-    ''' thread of <paramref name="ctrl"/>, answering it with Cancel; Count tells how many were closed.
-    ''' </summary>
-    Public Class ModalCloser
-        Implements IDisposable
-
-        Public Count As Integer
-        Private ReadOnly m_timer As Threading.Timer
-
-        Public Sub New(ByVal ctrl As Control)
-            Dim h As IntPtr = ctrl.Handle ' BeginInvoke needs the window of the control.
-            m_timer = New Threading.Timer(AddressOf Tick, ctrl, 200, 200)
-        End Sub
-
-        Private Sub Tick(ByVal ctrl As Object)
-            Try
-                CType(ctrl, Control).BeginInvoke(New MethodInvoker(AddressOf CloseOne))
-            Catch ex As InvalidOperationException
-                ' The control is gone: the test has ended.
-            End Try
-        End Sub
-
-        Private Sub CloseOne()
-            Dim f As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Modal)
-            If f Is Nothing Then Exit Sub
-            Count += 1
-            f.Close()
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            m_timer.Dispose()
-        End Sub
-
-    End Class
-
 End Module
