@@ -1,12 +1,22 @@
 Imports CADTeam.Common
+Imports CADTeam.Common.Streams
 
 Namespace BRIDAVEX.Base
 
     ''' <summary>
     ''' Common services: the scale of the screen, category paths, the database language, folder browsing, text
-    ''' replacement, and the managed form of the window messages the controls send.
+    ''' replacement, the colours of the property classes, and the managed form of the window messages the
+    ''' controls send.
     ''' </summary>
     Partial Public Class Core
+
+        ''' <summary>What a property's values are kept under: its name, class and unit.</summary>
+        Public Class PropertyKey
+            Public Name As String
+            Public SMAPType As PROP_CLASS
+            Public UnitClass As UNIT_CLASS
+            Public Unit As UNIT
+        End Class
 
         ''' <summary>The separator of the levels of a category branch.</summary>
         Private Const CAT_SEPARATOR As Char = "\"c
@@ -76,6 +86,36 @@ Namespace BRIDAVEX.Base
             End While
             Return sb.Append(s, i, s.Length - i).ToString()
         End Function
+
+        ''' <summary>The colour the grids and lists show a property of class <paramref name="pc"/> in.</summary>
+        Public Shared Function GetPropColor(ByVal pc As PROP_CLASS) As Color
+            Select Case pc
+                Case PROP_CLASS.PCLS_SPECIFIC
+                    Return Color.LemonChiffon
+                Case PROP_CLASS.PCLS_VARIANT
+                    Return Color.Honeydew
+                Case PROP_CLASS.PCLS_VARIABLE, PROP_CLASS.PC_POINT3D, PROP_CLASS.PC_ORIENTATION3D
+                    Return Color.AliceBlue
+                Case PROP_CLASS.PC_OPTION_PROP
+                    Return Color.Lavender
+                Case PROP_CLASS.PCLS_FILEPROPS, PROP_CLASS.PCLS_CADPROPS
+                    Return Color.WhiteSmoke
+                Case PROP_CLASS.PCLS_CUSTOM
+                    Return Color.MistyRose
+                Case Else
+                    Return Color.White
+            End Select
+        End Function
+
+        ''' <summary>
+        ''' Adds to <paramref name="grid"/> a cell style for each property class, named as the grids look it up
+        ''' (the upper-case name of the class; each of its names, as a class has several), in its colour.
+        ''' </summary>
+        Public Shared Sub AddGridStyles(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid)
+            For Each name As String In [Enum].GetNames(GetType(PROP_CLASS))
+                grid.Styles.Add(name.ToUpper()).BackColor = GetPropColor(CType([Enum].Parse(GetType(PROP_CLASS), name), PROP_CLASS))
+            Next
+        End Sub
 
         Private Const LVM_ENSUREVISIBLE As Integer = &H1000 + 19
         Private Const LVM_EDITLABELW As Integer = &H1000 + 118

@@ -77,4 +77,15 @@ Public Class BaseTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub GridStyles_AreFoundUnderTheNameOfEachPropertyClass()
+        Using g As New C1.Win.C1FlexGrid.C1FlexGrid
+            Core.AddGridStyles(g)
+            For Each pc In {CADTeam.Common.Streams.PROP_CLASS.PRC_OPTIONAL, CADTeam.Common.Streams.PROP_CLASS.PC_NUMIVAL, CADTeam.Common.Streams.PROP_CLASS.PCLS_CUSTOM}
+                Assert.Equal(Core.GetPropColor(pc), g.Styles(pc.ToString().ToUpper()).BackColor)
+            Next
+            Assert.NotEqual(Core.GetPropColor(CADTeam.Common.Streams.PROP_CLASS.PCLS_VARIANT), Core.GetPropColor(CADTeam.Common.Streams.PROP_CLASS.PCLS_CUSTOM))
+        End Using
+    End Sub
+
 End Class

@@ -78,4 +78,23 @@ Public Class DialogTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LicenceWizard_ApplyCollectsEachFileOnceAndDeletedRowsNot()
+        Using f As New frmLicenceWizard
+            f.Show()
+            WhenShown(Function(x) x.Modal, Sub(x) x.Close())
+            Raise(f.btnSelectFiles, "OnClick", EventArgs.Empty)
+            Assert.Equal(1, f.flxFiles.Rows.Count)
+            f.flxFiles.Rows.Count = 4
+            f.flxFiles(1, "Filename") = "/lic/a.lic"
+            f.flxFiles(2, "Filename") = "/lic/b.lic"
+            f.flxFiles(3, "Filename") = "/lic/a.lic"
+            f.flxFiles.Row = 2
+            f.mnuDeleteRow.PerformClick()
+            Raise(f.btnApply, "OnClick", EventArgs.Empty)
+            Assert.Equal({"/lic/a.lic"}, f.cllFiles.Cast(Of String)())
+            Assert.False(f.Visible)
+        End Using
+    End Sub
+
 End Class

@@ -2,7 +2,7 @@ Imports System.Collections.Specialized
 Imports System.IO
 Imports BRIDAVEX.Controls
 
-''' <summary>The export of a table to a text file and to an HTML page.</summary>
+''' <summary>The export of a table to a text file and to an HTML page, and the grid of a data set's tables.</summary>
 Public Class ExportTableTests
 
     Private Shared Function Parts() As DataTable
@@ -56,4 +56,22 @@ Public Class ExportTableTests
         Assert.Equal(New String() {"doc" & vbTab & "A" & vbTab & "B" & vbTab & "C", "d1" & vbTab & "vA" & vbTab & vbTab & "vC"}, File.ReadAllLines(p))
     End Sub
 
+    <Fact>
+    Public Sub FlexDataGrid_ShowsTheTableOfEachToolbarButton()
+        Using g As New ctrFlexDataGrid
+            Dim ds As New DataSet
+            ds.Tables.Add(Parts())
+            g.BindDataSet = ds
+            Dim norms As New DataTable("Norms")
+            norms.Columns.Add("Norm")
+            g.BindDataTable = norms
+            Assert.Equal({"Parts", "Norms"}, g.tlb.Buttons.Cast(Of ToolBarButton)().Select(Function(b) b.Text))
+            Assert.Same(ds.Tables("Parts"), g.fxg.DataSource)
+            Raise(g.tlb, "OnButtonClick", New ToolBarButtonClickEventArgs(g.tlb.Buttons(1)))
+            Assert.Same(norms, g.fxg.DataSource)
+            Assert.False(g.tlb.Buttons(0).Pushed)
+        End Using
+    End Sub
+
 End Class
+
