@@ -20,4 +20,15 @@ Public Module TestUI
         m.Invoke(target, New Object() {e})
     End Sub
 
+    ''' <summary>
+    ''' Points the settings, kept placements and web library of BRIDAVEX.Base at a folder of the tests in the temp
+    ''' folder, so that no test reads or writes the user's own.
+    ''' </summary>
+    Public Function UseTestFolders() As String
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "BRIDAVEX.Tests")
+        Environment.SetEnvironmentVariable("BRIDAVEX_SETTINGS", IO.Path.Combine(folder, "Settings.txt"))
+        Environment.SetEnvironmentVariable("BRIDAVEX_WEB", IO.Path.Combine(folder, "Web"))
+        Return folder
+    End Function
+
 End Module
