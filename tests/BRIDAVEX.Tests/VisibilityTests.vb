@@ -32,6 +32,26 @@ Public Class VisibilityTests
     End Sub
 
     <Fact>
+    Public Sub SwitchContainer_ShowsOneChildAtATime()
+        Using f As New Form, sc As New SwitchContainer, a As New Label, b As New Label, c As New Label
+            a.Name = "a" : b.Name = "b" : c.Name = "c"
+            f.Controls.Add(sc)
+            sc.BeginInit()
+            sc.Controls.AddRange(New Control() {a, b, c})
+            sc.EndInit()
+            f.Show()
+            Assert.Same(c, sc.SelectedControl)
+            sc.SelectedControlName = "a"
+            Assert.True(a.Visible)
+            Assert.False(c.Visible)
+            Assert.Equal(DockStyle.Fill, a.Dock)
+            sc.Controls.Remove(a)
+            Assert.Same(b, sc.SelectedControl)
+            Assert.True(b.Visible)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DropDown_ToggleFollowsItsMenu()
         Using f As New Form, dd As New DropDownControl
             f.Controls.Add(dd)
