@@ -158,6 +158,33 @@ Public Class DBSelectTests
 
 
     <Fact>
+    Public Sub AccessDBSelect_ListsMdbFiles_ReadsLanguages_DeletesAFile()
+        Dim folder As String = Path.Combine(fx.DataFolder, "Access")
+        Dim bin As String = Path.GetDirectoryName(New Uri(GetType(DBSelectTests).Assembly.CodeBase).LocalPath)
+        Directory.CreateDirectory(folder)
+        Dim a As String = Path.Combine(folder, "a.mdb"), b As String = Path.Combine(folder, "b.mdb")
+        File.Copy(Path.Combine(bin, "template.db"), a)
+        File.Copy(Path.Combine(bin, "template.db"), b)
+        File.Copy(Path.Combine(bin, "template.guid"), Path.Combine(folder, "localGUIDdb90.guid"))
+        ' a.mdb filled as AccessDBSelect's New fills a new file (ChangeContext).
+        DBInfo.SetNewDBInfo("", a, DBType.Access, "", "")
+        UseNewEMPTYDBInfo()
+        OnNewDBFill(Nothing, New arrSupportedLanguages From {Language.Italian, Language.English}, Language.Italian)
+        DBInfo.Typ = DBType.MSSQL
+        Using host As New Form, p As New AccessDBSelect
+            host.Controls.Add(p)
+            p.SetUp("", DBType.Access, a, Nothing)
+            Assert.Equal({a, b}, Rows(p))
+            Assert.Equal(New Language() {Language.English, Language.Italian}, p.DBLanguages.ToArray())
+            Assert.Equal(Language.Italian, p.DBDefaultLang)
+            ModalUI.AnswerMessageBox(DialogResult.Yes)
+            Click(p, b, p.tbDelete)
+            Assert.False(File.Exists(b))
+            Assert.Equal({a}, Rows(p))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NewDB_RefusesEmptyNameBadCharactersAndCurrentPrefix()
         Using f As New NewDB
             f.txtDBName.Text = ""
