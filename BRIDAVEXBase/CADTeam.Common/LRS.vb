@@ -55,8 +55,9 @@ Namespace CADTeam.Common
 
         ''' <summary>
         ''' Gives each object of <paramref name="lr"/> whose Text is translated the text of its name in the
-        ''' section "Namespace.ControlClass"; objects whose name is not there keep their text. Names and texts
-        ''' are reached by late binding, so commands of any library are served.
+        ''' section "Namespace.ControlClass", and a control of several states each state the text of the state's
+        ''' name; objects whose name is not there keep their text. Names and texts are reached by late binding,
+        ''' so commands of any library are served.
         ''' </summary>
         Public Sub Load(ByVal lr As LangRes)
             Dim section As String = lr.Namespace & "." & lr.ControlClass
@@ -65,6 +66,12 @@ Namespace CADTeam.Common
                 If entry.Value <> LRSOption.LRS OrElse o.GetType().GetMember("Name").Length = 0 OrElse o.GetType().GetMember("Text").Length = 0 Then Continue For
                 Dim s As String = Me.Item(section, CStr(o.Name), Nothing)
                 If s IsNot Nothing Then o.Text = s
+                ' A control of several states (MultipleState) cascades to the texts of its states.
+                If o.GetType().GetMember("multipleState").Length = 0 Then Continue For
+                For Each state As Object In o.multipleState.states
+                    s = Me.Item(section, CStr(state.Name), Nothing)
+                    If s IsNot Nothing Then state.Text = s
+                Next
             Next
         End Sub
 
