@@ -6,9 +6,9 @@ Imports BRIDAVEX.Document
 
 ''' <summary>
 ''' A grid bound to a TableReport: it shows the report's Data and follows its reloads, hides the columns named in
-''' HideColumns, tells each column to SetGridCol, keeps the sort by a column across reloads, gives the document
-''' ids of the current and the selected rows, and marks cells (MarkedCells, and with MarkStatusByColor the
-''' changed ones). A cell style named after each property class colours a property's cells.
+''' HideColumns, tells each column to SetGridCol, sorts by a column and remembers which, gives the document ids of
+''' the current and the selected rows, and marks cells (MarkedCells, and with MarkStatusByColor the changed ones).
+''' A cell style named after each property class colours a property's cells.
 ''' </summary>
 Public Class ReportGrid
     Inherits BaseGrid
