@@ -61,7 +61,7 @@ Partial Class MainForm
         Me.pnlTop.Dock = System.Windows.Forms.DockStyle.Top
         Me.pnlTop.Name = "pnlTop"
         Me.pnlTop.Padding = New System.Windows.Forms.Padding(8, 6, 8, 4)
-        Me.pnlTop.Size = New System.Drawing.Size(624, 112)
+        Me.pnlTop.Size = New System.Drawing.Size(624, 126)
         '
         'lblHelp
         '
@@ -172,7 +172,7 @@ Partial Class MainForm
         '
         'MainForm
         '
-        Me.ClientSize = New System.Drawing.Size(624, 468)
+        Me.ClientSize = New System.Drawing.Size(624, 482)
         Me.Controls.Add(Me.pnlPage)
         Me.Controls.Add(Me.pnlInfo)
         Me.Controls.Add(Me.pnlTop)

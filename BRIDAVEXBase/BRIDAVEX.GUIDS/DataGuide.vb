@@ -17,18 +17,31 @@ Namespace BRIDAVEX
             Public Shared ReadOnly dg As New DataGuide
 
             ''' <summary>
-            ''' Gives a new GUID to the category, each property and each part of the stream that has none; a GUID that
-            ''' cannot be read counts as none, and is logged through <paramref name="lm"/>.
+            ''' Gives a GUID to the category, each property and each part of the stream that has none: a characteristic
+            ''' that the current database holds by its name gets the database's GUID, the rest a new one; a GUID
+            ''' that cannot be read counts as none, and is logged through <paramref name="lm"/>.
             ''' </summary>
             Public Sub AssignGUIDs(ByVal si As SMAPInfo, ByVal lm As LogMan)
                 si.ss.SH.guidCat = Assigned(si.ss.SH.guidCat, lm)
                 For ip As Integer = 0 To si.pm.nPropSum - 1
+                    If IsEmptyGuid(si.pm.guidProp(ip)) Then si.pm.guidProp(ip) = DatabaseGuid(si, ip)
                     si.pm.guidProp(ip) = Assigned(si.pm.guidProp(ip), lm)
                 Next
                 For Each r As DataRow In si.ids.PartInfo.Rows
                     r("guidPart") = Assigned(r("guidPart").ToString(), lm)
                 Next
             End Sub
+
+            ''' <summary>The GUID of the database's characteristic of the name of property ip; "" when it has none.</summary>
+            Private Shared Function DatabaseGuid(ByVal si As SMAPInfo, ByVal ip As Integer) As String
+                If DB.DBCon.ConnectionString = "" Then Return ""
+                Dim name As String = si.pm.strName(Core.DbLanguage, ip)
+                For Each de As DictionaryEntry In Document.DBCache.Properties
+                    Dim p As Document.PropDef = CType(de.Value, Document.PropDef)
+                    If p.SmapType >= PROP_CLASS.PCLS_SPECIFIC AndAlso p.SmapType <= PROP_CLASS.PC_OPTION_PROP AndAlso p.Names.ContainsValue(name) Then Return p.GUIDProp
+                Next
+                Return ""
+            End Function
 
             Private Shared Function Assigned(ByVal guid As String, ByVal lm As LogMan) As String
                 Dim g As System.Guid
