@@ -10,9 +10,11 @@ Imports BRIDAVEX.Base
 ''' </summary>
 Public Class MainForm
 
-    Private er As SingleLangEditReport
+    ''' <summary>The report all steps share.</summary>
+    Friend er As SingleLangEditReport
     Private sht As StepHashTable
-    Private cur As WizardStep
+    ''' <summary>The step shown.</summary>
+    Friend cur As WizardStep
 
     Public Sub New()
         InitializeComponent()
