@@ -346,6 +346,20 @@ Public Class WizardTests
         Assert.StartsWith(Singleton(Of LRS).Instance("bpaExtTooManyVariants", ""), Logged.Texts.Single())
     End Sub
 
+    <Fact>
+    Public Sub CategoryStep_NeedsACategoryACharacteristicAndAValidName()
+        Dim cat As New WizCatPropStep With {.Report = New SingleLangEditReport(Core.DbLanguage) With {.DataSource = New MultiInfo}}
+        For Each branch As String In {"", "Fasteners\Bolts", "Fasteners\" & New String("B"c, 33)}
+            cat.Report.rowHeader.strCatBranch = branch
+            If branch.Length > 20 Then cat.DataSource.AddChar()
+            ModalUI.AnswerMessageBox(DialogResult.OK)
+            Assert.False(cat.Validate(Logged))
+        Next
+        Assert.Equal({"bpaSelectCategory", "bpaAddChar", "strCategory"}.Select(Function(k) Singleton(Of LRS).Instance(k, "")), ModalUI.Answered.Select(Function(t) t.Split(":"c)(0)))
+        cat.Report.rowHeader.strCatBranch = "Fasteners\Bolts"
+        Assert.True(cat.Validate(Logged))
+    End Sub
+
     ''' <summary>An .xlsx file whose first sheet holds <paramref name="rows"/> as text cells.</summary>
     Private Shared Sub MakeWorkbook(ByVal file As String, ByVal rows As String()())
         If IO.File.Exists(file) Then IO.File.Delete(file)
