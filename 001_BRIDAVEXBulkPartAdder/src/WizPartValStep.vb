@@ -53,10 +53,10 @@ Public Class WizPartValStep
             ' Rows with a negative part id are skipped by all of these checks.
             If (row._idPart < 0) Then Continue For
             If Report.Mapping = InputMappingType.ExtendExisting Then
-                ' When extending, the name is checked as a single path part. A positive result is
-                ' the index of the first bad character.
+                ' When extending, the name is checked as a single path part. A result of 0 or more
+                ' is the index of the first bad character.
                 Dim posInvalidPathChar As Integer = FileServer.IsValidPathPart(row.strFileName, Settings.DefaultLanguage)
-                If posInvalidPathChar > 0 Then
+                If posInvalidPathChar >= 0 Then
                     lm.Log(Singleton(Of LRS).Instance("strInvalidPathChar", "#<strInvalidPathChar>") & ": '" & row.strFileName(posInvalidPathChar) &
                         "'" & vbCrLf & vbCrLf & row.strFileName, vbExclamation, 15, Nothing)
                     Return False

@@ -228,6 +228,12 @@ Public Class WizardTests
             ExtendByCoating(frm)
             Assert.Equal({"bolt_m6 black", "bolt_m6 zinc", "bolt_m8 black", "bolt_m8 zinc"}, frm.er.PartVal.Select(Function(r) r.strPartName).OrderBy(Function(n) n))
             Assert.Equal({"6", "6", "8", "8"}, frm.er.PartVal.Select(Function(r) CStr(r("Diameter"))).OrderBy(Function(d) d))
+            Dim name As String = frm.er.PartVal(0).strFileName
+            frm.er.PartVal(0).strFileName = "|" & name
+            Logged.Texts.Clear()
+            Click(frm.btnNext)
+            Assert.StartsWith(Singleton(Of LRS).Instance("strInvalidPathChar", "") & ": '|'", Logged.Texts.Single())
+            frm.er.PartVal(0).strFileName = name
             Click(frm.btnNext)
             Click(frm.btnNext)
             Assert.True(frm.btnFinish.Enabled)
