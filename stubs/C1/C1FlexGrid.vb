@@ -885,6 +885,8 @@ Namespace C1.Win.C1FlexGrid
                 txtEditor.Select(If(typed Is Nothing, 0, text.Length), If(typed Is Nothing, text.Length, 0))
             ElseIf mEditor Is cmbEditor AndAlso typed Is Nothing Then
                 cmbEditor.DroppedDown = True
+            ElseIf mEditor Is cmbEditor AndAlso cmbEditor.DropDownStyle = ComboBoxStyle.DropDown Then
+                cmbEditor.Select(text.Length, 0)
             End If
             Return True
         End Function
