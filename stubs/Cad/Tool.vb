@@ -35,7 +35,7 @@ Namespace BRIDAVEX.Base.Cad
                 FamilyInfo.Write(args(1), members)
                 ' Members are made after the master, so they are up to date.
                 For Each m As FamilyInfo.Member In members
-                    NewPart(m.Path, {"Title=" & Path.GetFileNameWithoutExtension(m.Path)})
+                    NewPart(Path.Combine(Path.GetDirectoryName(Path.GetFullPath(args(1))), m.Path), {"Title=" & Path.GetFileNameWithoutExtension(m.Path)})
                 Next
             Else
                 Console.Error.WriteLine("Cad.exe newpart <file> [Name=Value]... | newfamily <master> <member>:<Variable>=<Value>[,...]...")
