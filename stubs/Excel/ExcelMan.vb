@@ -1,8 +1,7 @@
 ' Stand-in for Excel as BRIDAVEX.Base.ExcelMan reaches it (a running Excel, its active workbook and sheet). The
-' workbook that counts as open in Excel is the file that the setting ExcelWorkbook names, in the settings file that
-' BRIDAVEX.Base.Settings keeps (key=value lines; BRIDAVEX_SETTINGS names the file, by default BRIDAVEX/Settings.txt
-' in the user's application data). It is read through ExcelDataReader, and its first sheet is the active one. With
-' no such setting or no such file, no book is open.
+' workbook that counts as open in Excel is the file that the setting ExcelWorkbook of BRIDAVEX.Base.Settings names.
+' It is read through ExcelDataReader, and its first sheet is the active one. With no such setting or no such file,
+' no book is open.
 Imports System.IO
 Imports ExcelDataReader
 
@@ -30,24 +29,11 @@ Namespace BRIDAVEX.Base
         ''' <summary>The workbook open in Excel, or Nothing when there is none.</summary>
         Public ReadOnly Property ActiveBook() As Book
             Get
-                Dim file As String = WorkbookFile()
+                Dim file As String = Settings.GetValue("ExcelWorkbook", "")
                 If file = "" OrElse Not IO.File.Exists(file) Then Return Nothing
                 Return New Book(file)
             End Get
         End Property
-
-        ''' <summary>The setting ExcelWorkbook of the settings file, or "" when it holds none.</summary>
-        Private Shared Function WorkbookFile() As String
-            Dim settingsFile As String = Environment.GetEnvironmentVariable("BRIDAVEX_SETTINGS")
-            If String.IsNullOrEmpty(settingsFile) Then settingsFile = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "BRIDAVEX", "Settings.txt")
-            Dim s As String = ""
-            If File.Exists(settingsFile) Then
-                For Each line As String In File.ReadAllLines(settingsFile)
-                    If line.StartsWith("ExcelWorkbook=") Then s = line.Substring("ExcelWorkbook=".Length)
-                Next
-            End If
-            Return s
-        End Function
 
         ''' <summary>A workbook.</summary>
         Public Class Book
