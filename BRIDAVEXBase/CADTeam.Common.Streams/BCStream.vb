@@ -63,7 +63,7 @@ Namespace CADTeam.Common.Streams
             Return s.Substring(0, 1) & s.Substring(1).ToLower()
         End Function
 
-        ''' <summary>Sets the value of an attribute for part 0.</summary>
+        ''' <summary>Sets the value of an attribute for the item's part.</summary>
         Public Sub SetItem(ByVal it As BCItem)
             SetValue("idPart=" & it.iPart & " AND idAttr=" & CInt(it.nAttr), it, it.iPart, CInt(it.nAttr))
             bcs.Var.Rows(bcs.Var.Rows.Count - 1)("nUnit") = CInt(it.nUnit)

@@ -59,7 +59,7 @@ Namespace CADTeam.Common.Streams
             Return AttrNames(attr)
         End Function
 
-        ''' <summary>Sets the value of an attribute of a coordinate system for part 0.</summary>
+        ''' <summary>Sets the value of an attribute of a coordinate system for the item's part.</summary>
         Public Sub SetItem(ByVal it As DefaultPipingItem)
             Dim attr As String = DefaultAttrName(it.nAttr)
             SetValue("idPart=" & it.iPart & " AND iCS=" & it.iCS & " AND strAttr='" & attr & "'", it, it.iPart, it.iCS, attr)

@@ -14,7 +14,7 @@ Namespace CADTeam.Common.Streams
         Public strUnitClass As String = ""
         Public strUnit As String = ""
         Public strLabel As String = ""
-        '' <summary>The name in the language the item was read in.</summary>
+        ''' <summary>The name in the language the item was read in.</summary>
         Public strName As String = ""
         Public nFlags As PROP_FLAG
         Public nMultiValClass As MULTI_VAL_CLASS = MULTI_VAL_CLASS.MVC_SINGLEVAL
