@@ -30,11 +30,6 @@ Namespace CADTeam.Common.Streams.Datasets
             Return r
         End Function
 
-        ''' <summary>The rows that match a filter, as TRow.</summary>
-        Public Function SelectRows(ByVal filter As String, Optional ByVal sort As String = "") As TRow()
-            Return Me.Select(filter, sort).Cast(Of TRow).ToArray()
-        End Function
-
     End Class
 
     ''' <summary>The part and category data of a metadata stream (SMAPInfo.ids).</summary>
