@@ -18,9 +18,6 @@ Namespace BRIDAVEX.Base
             Public Unit As UNIT
         End Class
 
-        ''' <summary>The separator of the levels of a category branch.</summary>
-        Private Const CAT_SEPARATOR As Char = "\"c
-
         ''' <summary>The horizontal scale of the screen against 96 dpi (1 with normal fonts).</summary>
         Public Shared Function GetScreenRatioX() As Single
             Using g As Graphics = Graphics.FromHwnd(IntPtr.Zero)
@@ -49,8 +46,7 @@ Namespace BRIDAVEX.Base
 
         ''' <summary>The last level of a category branch: "\Screws\Hex\M6\" gives "M6".</summary>
         Public Shared Function GetLastCat(ByVal strBranch As String) As String
-            Dim s As String = If(strBranch, "").Trim(CAT_SEPARATOR)
-            Return s.Substring(s.LastIndexOf(CAT_SEPARATOR) + 1)
+            Return SMAPInfo.GetLastCat(If(strBranch, "").Trim(SMAPInfo.CATEGORY_SEPARATOR))
         End Function
 
         ''' <summary>The language the texts of the database are read in: the language of the user interface.</summary>
