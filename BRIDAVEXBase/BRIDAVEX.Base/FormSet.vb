@@ -19,21 +19,12 @@ Namespace BRIDAVEX.Base
         End Property
 
         Private Function Values() As Dictionary(Of String, String)
-            If m_values Is Nothing Then
-                m_values = New Dictionary(Of String, String)
-                If File.Exists(SetFile) Then
-                    For Each line As String In File.ReadAllLines(SetFile)
-                        Dim i As Integer = line.IndexOf("="c)
-                        If i > 0 Then m_values(line.Substring(0, i)) = line.Substring(i + 1)
-                    Next
-                End If
-            End If
+            If m_values Is Nothing Then m_values = Settings.ReadValues(SetFile)
             Return m_values
         End Function
 
         Private Sub Save()
-            Directory.CreateDirectory(Path.GetDirectoryName(SetFile))
-            File.WriteAllLines(SetFile, Values.Select(Function(kv) kv.Key & "=" & kv.Value).ToArray())
+            Settings.WriteValues(SetFile, Values)
         End Sub
 
         ''' <summary>The key of a control: the name of its form and its own name.</summary>

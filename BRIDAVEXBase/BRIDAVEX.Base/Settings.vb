@@ -55,17 +55,27 @@ Namespace BRIDAVEX.Base
             End Get
         End Property
 
+        ''' <summary>The key=value lines of <paramref name="strFile"/> (none when it is missing).</summary>
+        Friend Shared Function ReadValues(ByVal strFile As String) As Dictionary(Of String, String)
+            Dim values As New Dictionary(Of String, String)
+            If File.Exists(strFile) Then
+                For Each line As String In File.ReadAllLines(strFile)
+                    Dim i As Integer = line.IndexOf("="c)
+                    If i > 0 Then values(line.Substring(0, i)) = line.Substring(i + 1)
+                Next
+            End If
+            Return values
+        End Function
+
+        ''' <summary>Writes <paramref name="values"/> as key=value lines to <paramref name="strFile"/> (its folder is made).</summary>
+        Friend Shared Sub WriteValues(ByVal strFile As String, ByVal values As Dictionary(Of String, String))
+            Directory.CreateDirectory(Path.GetDirectoryName(strFile))
+            File.WriteAllLines(strFile, values.Select(Function(kv) kv.Key & "=" & kv.Value).ToArray())
+        End Sub
+
         ''' <summary>The text of a setting, or <paramref name="strDefault"/> when the file does not hold it.</summary>
         Public Shared Function GetValue(ByVal key As String, ByVal strDefault As String) As String
-            If m_values Is Nothing Then
-                m_values = New Dictionary(Of String, String)
-                If File.Exists(SettingsFile) Then
-                    For Each line As String In File.ReadAllLines(SettingsFile)
-                        Dim i As Integer = line.IndexOf("="c)
-                        If i > 0 Then m_values(line.Substring(0, i)) = line.Substring(i + 1)
-                    Next
-                End If
-            End If
+            If m_values Is Nothing Then m_values = ReadValues(SettingsFile)
             Dim s As String = Nothing
             If m_values.TryGetValue(key, s) Then Return s
             Return strDefault
@@ -75,8 +85,7 @@ Namespace BRIDAVEX.Base
         Public Shared Sub SetValue(ByVal key As String, ByVal value As String)
             GetValue(key, Nothing)
             m_values(key) = If(value, "").Replace(vbCr, "").Replace(vbLf, "")
-            Directory.CreateDirectory(Path.GetDirectoryName(SettingsFile))
-            File.WriteAllLines(SettingsFile, m_values.Select(Function(kv) kv.Key & "=" & kv.Value).ToArray())
+            WriteValues(SettingsFile, m_values)
         End Sub
 
         Private Shared Function GetEnum(Of T)(ByVal key As String, ByVal def As T) As T
