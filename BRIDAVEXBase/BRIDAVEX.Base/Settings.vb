@@ -129,13 +129,10 @@ Namespace BRIDAVEX.Base
         End Property
 
         ''' <summary>The file of the database of an older version (its folder holds the old GUID files).</summary>
-        Public Shared Property OldDBName() As String
+        Public Shared ReadOnly Property OldDBName() As String
             Get
                 Return GetValue("OldDBName", "")
             End Get
-            Set(ByVal value As String)
-                SetValue("OldDBName", value)
-            End Set
         End Property
 
         Public Shared Property TargetPlatform() As eTargetPlatform
@@ -169,53 +166,38 @@ Namespace BRIDAVEX.Base
         End Property
 
         ''' <summary>True when the documents live on a managed platform, which keeps an identity in each file.</summary>
-        Public Shared Property ManagedPlatform() As Boolean
+        Public Shared ReadOnly Property ManagedPlatform() As Boolean
             Get
                 Return CBool(GetValue("ManagedPlatform", "False"))
             End Get
-            Set(ByVal value As Boolean)
-                SetValue("ManagedPlatform", value.ToString())
-            End Set
         End Property
 
         ''' <summary>True adds "_v" and the part version to generated file names.</summary>
-        Public Shared Property AddVersion() As Boolean
+        Public Shared ReadOnly Property AddVersion() As Boolean
             Get
                 Return CBool(GetValue("AddVersion", "False"))
             End Get
-            Set(ByVal value As Boolean)
-                SetValue("AddVersion", value.ToString())
-            End Set
         End Property
 
         ''' <summary>The folder of generated parts.</summary>
-        Public Shared Property GenFolder() As String
+        Public Shared ReadOnly Property GenFolder() As String
             Get
                 Return GetValue("GenFolder", Path.Combine(DataFolder, "Gen"))
             End Get
-            Set(ByVal value As String)
-                SetValue("GenFolder", value)
-            End Set
         End Property
 
         ''' <summary>True checks files uploaded to the folder of generated parts in to the library.</summary>
-        Public Shared Property GenFolderManage() As Boolean
+        Public Shared ReadOnly Property GenFolderManage() As Boolean
             Get
                 Return CBool(GetValue("GenFolderManage", "True"))
             End Get
-            Set(ByVal value As Boolean)
-                SetValue("GenFolderManage", value.ToString())
-            End Set
         End Property
 
         ''' <summary>The folder of the product's files.</summary>
-        Public Shared Property SMAPFolder() As String
+        Public Shared ReadOnly Property SMAPFolder() As String
             Get
                 Return GetValue("SMAPFolder", Path.Combine(DataFolder, "SMAP"))
             End Get
-            Set(ByVal value As String)
-                SetValue("SMAPFolder", value)
-            End Set
         End Property
 
         ''' <summary>The folder of the standard parts.</summary>
@@ -228,61 +210,43 @@ Namespace BRIDAVEX.Base
             End Set
         End Property
 
-        Public Shared Property WritePartNameIn() As eWritePartNameIn
+        Public Shared ReadOnly Property WritePartNameIn() As eWritePartNameIn
             Get
                 Return GetEnum("WritePartNameIn", eWritePartNameIn.neverWritePartName)
             End Get
-            Set(ByVal value As eWritePartNameIn)
-                SetValue("WritePartNameIn", value.ToString())
-            End Set
         End Property
 
         ''' <summary>The name of the custom property the part name is written in.</summary>
-        Public Shared Property WritePartNameInCustom() As String
+        Public Shared ReadOnly Property WritePartNameInCustom() As String
             Get
                 Return GetValue("WritePartNameInCustom", "")
             End Get
-            Set(ByVal value As String)
-                SetValue("WritePartNameInCustom", value)
-            End Set
         End Property
 
         ''' <summary>The number of the standard property the part name is written in (0: none).</summary>
-        Public Shared Property WritePartNameInStandard() As Integer
+        Public Shared ReadOnly Property WritePartNameInStandard() As Integer
             Get
                 Return CInt(GetValue("WritePartNameInStandard", "0"))
             End Get
-            Set(ByVal value As Integer)
-                SetValue("WritePartNameInStandard", value.ToString())
-            End Set
         End Property
 
-        Public Shared Property DisplayVersionMode() As eDisplayVersionMode
+        Public Shared ReadOnly Property DisplayVersionMode() As eDisplayVersionMode
             Get
                 Return GetEnum("DisplayVersionMode", eDisplayVersionMode.ALL)
             End Get
-            Set(ByVal value As eDisplayVersionMode)
-                SetValue("DisplayVersionMode", value.ToString())
-            End Set
         End Property
 
         ''' <summary>"&lt;" shows the versions below VersionToDisplay; any other sign those from it up.</summary>
-        Public Shared Property VersionSign() As String
+        Public Shared ReadOnly Property VersionSign() As String
             Get
                 Return GetValue("VersionSign", "<")
             End Get
-            Set(ByVal value As String)
-                SetValue("VersionSign", value)
-            End Set
         End Property
 
-        Public Shared Property VersionToDisplay() As String
+        Public Shared ReadOnly Property VersionToDisplay() As String
             Get
                 Return GetValue("VersionToDisplay", "")
             End Get
-            Set(ByVal value As String)
-                SetValue("VersionToDisplay", value)
-            End Set
         End Property
 
     End Class
