@@ -30,10 +30,6 @@ Namespace BRIDAVEX.Base
             MyBase.New()
         End Sub
 
-        Public Sub New(ByVal message As String)
-            MyBase.New(message)
-        End Sub
-
     End Class
 
 End Namespace
