@@ -6,8 +6,8 @@ Imports System.Text
 Imports Mono.Data.Sqlite
 
 ''' <summary>
-''' Serves one client connection: PRELOGIN, LOGIN7, then SQL batches, sp_executesql calls and transaction
-''' requests, each answered with result sets, row counts or errors.
+''' Serves one client connection: PRELOGIN, LOGIN7, then SQL batches and sp_executesql calls, each answered
+''' with result sets, row counts or errors.
 ''' </summary>
 Public Class Session
 
@@ -21,8 +21,6 @@ Public Class Session
     Private m_LoginDatabase As String = "master"
     Private m_Database As String = "master"
     Private m_Connection As SqliteConnection
-    Private m_NoCount As Boolean
-    Private m_Transaction As Long
 
     Public Sub New(ByVal client As TcpClient, ByVal spid As Integer)
         m_Client = client
@@ -53,8 +51,6 @@ Public Class Session
                         Execute(Encoding.Unicode.GetString(message, r.Position, message.Length - r.Position), New Dictionary(Of String, Object), reply, False)
                     Case 3
                         Rpc(r, reply)
-                    Case &HE
-                        TransactionRequest(r, reply)
                     Case 6
                         ' Attention (cancel): every request is answered in full before the next is read.
                         reply.Done(&HFD, &H20, 0, 0)
@@ -130,16 +126,15 @@ Public Class Session
             file = Databases.FileOf(name)
             If file Is Nothing Then Throw New ServerError(911, "Database '" & name & "' does not exist. Make sure that the name is entered correctly.")
         End If
-        Dim connection As New SqliteConnection("Data Source=" & If(file, ":memory:") & ";BinaryGUID=False")
+        Dim connection As New SqliteConnection("Data Source=" & If(file, ":memory:"))
         connection.Open()
         If m_Connection IsNot Nothing Then m_Connection.Dispose()
         m_Connection = connection
         m_Database = If(file Is Nothing, "master", Path.GetFileNameWithoutExtension(file))
     End Sub
 
-    ''' <summary>Resets the session for a new user of a pooled connection: login database, no transaction, counts on.</summary>
+    ''' <summary>Resets the session for a new user of a pooled connection: back to the login database.</summary>
     Private Sub Reset()
-        m_NoCount = False
         Try
             Open(m_LoginDatabase)
         Catch ex As ServerError
@@ -170,7 +165,7 @@ Public Class Session
                 Return
             End Try
             reply.Bytes(result.ToArray())
-            reply.Done(token, more Or If(count >= 0 AndAlso Not m_NoCount, &H10, 0), command, Math.Max(count, 0))
+            reply.Done(token, more Or If(count >= 0, &H10, 0), command, Math.Max(count, 0))
         Next
         If statements.Count = 0 Then reply.Done(token, If(inProc, 1, 0), 0, 0)
         If inProc Then reply.ReturnStatus(0) : reply.Done(&HFE, 0, 0, 0)
@@ -213,7 +208,7 @@ Public Class Session
                 reply.EnvChange(1, m_Database, old)
                 Return
             Case "SET"
-                If second = "NOCOUNT" Then m_NoCount = w.Count > 2 AndAlso w(2).Name = "ON"
+                ' SET options (IDENTITY_INSERT of a migration) change nothing here.
                 Return
         End Select
         If m_Connection Is Nothing Then Throw New ServerError(4060, "Cannot open database """ & m_LoginDatabase & """ requested by the login.")
@@ -224,8 +219,7 @@ Public Class Session
             cmd.CommandText = sql
             For Each word As SqlToken In w
                 If word.Kind = "w"c AndAlso parameters.ContainsKey(word.Text) AndAlso Not cmd.Parameters.Contains(word.Text) Then
-                    Dim value As Object = parameters(word.Text)
-                    cmd.Parameters.Add(New SqliteParameter(word.Text, If(TypeOf value Is Decimal, CDbl(value), value)))
+                    cmd.Parameters.Add(New SqliteParameter(word.Text, parameters(word.Text)))
                 End If
             Next
             Using reader As SqliteDataReader = cmd.ExecuteReader()
@@ -327,43 +321,6 @@ Public Class Session
             Return
         End Try
         Execute(CStr(statement), parameters, reply, True)
-    End Sub
-
-    ''' <summary>A transaction manager request of SqlTransaction: begin (5), commit (7) or rollback (8).</summary>
-    Private Sub TransactionRequest(ByVal r As TdsReader, ByVal reply As TdsBuffer)
-        r.SkipAllHeaders()
-        Dim request As Integer = r.U16()
-        Try
-            If m_Connection Is Nothing Then Throw New ServerError(4060, "Cannot open database """ & m_LoginDatabase & """ requested by the login.")
-            Select Case request
-                Case 5
-                    RunSqlite("BEGIN")
-                    m_Transaction += 1
-                    reply.EnvChange(8, BitConverter.GetBytes(m_Transaction), New Byte() {})
-                Case 7
-                    RunSqlite("COMMIT")
-                    reply.EnvChange(9, New Byte() {}, BitConverter.GetBytes(m_Transaction))
-                Case 8
-                    ' SQLite may have ended the transaction already (after some errors); the client's ends too.
-                    Try
-                        RunSqlite("ROLLBACK")
-                    Catch ex As SqliteException
-                    End Try
-                    reply.EnvChange(10, New Byte() {}, BitConverter.GetBytes(m_Transaction))
-            End Select
-            reply.Done(&HFD, 0, 0, 0)
-        Catch ex As Exception
-            Dim e As ServerError = ToServerError(ex)
-            reply.ErrorToken(e.Number, e.ErrorClass, e.Message)
-            reply.Done(&HFD, 2, 0, 0)
-        End Try
-    End Sub
-
-    Private Sub RunSqlite(ByVal sql As String)
-        Using cmd As SqliteCommand = m_Connection.CreateCommand()
-            cmd.CommandText = sql
-            cmd.ExecuteNonQuery()
-        End Using
     End Sub
 
     ''' <summary>The error to report for an exception: SQLite's message, with SQL Server's number where one fits.</summary>

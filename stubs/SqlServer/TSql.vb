@@ -1,6 +1,5 @@
 ' Stand-in for Microsoft SQL Server: splits a T-SQL batch into statements and turns the T-SQL spellings
-' SQLite lacks into SQLite's: [dbo.] prefixes, N'...' literals, GETDATE(), SCOPE_IDENTITY(), @@IDENTITY,
-' IDENTITY(1,1) columns, (max) lengths, CLUSTERED, SELECT TOP n and sys.databases.
+' SQLite lacks into SQLite's: IDENTITY(1,1) columns, nvarchar(max), SELECT TOP n and sys.databases.
 Imports System.Text
 
 ''' <summary>One piece of T-SQL text.</summary>
@@ -58,13 +57,8 @@ Public Module TSql
             ElseIf c = "-"c AndAlso i + 1 < sql.Length AndAlso sql(i + 1) = "-"c Then
                 kind = "c"c
                 i = sql.IndexOf(vbLf, i) : If i < 0 Then i = sql.Length
-            ElseIf c = "/"c AndAlso i + 1 < sql.Length AndAlso sql(i + 1) = "*"c Then
-                kind = "c"c
-                i = sql.IndexOf("*/", i + 2) : i = If(i < 0, sql.Length, i + 2)
-            ElseIf c = "'"c OrElse ((c = "N"c OrElse c = "n"c) AndAlso i + 1 < sql.Length AndAlso sql(i + 1) = "'"c) Then
-                ' N'...' is read as '...': SQLite's strings are Unicode already.
+            ElseIf c = "'"c Then
                 kind = "s"c
-                If c <> "'"c Then i += 1 : start = i
                 i = ClosingQuote(sql, i + 1, "'"c)
             ElseIf c = "["c OrElse c = """"c Then
                 kind = "q"c
@@ -112,69 +106,29 @@ Public Module TSql
         Dim limit As String = Nothing
         For k As Integer = 0 To t.Count - 1
             Select Case At(t, k)
-                Case "DBO"
-                    If At(t, k + 1) = "." Then out(k) = "" : out(k + 1) = ""
-                Case "GETDATE"
-                    If At(t, k + 1) = "(" AndAlso At(t, k + 2) = ")" Then
-                        out(k) = "(strftime('%Y-%m-%d %H:%M:%f','now','localtime'))" : out(k + 1) = "" : out(k + 2) = ""
-                    End If
-                Case "SCOPE_IDENTITY"
-                    If At(t, k + 1) = "(" Then out(k) = "last_insert_rowid"
-                Case "@@IDENTITY"
-                    out(k) = "last_insert_rowid()"
-                Case "CLUSTERED", "NONCLUSTERED"
-                    out(k) = ""
-                Case "NVARCHAR", "VARCHAR", "NCHAR", "CHAR", "VARBINARY"
+                Case "NVARCHAR"
                     Dim last As Integer = k
                     If At(t, k + 1) = "(" AndAlso At(t, k + 2) = "MAX" AndAlso At(t, k + 3) = ")" Then
                         out(k + 1) = "" : out(k + 2) = "" : out(k + 3) = ""
                     ElseIf At(t, k + 1) = "(" Then
-                        last = t.FindIndex(k, Function(x) x.Text = ")")
+                        last = k + 3
                     End If
                     ' A text column of a table compares without regard to case, as in SQL Server's usual collation.
-                    If At(t, 1) = "TABLE" AndAlso At(t, k) <> "VARBINARY" AndAlso Array.IndexOf({"(", ",", "ADD", "COLUMN"}, At(t, k - 2)) >= 0 AndAlso last >= 0 Then
-                        out(last) &= " COLLATE NOCASE"
-                    End If
+                    If At(t, 1) = "TABLE" AndAlso (At(t, k - 2) = "(" OrElse At(t, k - 2) = ",") Then out(last) &= " COLLATE NOCASE"
                 Case "IDENTITY"
-                    ' col int IDENTITY(1,1) [NOT NULL] [PRIMARY KEY] becomes an INTEGER PRIMARY KEY AUTOINCREMENT column.
-                    If At(t, k + 1) = "(" Then
-                        For j As Integer = k - 1 To Math.Max(0, k - 3) Step -1
-                            If At(t, j).EndsWith("INT") OrElse At(t, j) = "INTEGER" Then out(j) = "INTEGER" : Exit For
-                        Next
-                        Dim j2 As Integer = k + 1
-                        While j2 < t.Count AndAlso At(t, j2) <> ")" : out(j2) = "" : j2 += 1 : End While
-                        If j2 < t.Count Then out(j2) = ""
-                        out(k) = "PRIMARY KEY AUTOINCREMENT"
-                        Dim depth As Integer = 0
-                        For j As Integer = j2 + 1 To t.Count - 1
-                            If At(t, j) = "(" Then depth += 1
-                            If At(t, j) = ")" Then depth -= 1
-                            If depth < 0 OrElse (depth = 0 AndAlso At(t, j) = ",") Then Exit For
-                            If At(t, j) = "PRIMARY" AndAlso At(t, j + 1) = "KEY" Then out(j) = "" : out(j + 1) = ""
-                        Next
+                    ' col int IDENTITY(1,1) PRIMARY KEY becomes col INTEGER PRIMARY KEY AUTOINCREMENT.
+                    If At(t, k - 1) = "INT" AndAlso At(t, k + 1) = "(" AndAlso At(t, k + 5) = ")" AndAlso At(t, k + 6) = "PRIMARY" AndAlso At(t, k + 7) = "KEY" Then
+                        out(k - 1) = "INTEGER" : out(k) = "PRIMARY KEY AUTOINCREMENT"
+                        For j As Integer = k + 1 To k + 7 : out(j) = "" : Next
                     End If
                 Case "SYS"
                     If At(t, k + 1) = "." AndAlso At(t, k + 2) = "DATABASES" Then
-                        If At(t, k - 1) = "." AndAlso At(t, k - 2) = "MASTER" Then out(k - 2) = "" : out(k - 1) = ""
                         out(k) = "temp.sys_databases" : out(k + 1) = "" : out(k + 2) = ""
                         usesDatabaseList = True
                     End If
                 Case "TOP"
-                    ' SELECT [DISTINCT] TOP n | TOP (n) ... becomes SELECT ... LIMIT n.
-                    Dim topAt As Integer = If(At(t, 1) = "DISTINCT" OrElse At(t, 1) = "ALL", 2, 1)
-                    If At(t, 0) = "SELECT" AndAlso k = topAt AndAlso k + 1 < t.Count Then
-                        out(k) = ""
-                        If At(t, k + 1) = "(" Then
-                            Dim j As Integer = k + 1, depth As Integer = 0
-                            Do
-                                If At(t, j) = "(" Then depth += 1
-                                If At(t, j) = ")" Then depth -= 1
-                                limit &= out(j) & " " : out(j) = "" : j += 1
-                            Loop Until depth = 0 OrElse j >= t.Count
-                        Else
-                            limit = out(k + 1) : out(k + 1) = ""
-                        End If
-                    End If
+                    ' SELECT TOP n ... becomes SELECT ... LIMIT n.
+                    If k = 1 AndAlso At(t, 0) = "SELECT" Then limit = out(2) : out(1) = "" : out(2) = ""
             End Select
         Next
         ' Spaces and comments stay as single spaces; each word takes its translated text.

@@ -1,6 +1,6 @@
 ' Stand-in for Microsoft SQL Server: the TDS wire format (packets, tokens and typed values) that
-' System.Data.SqlClient speaks, as far as logins, batches, sp_executesql calls, result sets, row counts,
-' errors and transactions need it.
+' System.Data.SqlClient speaks, as far as logins, batches, sp_executesql calls, result sets, row counts
+' and errors need it.
 Imports System.IO
 Imports System.Text
 
@@ -85,12 +85,8 @@ Public Enum ColumnType
     BigInt
     Float
     Bit
-    DateTime
-    Guid
     NVarChar
     NVarCharMax
-    VarBinary
-    VarBinaryMax
 End Enum
 
 ''' <summary>Builds a reply message: token writers over a little-endian byte buffer.</summary>
@@ -99,7 +95,6 @@ Public Class TdsBuffer
 
     ''' <summary>The server's collation (Latin1_General, case-insensitive), sent at login and with each string column.</summary>
     Public Shared ReadOnly Collation() As Byte = {&H9, &H4, &HD0, &H0, &H34}
-    Private Shared ReadOnly Epoch As New Date(1900, 1, 1)
 
     Public Sub U8(ByVal value As Integer)
         WriteByte(CByte(value And &HFF))
@@ -143,7 +138,7 @@ Public Class TdsBuffer
         Sized(&HE3, body)
     End Sub
 
-    ''' <summary>ENVCHANGE with binary values (collation 7, begin 8, commit 9, rollback 10 of a transaction).</summary>
+    ''' <summary>ENVCHANGE with binary values (collation 7).</summary>
     Public Sub EnvChange(ByVal type As Integer, ByVal newValue() As Byte, ByVal oldValue() As Byte)
         Dim body As New TdsBuffer
         body.U8(type)
@@ -195,12 +190,8 @@ Public Class TdsBuffer
                 Case ColumnType.BigInt : U8(&H26) : U8(8)
                 Case ColumnType.Float : U8(&H6D) : U8(8)
                 Case ColumnType.Bit : U8(&H68) : U8(1)
-                Case ColumnType.DateTime : U8(&H6F) : U8(8)
-                Case ColumnType.Guid : U8(&H24) : U8(16)
                 Case ColumnType.NVarChar : U8(&HE7) : U16(8000) : Bytes(Collation)
                 Case ColumnType.NVarCharMax : U8(&HE7) : U16(&HFFFF) : Bytes(Collation)
-                Case ColumnType.VarBinary : U8(&HA5) : U16(8000)
-                Case ColumnType.VarBinaryMax : U8(&HA5) : U16(&HFFFF)
             End Select
             BVarChar(names(i))
         Next
@@ -213,18 +204,18 @@ Public Class TdsBuffer
             Dim value As Object = values(i)
             Dim isNull As Boolean = value Is Nothing OrElse TypeOf value Is DBNull
             Select Case types(i)
-                Case ColumnType.Int, ColumnType.BigInt, ColumnType.Float, ColumnType.Bit, ColumnType.DateTime, ColumnType.Guid
+                Case ColumnType.Int, ColumnType.BigInt, ColumnType.Float, ColumnType.Bit
                     If isNull Then
                         U8(0)
                     Else
                         Dim data() As Byte = FixedValue(types(i), value)
                         U8(data.Length) : Bytes(data)
                     End If
-                Case ColumnType.NVarChar, ColumnType.VarBinary
+                Case ColumnType.NVarChar
                     If isNull Then
                         U16(&HFFFF)
                     Else
-                        Dim data() As Byte = VariableValue(types(i), value)
+                        Dim data() As Byte = TextValue(value)
                         U16(data.Length) : Bytes(data)
                     End If
                 Case Else
@@ -232,7 +223,7 @@ Public Class TdsBuffer
                     If isNull Then
                         U64(-1)
                     Else
-                        Dim data() As Byte = VariableValue(types(i), value)
+                        Dim data() As Byte = TextValue(value)
                         U64(data.Length)
                         If data.Length > 0 Then U32(data.Length) : Bytes(data)
                         U32(0)
@@ -246,28 +237,11 @@ Public Class TdsBuffer
             Case ColumnType.Int : Return BitConverter.GetBytes(Convert.ToInt32(value))
             Case ColumnType.BigInt : Return BitConverter.GetBytes(Convert.ToInt64(value))
             Case ColumnType.Float : Return BitConverter.GetBytes(Convert.ToDouble(value))
-            Case ColumnType.Bit : Return New Byte() {If(Convert.ToBoolean(value), CByte(1), CByte(0))}
-            Case ColumnType.Guid
-                If TypeOf value Is Guid Then Return CType(value, Guid).ToByteArray()
-                If TypeOf value Is Byte() Then Return CType(value, Byte())
-                Return New Guid(CStr(value)).ToByteArray()
-            Case Else
-                Dim moment As Date = Convert.ToDateTime(value)
-                Dim ticks As Long = CLng(Math.Floor(moment.TimeOfDay.TotalMilliseconds * 0.3 + 0.5))
-                Dim data As New TdsBuffer
-                data.Bytes(BitConverter.GetBytes(CInt((moment.Date - Epoch).TotalDays)))
-                data.U32(Math.Min(ticks, 25919999))
-                Return data.ToArray()
+            Case Else : Return New Byte() {If(Convert.ToBoolean(value), CByte(1), CByte(0))}
         End Select
     End Function
 
-    Private Shared Function VariableValue(ByVal type As ColumnType, ByVal value As Object) As Byte()
-        If type = ColumnType.VarBinary OrElse type = ColumnType.VarBinaryMax Then
-            If TypeOf value Is Byte() Then Return CType(value, Byte())
-            If TypeOf value Is Guid Then Return CType(value, Guid).ToByteArray()
-            Return Encoding.Unicode.GetBytes(Convert.ToString(value, Globalization.CultureInfo.InvariantCulture))
-        End If
-        If TypeOf value Is Byte() Then Return Encoding.Unicode.GetBytes(BitConverter.ToString(CType(value, Byte())).Replace("-", ""))
+    Private Shared Function TextValue(ByVal value As Object) As Byte()
         Return Encoding.Unicode.GetBytes(Convert.ToString(value, Globalization.CultureInfo.InvariantCulture))
     End Function
 
@@ -280,12 +254,8 @@ Public Class TdsBuffer
                 Dim number As Decimal = Convert.ToDecimal(value)
                 Return If(number >= Integer.MinValue AndAlso number <= Integer.MaxValue, ColumnType.Int, ColumnType.BigInt)
             Case TypeCode.Single, TypeCode.Double, TypeCode.Decimal : Return ColumnType.Float
-            Case TypeCode.DateTime : Return ColumnType.DateTime
-            Case TypeCode.String : Return If(CStr(value).Length > 4000, ColumnType.NVarCharMax, ColumnType.NVarChar)
         End Select
-        If TypeOf value Is Guid Then Return ColumnType.Guid
-        If TypeOf value Is Byte() Then Return If(CType(value, Byte()).Length > 8000, ColumnType.VarBinaryMax, ColumnType.VarBinary)
-        Return ColumnType.NVarChar
+        Return If(Convert.ToString(value, Globalization.CultureInfo.InvariantCulture).Length > 4000, ColumnType.NVarCharMax, ColumnType.NVarChar)
     End Function
 
     ''' <summary>The type to send for a column whose values are all NULL, from the column's declared type.</summary>
@@ -295,9 +265,6 @@ Public Class TdsBuffer
         If name.Contains("INT") Then Return ColumnType.Int
         If name.Contains("BIT") OrElse name.Contains("BOOL") Then Return ColumnType.Bit
         If name.Contains("FLOAT") OrElse name.Contains("REAL") OrElse name.Contains("DOUB") OrElse name.Contains("DEC") OrElse name.Contains("NUM") Then Return ColumnType.Float
-        If name.Contains("DATE") OrElse name.Contains("TIME") Then Return ColumnType.DateTime
-        If name.Contains("UNIQUEIDENTIFIER") OrElse name.Contains("GUID") Then Return ColumnType.Guid
-        If name.Contains("BINARY") OrElse name.Contains("BLOB") OrElse name.Contains("IMAGE") Then Return ColumnType.VarBinaryMax
         Return ColumnType.NVarChar
     End Function
 
@@ -306,7 +273,6 @@ Public Class TdsBuffer
         If a = b Then Return a
         Dim numbers() As ColumnType = {ColumnType.Bit, ColumnType.Int, ColumnType.BigInt, ColumnType.Float}
         If Array.IndexOf(numbers, a) >= 0 AndAlso Array.IndexOf(numbers, b) >= 0 Then Return numbers(Math.Max(Array.IndexOf(numbers, a), Array.IndexOf(numbers, b)))
-        If (a = ColumnType.VarBinary OrElse a = ColumnType.VarBinaryMax) AndAlso (b = ColumnType.VarBinary OrElse b = ColumnType.VarBinaryMax) Then Return ColumnType.VarBinaryMax
         Return ColumnType.NVarCharMax
     End Function
 
@@ -364,45 +330,27 @@ Public Class TdsReader
     End Sub
 
     ''' <summary>
-    ''' Reads TYPE_INFO and value of an RPC parameter as a .NET value (DBNull for NULL): integers, bit,
-    ''' float, datetime, decimal, uniqueidentifier, (n)(var)char, (var)binary, their max (PLP) forms, and
-    ''' text, ntext and image.
+    ''' Reads TYPE_INFO and value of an RPC parameter as a .NET value (DBNull for NULL): the integers, bit and
+    ''' nvarchar (with its max, PLP, form) that the programs send.
     ''' </summary>
     Public Function Value() As Object
         Dim type As Integer = U8()
         Select Case type
-            Case &H26, &H68, &H6D, &H6F, &H24
+            Case &H26, &H68
                 U8()
                 Dim length As Integer = U8()
                 If length = 0 Then Return DBNull.Value
                 Dim data() As Byte = Bytes(length)
-                Select Case type
-                    Case &H68 : Return data(0) <> 0
-                    Case &H24 : Return New Guid(data)
-                    Case &H6D : Return If(length = 4, CDbl(BitConverter.ToSingle(data, 0)), BitConverter.ToDouble(data, 0))
-                    Case &H6F
-                        If length = 4 Then Return New Date(1900, 1, 1).AddDays(BitConverter.ToUInt16(data, 0)).AddMinutes(BitConverter.ToUInt16(data, 2))
-                        Return New Date(1900, 1, 1).AddDays(BitConverter.ToInt32(data, 0)).AddMilliseconds(Math.Floor(BitConverter.ToUInt32(data, 4) / 0.3 + 0.5))
-                    Case Else
-                        Select Case length
-                            Case 1 : Return CInt(data(0))
-                            Case 2 : Return CInt(BitConverter.ToInt16(data, 0))
-                            Case 4 : Return BitConverter.ToInt32(data, 0)
-                            Case Else : Return BitConverter.ToInt64(data, 0)
-                        End Select
+                If type = &H68 Then Return data(0) <> 0
+                Select Case length
+                    Case 1 : Return CInt(data(0))
+                    Case 2 : Return CInt(BitConverter.ToInt16(data, 0))
+                    Case 4 : Return BitConverter.ToInt32(data, 0)
+                    Case Else : Return BitConverter.ToInt64(data, 0)
                 End Select
-            Case &H6A, &H6C
-                U8() : U8()
-                Dim scale As Integer = U8()
-                Dim length As Integer = U8()
-                If length = 0 Then Return DBNull.Value
-                Dim positive As Boolean = U8() = 1
-                Dim magnitude(15) As Byte
-                Array.Copy(Bytes(length - 1), magnitude, length - 1)
-                Return New Decimal(BitConverter.ToInt32(magnitude, 0), BitConverter.ToInt32(magnitude, 4), BitConverter.ToInt32(magnitude, 8), Not positive, CByte(scale))
-            Case &HE7, &HEF, &HA7, &HAF, &HA5, &HAD
+            Case &HE7
                 Dim maxLength As Integer = U16()
-                If type <> &HA5 AndAlso type <> &HAD Then Bytes(5)
+                Bytes(5)
                 Dim data() As Byte
                 If maxLength = &HFFFF Then
                     data = Plp()
@@ -410,12 +358,8 @@ Public Class TdsReader
                     Dim length As Integer = U16()
                     data = If(length = &HFFFF, Nothing, Bytes(length))
                 End If
-                Return Decode(type, data)
-            Case &H22, &H23, &H63
-                I32()
-                If type <> &H22 Then Bytes(5)
-                Dim length As Integer = I32()
-                Return Decode(type, If(length = -1, Nothing, Bytes(length)))
+                If data Is Nothing Then Return DBNull.Value
+                Return Encoding.Unicode.GetString(data)
             Case Else
                 Throw New ServerError(8016, "The parameter type 0x" & type.ToString("X2") & " is not supported by this server.")
         End Select
@@ -431,15 +375,6 @@ Public Class TdsReader
             If length = 0 Then Return data.ToArray()
             data.Write(Bytes(length), 0, length)
         Loop
-    End Function
-
-    Private Shared Function Decode(ByVal type As Integer, ByVal data() As Byte) As Object
-        If data Is Nothing Then Return DBNull.Value
-        Select Case type
-            Case &HE7, &HEF, &H63 : Return Encoding.Unicode.GetString(data)
-            Case &HA7, &HAF, &H23 : Return Encoding.GetEncoding(1252).GetString(data)
-            Case Else : Return data
-        End Select
     End Function
 
 End Class
