@@ -128,11 +128,11 @@ Namespace BRIDAVEX.Base.DB.Administrative
                 Next
                 If props Is Nothing Then Return
                 For Each de As DictionaryEntry In props
-                    Dim pr As Object = de.Value
-                    DBCon.Command(c, "INSERT INTO Properties (id_prop) VALUES (@p0)", CInt(de.Key)).ExecuteNonQuery()
+                    Dim pr As I_SMAPProperty = CType(de.Value, I_SMAPProperty)
+                    DBCon.Command(c, "INSERT INTO Properties (id_prop, guid, smaptype, unitclass, unit, variable, flags) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)", CInt(de.Key), pr.GUIDProp, CInt(pr.SmapType), CInt(pr.UnitClass), CInt(pr.Unit), pr.Variable, pr.Flags).ExecuteNonQuery()
                     For Each lang As Language In langs
                         pr.Lang = lang
-                        DBCon.Command(c, "INSERT INTO PropNames (id_prop, id_lang, name) VALUES (@p0, @p1, @p2)", CInt(de.Key), CInt(lang), CStr(pr.Name)).ExecuteNonQuery()
+                        DBCon.Command(c, "INSERT INTO PropNames (id_prop, id_lang, name) VALUES (@p0, @p1, @p2)", CInt(de.Key), CInt(lang), pr.Name).ExecuteNonQuery()
                     Next
                 Next
             End Using

@@ -6,8 +6,8 @@ Namespace BRIDAVEX.Document
     Partial Public Class Cache
 
         ''' <summary>
-        ''' The standard property definitions (by id) that a new database is filled with (OnNewDBFill); Nothing
-        ''' until the document layer has read them.
+        ''' The standard property definitions (by id) that a new database is filled with (OnNewDBFill), as the
+        ''' program that uses the library sets them; Nothing until it does (a new database gets its languages only).
         ''' </summary>
         Public Shared StdProperties As I_PropArray
 
