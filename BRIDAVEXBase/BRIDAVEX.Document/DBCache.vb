@@ -49,11 +49,6 @@ Namespace BRIDAVEX.Document
             End Get
         End Property
 
-        ''' <summary>Drops what was read, so that the next use reads the database again.</summary>
-        Public Shared Sub Clear()
-            m_ConnStr = Nothing
-        End Sub
-
         Private Shared Sub Load()
             If m_ConnStr = DBCon.ConnectionString Then Return
             Dim props As New PropsDict

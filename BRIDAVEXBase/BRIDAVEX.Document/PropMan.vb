@@ -46,27 +46,21 @@ Namespace BRIDAVEX.Document
         End Function
 
         ''' <summary>A standard file property; empty when the file has none.</summary>
-        Public Property Std(ByVal fid As FILE_ID) As String
+        Public ReadOnly Property Std(ByVal fid As FILE_ID) As String
             Get
                 Dim s As String = Nothing
                 If m_std.TryGetValue(fid, s) Then Return s
                 Return ""
             End Get
-            Set(ByVal value As String)
-                m_std(fid) = value
-            End Set
         End Property
 
         ''' <summary>A property of the CAD system; empty when the file has none.</summary>
-        Public Property Cad(ByVal cid As CAD_ID) As String
+        Public ReadOnly Property Cad(ByVal cid As CAD_ID) As String
             Get
                 Dim s As String = Nothing
                 If m_cad.TryGetValue(cid, s) Then Return s
                 Return ""
             End Get
-            Set(ByVal value As String)
-                m_cad(cid) = value
-            End Set
         End Property
 
         ''' <summary>A custom property; empty when the file has none of this name.</summary>
