@@ -9,7 +9,7 @@ Namespace BRIDAVEX.Document
     ''' A category of the current database (a row of Categories): one version of a category, its branch in the
     ''' category tree, its node in the visual navigation. Its texts are one for all languages.
     ''' </summary>
-    Partial Public Class Category
+    Public Class Category
         Implements I_Category
 
         Friend Const SELECT_CATS As String = "SELECT id_cat, branch, version, guid, specification, norm, catalog, navigation, dxfcode FROM Categories"
@@ -63,8 +63,12 @@ Namespace BRIDAVEX.Document
             LoadProps()
         End Sub
 
-        ''' <summary>Fills Props; the property model of the documents issue implements it.</summary>
-        Partial Private Sub LoadProps()
+        ''' <summary>Fills Props with copies of the definitions of the category's properties, in their order.</summary>
+        Private Sub LoadProps()
+            Props.Clear()
+            For Each id As Integer In DBCache.CatProp.FindByID_CAT(Me.ID)
+                If DBCache.Properties(id) IsNot Nothing Then Props.Add(DBCache.Properties(id).Clone())
+            Next
         End Sub
 
         ''' <summary>
