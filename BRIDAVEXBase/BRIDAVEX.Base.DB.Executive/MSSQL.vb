@@ -12,7 +12,7 @@ Namespace BRIDAVEX.Base.DB.Executive
         Public Const CurrentVersion As String = "SE221"
 
         ''' <summary>Each prefix with the version it stands for, newest first.</summary>
-        Public Shared ReadOnly Versions(,) As String = {{"xse221_", "SE221"}, {"xse220_", "SE220"}, {"xse219_", "SE219"}, {"xse110_", "ST10"}, {"xse109_", "ST9"}, {"xse108_", "ST8"}, {"xse107_", "ST7"}, {"xse106_", "ST6"}, {"xse105_", "ST5"}, {"xse104_", "ST4"}, {"xsmp10se_", "ST3"}}
+        Public Shared ReadOnly Versions(,) As String = {{"xse221_", "SE221"}, {"xse220_", "SE220"}, {"xse219_", "SE219"}, {"xse110_", "ST10"}, {"xse109_", "ST9"}, {"xse108_", "ST8"}, {"xse107_", "ST7"}, {"xse106_", "ST6"}, {"xse105_", "ST5"}}
 
         ''' <summary>
         ''' The connection string of database <paramref name="dbName"/> (the full name) on <paramref name="server"/>;
