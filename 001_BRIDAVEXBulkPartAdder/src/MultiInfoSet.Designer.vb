@@ -639,12 +639,6 @@ Partial Public Class MultiInfoSet
             Return CType(Me.Rows.Add(partVersion, partDate, strCatalog, strNorm, guidCat, strVNC, strPreviewCode),HeaderRow)
         End Function
         
-        Public Overrides Function Clone() As Global.System.Data.DataTable
-            Dim cln As HeaderDataTable = CType(MyBase.Clone,HeaderDataTable)
-            cln.InitVars
-            Return cln
-        End Function
-        
         Friend Sub InitVars()
             Me.columnpartVersion = MyBase.Columns("partVersion")
             Me.columnpartDate = MyBase.Columns("partDate")
@@ -726,12 +720,6 @@ Partial Public Class MultiInfoSet
             Return CType(Me.Rows.Find(idProp),PropDefRow)
         End Function
         
-        Public Overrides Function Clone() As Global.System.Data.DataTable
-            Dim cln As PropDefDataTable = CType(MyBase.Clone,PropDefDataTable)
-            cln.InitVars
-            Return cln
-        End Function
-        
         Friend Sub InitVars()
             Me.columnidProp = MyBase.Columns("idProp")
         End Sub
@@ -797,12 +785,6 @@ Partial Public Class MultiInfoSet
         
         Public Function FindByidPropidLang(ByVal idProp As Integer, ByVal idLang As Integer) As PropNamesRow
             Return CType(Me.Rows.Find(New Object() {idProp, idLang}),PropNamesRow)
-        End Function
-        
-        Public Overrides Function Clone() As Global.System.Data.DataTable
-            Dim cln As PropNamesDataTable = CType(MyBase.Clone,PropNamesDataTable)
-            cln.InitVars
-            Return cln
         End Function
         
         Friend Sub InitVars()
@@ -875,12 +857,6 @@ Partial Public Class MultiInfoSet
             Return CType(Me.Rows.Find(idVar),VarDefRow)
         End Function
         
-        Public Overrides Function Clone() As Global.System.Data.DataTable
-            Dim cln As VarDefDataTable = CType(MyBase.Clone,VarDefDataTable)
-            cln.InitVars
-            Return cln
-        End Function
-        
         Friend Sub InitVars()
             Me.columnidVar = MyBase.Columns("idVar")
         End Sub
@@ -946,12 +922,6 @@ Partial Public Class MultiInfoSet
             Return CType(Me.Rows.Find(New Object() {idProp, idVar}),PropValsRow)
         End Function
         
-        Public Overrides Function Clone() As Global.System.Data.DataTable
-            Dim cln As PropValsDataTable = CType(MyBase.Clone,PropValsDataTable)
-            cln.InitVars
-            Return cln
-        End Function
-        
         Friend Sub InitVars()
             Me.columnidProp = MyBase.Columns("idProp")
             Me.columnidVar = MyBase.Columns("idVar")
@@ -1015,12 +985,6 @@ Partial Public Class MultiInfoSet
         
         Public Function FindByidVaridLang(ByVal idVar As Integer, ByVal idLang As Integer) As VarNamesRow
             Return CType(Me.Rows.Find(New Object() {idVar, idLang}),VarNamesRow)
-        End Function
-        
-        Public Overrides Function Clone() As Global.System.Data.DataTable
-            Dim cln As VarNamesDataTable = CType(MyBase.Clone,VarNamesDataTable)
-            cln.InitVars
-            Return cln
         End Function
         
         Friend Sub InitVars()
@@ -1092,12 +1056,6 @@ Partial Public Class MultiInfoSet
         
         Public Function FindByidLang(ByVal idLang As Integer) As LangDefRow
             Return CType(Me.Rows.Find(idLang),LangDefRow)
-        End Function
-        
-        Public Overrides Function Clone() As Global.System.Data.DataTable
-            Dim cln As LangDefDataTable = CType(MyBase.Clone,LangDefDataTable)
-            cln.InitVars
-            Return cln
         End Function
         
         Friend Sub InitVars()
@@ -1209,12 +1167,6 @@ Partial Public Class MultiInfoSet
         
         Public Function FindByidVar(ByVal idVar As Integer) As InputMapRow
             Return CType(Me.Rows.Find(idVar),InputMapRow)
-        End Function
-        
-        Public Overrides Function Clone() As Global.System.Data.DataTable
-            Dim cln As InputMapDataTable = CType(MyBase.Clone,InputMapDataTable)
-            cln.InitVars
-            Return cln
         End Function
         
         Friend Sub InitVars()
