@@ -253,7 +253,7 @@ Public Class SingleLangEditReport
                 End If
                 CadServer.CADMan.ReadAllProps(pc, strFile, True, True)
                 For Each pv As PropValTwin In pc
-                    If pv.SmapTyp = PROP_CLASS.MS_CatalogProperties Then
+                    If pv.SmapTyp = STREAM_TYPE.MS_Custom Then
                         Dim pr As SingleLangEditSet.PropsRow = FindPropByName(pv.Name)
                         If pr Is Nothing Then
                             DataSource.AddCustom(pv.Name, m_lang)

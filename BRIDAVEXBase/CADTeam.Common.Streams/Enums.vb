@@ -68,6 +68,8 @@ Namespace CADTeam.Common.Streams
         STRT_MULTI = 2
         STREAM_MULTI = 2
         ST_FOP_MultiStream = 2
+        ''' <summary>The custom properties' class (PROP_CLASS.PCLS_CUSTOM), as the extension compares it.</summary>
+        MS_Custom = 400
     End Enum
 
     ''' <summary>The classes of units (UnitMan lists their units).</summary>
