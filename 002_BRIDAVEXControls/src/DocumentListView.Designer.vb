@@ -22,7 +22,6 @@ partial Class DocumentListView
     '
     'DocumentListView
     '
-    Me.ContextMenuStrip = Me.dvmMenu
     Me.IDColumnName = "id_doc"
     CType(Me, System.ComponentModel.ISupportInitialize).EndInit()
 

@@ -152,7 +152,7 @@ Public Class ctrProgressBarFlat
 
     Public Property ProgressColor() As ProgressColors
         Get
-            ' Matches by colour name; a colour outside the six matches no case and reads as Red,
+            ' Matches by colour name; a colour outside the seven matches no case and reads as Red,
             ' the enum's zero.
             Select Case lblProgress.BackColor.Name
                 Case System.Drawing.Color.RosyBrown.Name
@@ -257,8 +257,6 @@ Public Class ctrProgressBarFlat
                 lblCounter.BackColor = System.Drawing.Color.PowderBlue
             Case ProgressColors.Violet
                 lblCounter.BackColor = System.Drawing.Color.MistyRose
-            Case ProgressColors.WhiteWave
-                lblCounter.BackColor = System.Drawing.Color.Gainsboro
         End Select
     End Sub
 
