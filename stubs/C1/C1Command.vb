@@ -143,18 +143,6 @@ Namespace C1.Win.C1Command
             Rebuild()
         End Sub
 
-        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As C1CommandLink)
-            MyBase.InsertItem(index, item)
-            item.Owner = Me
-            Rebuild()
-        End Sub
-
-        Protected Overrides Sub RemoveItem(ByVal index As Integer)
-            Items(index).Owner = Nothing
-            MyBase.RemoveItem(index)
-            Rebuild()
-        End Sub
-
         ''' <summary>One button (tool bar) or menu item (context menu) per link, in SortOrder.</summary>
         Friend Sub Rebuild()
             mStrip.Items.Clear()

@@ -40,15 +40,12 @@ Namespace C1.Win.C1FlexGrid
 
         Public Event BeforeEdit(ByVal sender As Object, ByVal e As RowColEventArgs)
         Public Event AfterEdit(ByVal sender As Object, ByVal e As RowColEventArgs)
-        Public Event ValidateEdit(ByVal sender As Object, ByVal e As ValidateEditEventArgs)
         ''' <summary>Raised when the cursor cell (Row, Col) changes.</summary>
         Public Event RowColChange As EventHandler
         Public Event AfterRowColChange(ByVal sender As Object, ByVal e As RangeEventArgs)
         ''' <summary>Raised when the selection changes.</summary>
         Public Event SelChange As EventHandler
-        Public Event BeforeSort(ByVal sender As Object, ByVal e As SortColEventArgs)
         Public Event AfterSort(ByVal sender As Object, ByVal e As SortColEventArgs)
-        Public Event BeforeDragColumn(ByVal sender As Object, ByVal e As DragRowColEventArgs)
 
         Protected Overridable Sub OnBeforeEdit(ByVal e As RowColEventArgs)
             RaiseEvent BeforeEdit(Me, e)
@@ -57,7 +54,6 @@ Namespace C1.Win.C1FlexGrid
             RaiseEvent AfterEdit(Me, e)
         End Sub
         Protected Overridable Sub OnValidateEdit(ByVal e As ValidateEditEventArgs)
-            RaiseEvent ValidateEdit(Me, e)
         End Sub
         Protected Overridable Sub OnRowColChange(ByVal e As EventArgs)
             RaiseEvent RowColChange(Me, e)
@@ -69,13 +65,11 @@ Namespace C1.Win.C1FlexGrid
             RaiseEvent SelChange(Me, e)
         End Sub
         Protected Overridable Sub OnBeforeSort(ByVal e As SortColEventArgs)
-            RaiseEvent BeforeSort(Me, e)
         End Sub
         Protected Overridable Sub OnAfterSort(ByVal e As SortColEventArgs)
             RaiseEvent AfterSort(Me, e)
         End Sub
         Protected Overridable Sub OnBeforeDragColumn(ByVal e As DragRowColEventArgs)
-            RaiseEvent BeforeDragColumn(Me, e)
         End Sub
 
         Public Sub New()

@@ -175,11 +175,11 @@ Namespace C1.Win.C1FlexGrid
             Parse(styleInfo)
         End Sub
 
-        ''' <summary>The style of that name; a name that is not there throws ArgumentException.</summary>
+        ''' <summary>The style of that name; Nothing when there is none.</summary>
         Default Public ReadOnly Property Item(ByVal name As String) As CellStyle
             Get
                 Dim style As CellStyle = Nothing
-                If Not mStyles.TryGetValue(name, style) Then Throw New ArgumentException("No cell style named '" & name & "'.", "name")
+                mStyles.TryGetValue(name, style)
                 Return style
             End Get
         End Property
@@ -193,9 +193,7 @@ Namespace C1.Win.C1FlexGrid
         ''' </summary>
         Public Function Add(ByVal name As String, ByVal basedOn As CellStyle) As CellStyle
             Dim style As CellStyle = Nothing
-            If mStyles.TryGetValue(name, style) Then
-                If basedOn IsNot Nothing Then style.BasedOn = basedOn
-            Else
+            If Not mStyles.TryGetValue(name, style) Then
                 style = New CellStyle(basedOn)
                 style.Owner = Me
                 mStyles.Add(name, style)
