@@ -262,7 +262,6 @@ Public Class ReportGrid
 
     Protected Overrides Sub OnBeforeSort(ByVal e As SortColEventArgs)
         MyBase.OnBeforeSort(e)
-        If e.Handled Then Return
         lastSortColName = Cols(e.Col).Name
         lastSortOrder = e.Order
         If HandleSort Then
