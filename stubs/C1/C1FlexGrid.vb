@@ -170,13 +170,9 @@ Namespace C1.Win.C1FlexGrid
                     For Each entry As KeyValuePair(Of String, String) In CellStyle.SplitDefinition(block.Value)
                         Select Case entry.Key
                             Case "Name" : col.Name = entry.Value
-                            Case "Caption" : col.Caption = entry.Value
                             Case "Width" : col.Width = CInt(entry.Value)
-                            Case "Visible" : col.Visible = CBool(entry.Value)
                             Case "AllowEditing" : col.AllowEditing = CBool(entry.Value)
                             Case "DataType" : col.DataType = Type.GetType(entry.Value)
-                            Case "Format" : col.Format = entry.Value
-                            Case "ComboList" : col.ComboList = entry.Value
                             Case "Style", "TextAlign"
                                 If entry.Value = "" Then Continue For
                                 If col.Style Is Nothing Then col.Style = New CellStyle(Nothing)

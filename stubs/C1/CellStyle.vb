@@ -110,9 +110,6 @@ Namespace C1.Win.C1FlexGrid
                     Case "ForeColor" : ForeColor = CType(New ColorConverter().ConvertFromInvariantString(entry.Value), Color)
                     Case "Font" : Font = CType(New FontConverter().ConvertFromInvariantString(entry.Value), Font)
                     Case "TextAlign" : TextAlign = CType([Enum].Parse(GetType(TextAlignEnum), entry.Value), TextAlignEnum)
-                    Case "DataType" : DataType = Type.GetType(entry.Value)
-                    Case "Format" : Format = entry.Value
-                    Case "ComboList" : ComboList = entry.Value
                 End Select
             Next
         End Sub

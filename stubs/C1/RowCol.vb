@@ -243,14 +243,10 @@ Namespace C1.Win.C1FlexGrid
             Return List(Count - 1)
         End Function
 
-        ''' <summary>Removes a row; in a bound grid the data row behind it is deleted.</summary>
+        ''' <summary>Removes a row of an unbound grid.</summary>
         Public Sub Remove(ByVal index As Integer)
-            If Grid.DataView IsNot Nothing AndAlso index >= Fixed Then
-                Grid.DataView(index - Fixed).Delete()
-            Else
-                List.RemoveAt(index)
-                Grid.StructureChanged()
-            End If
+            List.RemoveAt(index)
+            Grid.StructureChanged()
         End Sub
     End Class
 
