@@ -404,11 +404,11 @@ Namespace C1.Win.C1FlexGrid
             Return ""
         End Function
 
-        ''' <summary>The text a cell shows: its value in the style's or column's format.</summary>
+        ''' <summary>The text a cell shows: its value in its style's format.</summary>
         Private Function CellText(ByVal row As Integer, ByVal col As Integer) As String
             Dim value As Object = Me(row, col)
             If value Is Nothing OrElse TypeOf value Is DBNull Then Return ""
-            Dim format As String = If(StyleValue(row, col, "Format"), mCols(col).Format)
+            Dim format As String = StyleValue(row, col, "Format")
             If String.IsNullOrEmpty(format) OrElse IsFixed(row, col) Then Return value.ToString
             Dim type As Type = CellDataType(row, col)
             If TypeOf value Is String AndAlso type IsNot Nothing AndAlso type IsNot GetType(String) Then

@@ -151,7 +151,6 @@ Namespace C1.Win.C1FlexGrid
         End Property
 
         Public Property DataType() As Type
-        Public Property Format() As String = ""
         Public Property ComboList() As String = ""
         ''' <summary>A control of the caller's own (for example a NumericUpDown) that edits this column's cells.</summary>
         Public Property Editor() As Control
