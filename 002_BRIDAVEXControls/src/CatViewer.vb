@@ -190,7 +190,7 @@ Public Class CatViewer
     Private Event SelectedNodeChanged As EventHandler Implements I_CategoryViewer.TopBranchChanged
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
-    Public Overridable ReadOnly Property SelectedTopBranch() As String Implements I_CategoryViewer.SelectedTopBranch
+    Public Overridable ReadOnly Property SelectedTopBranch() As String
         Get
             If SelectedNode Is Nothing Then Return ""
             Dim strB As String = SelectedNode.FullPath

@@ -10,9 +10,4 @@ Public Interface I_CategoryViewer
     ''' </summary>
     Event TopBranchChanged As EventHandler
 
-    ''' <summary>
-    ''' The branch of the selected category ("" when none is selected).
-    ''' </summary>
-    ReadOnly Property SelectedTopBranch() As String
-
 End Interface

@@ -379,7 +379,7 @@ OrElse Me.SelectedVisualNode.ID_cat > 0 Then Exit Sub
 #Region " Handling SelectedNodeCatID change "
 
     Public Event TopBranchChanged As EventHandler Implements I_CategoryViewer.TopBranchChanged
-    Public ReadOnly Property SelectedTopBranch() As String Implements I_CategoryViewer.SelectedTopBranch
+    Public ReadOnly Property SelectedTopBranch() As String
         Get
             If Me.SelectedNodeCatID <= 0 Then Return ""
             Return DirectCast(Me.mDS.DataSource, CatDict)(Me.SelectedNodeCatID).Branch
