@@ -783,7 +783,7 @@ Namespace C1.Win.C1FlexGrid
                 Using sf As New StringFormat(StringFormatFlags.NoWrap), brush As New SolidBrush(fore)
                     sf.LineAlignment = StringAlignment.Center
                     sf.Trimming = StringTrimming.EllipsisCharacter
-                    sf.Alignment = If(align = TextAlignEnum.RightCenter, StringAlignment.Far, If(align = TextAlignEnum.CenterCenter, StringAlignment.Center, StringAlignment.Near))
+                    sf.Alignment = If(align = TextAlignEnum.RightCenter, StringAlignment.Far, StringAlignment.Near)
                     g.DrawString(CellText(row, col), If(StyleValue(row, col, "Font"), Font), brush, New RectangleF(rc.X + 2, rc.Y, rc.Width - 5, rc.Height - 1), sf)
                 End Using
             End If
@@ -1063,7 +1063,7 @@ Namespace C1.Win.C1FlexGrid
                 Case Keys.Right : col = NextCol(col, 1)
                 Case Keys.Tab
                     If KeyActionTab = KeyActionEnum.None Then Return
-                    If KeyActionTab = KeyActionEnum.MoveDown Then row = NextRow(row, If(e.Shift, -1, 1), 1) Else col = NextCol(col, If(e.Shift, -1, 1))
+                    row = NextRow(row, If(e.Shift, -1, 1), 1)
                 Case Keys.F2 : StartEditing()
                 Case Keys.Space : If IsBooleanCell(mRow, mCol) Then StartEditing()
                 Case Keys.C : If e.Control AndAlso AutoClipboard Then CopySelection()

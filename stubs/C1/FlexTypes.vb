@@ -93,7 +93,6 @@ Namespace C1.Win.C1FlexGrid
     Public Enum TextAlignEnum
         GeneralCenter
         LeftCenter
-        CenterCenter
         RightCenter
     End Enum
 
@@ -115,11 +114,10 @@ Namespace C1.Win.C1FlexGrid
         Columns
     End Enum
 
-    ''' <summary>What the Tab key does: None leaves the grid, MoveDown and MoveAcross move the cursor.</summary>
+    ''' <summary>What the Tab key does: None leaves the grid, MoveDown moves the cursor down.</summary>
     Public Enum KeyActionEnum
         None
         MoveDown
-        MoveAcross
     End Enum
 
     Public Enum HighLightEnum
