@@ -40,15 +40,12 @@ Namespace C1.Win.C1FlexGrid
 
         Public Event BeforeEdit(ByVal sender As Object, ByVal e As RowColEventArgs)
         Public Event AfterEdit(ByVal sender As Object, ByVal e As RowColEventArgs)
-        Public Event ValidateEdit(ByVal sender As Object, ByVal e As ValidateEditEventArgs)
         ''' <summary>Raised when the cursor cell (Row, Col) changes.</summary>
         Public Event RowColChange As EventHandler
         Public Event AfterRowColChange(ByVal sender As Object, ByVal e As RangeEventArgs)
         ''' <summary>Raised when the selection changes.</summary>
         Public Event SelChange As EventHandler
-        Public Event BeforeSort(ByVal sender As Object, ByVal e As SortColEventArgs)
         Public Event AfterSort(ByVal sender As Object, ByVal e As SortColEventArgs)
-        Public Event BeforeDragColumn(ByVal sender As Object, ByVal e As DragRowColEventArgs)
 
         Protected Overridable Sub OnBeforeEdit(ByVal e As RowColEventArgs)
             RaiseEvent BeforeEdit(Me, e)
@@ -57,7 +54,6 @@ Namespace C1.Win.C1FlexGrid
             RaiseEvent AfterEdit(Me, e)
         End Sub
         Protected Overridable Sub OnValidateEdit(ByVal e As ValidateEditEventArgs)
-            RaiseEvent ValidateEdit(Me, e)
         End Sub
         Protected Overridable Sub OnRowColChange(ByVal e As EventArgs)
             RaiseEvent RowColChange(Me, e)
@@ -69,13 +65,11 @@ Namespace C1.Win.C1FlexGrid
             RaiseEvent SelChange(Me, e)
         End Sub
         Protected Overridable Sub OnBeforeSort(ByVal e As SortColEventArgs)
-            RaiseEvent BeforeSort(Me, e)
         End Sub
         Protected Overridable Sub OnAfterSort(ByVal e As SortColEventArgs)
             RaiseEvent AfterSort(Me, e)
         End Sub
         Protected Overridable Sub OnBeforeDragColumn(ByVal e As DragRowColEventArgs)
-            RaiseEvent BeforeDragColumn(Me, e)
         End Sub
 
         Public Sub New()
@@ -176,13 +170,9 @@ Namespace C1.Win.C1FlexGrid
                     For Each entry As KeyValuePair(Of String, String) In CellStyle.SplitDefinition(block.Value)
                         Select Case entry.Key
                             Case "Name" : col.Name = entry.Value
-                            Case "Caption" : col.Caption = entry.Value
                             Case "Width" : col.Width = CInt(entry.Value)
-                            Case "Visible" : col.Visible = CBool(entry.Value)
                             Case "AllowEditing" : col.AllowEditing = CBool(entry.Value)
                             Case "DataType" : col.DataType = Type.GetType(entry.Value)
-                            Case "Format" : col.Format = entry.Value
-                            Case "ComboList" : col.ComboList = entry.Value
                             Case "Style", "TextAlign"
                                 If entry.Value = "" Then Continue For
                                 If col.Style Is Nothing Then col.Style = New CellStyle(Nothing)
@@ -414,11 +404,11 @@ Namespace C1.Win.C1FlexGrid
             Return ""
         End Function
 
-        ''' <summary>The text a cell shows: its value in the style's or column's format.</summary>
+        ''' <summary>The text a cell shows: its value in its style's format.</summary>
         Private Function CellText(ByVal row As Integer, ByVal col As Integer) As String
             Dim value As Object = Me(row, col)
             If value Is Nothing OrElse TypeOf value Is DBNull Then Return ""
-            Dim format As String = If(StyleValue(row, col, "Format"), mCols(col).Format)
+            Dim format As String = StyleValue(row, col, "Format")
             If String.IsNullOrEmpty(format) OrElse IsFixed(row, col) Then Return value.ToString
             Dim type As Type = CellDataType(row, col)
             If TypeOf value Is String AndAlso type IsNot Nothing AndAlso type IsNot GetType(String) Then
@@ -793,7 +783,7 @@ Namespace C1.Win.C1FlexGrid
                 Using sf As New StringFormat(StringFormatFlags.NoWrap), brush As New SolidBrush(fore)
                     sf.LineAlignment = StringAlignment.Center
                     sf.Trimming = StringTrimming.EllipsisCharacter
-                    sf.Alignment = If(align = TextAlignEnum.RightCenter, StringAlignment.Far, If(align = TextAlignEnum.CenterCenter, StringAlignment.Center, StringAlignment.Near))
+                    sf.Alignment = If(align = TextAlignEnum.RightCenter, StringAlignment.Far, StringAlignment.Near)
                     g.DrawString(CellText(row, col), If(StyleValue(row, col, "Font"), Font), brush, New RectangleF(rc.X + 2, rc.Y, rc.Width - 5, rc.Height - 1), sf)
                 End Using
             End If
@@ -1073,7 +1063,7 @@ Namespace C1.Win.C1FlexGrid
                 Case Keys.Right : col = NextCol(col, 1)
                 Case Keys.Tab
                     If KeyActionTab = KeyActionEnum.None Then Return
-                    If KeyActionTab = KeyActionEnum.MoveDown Then row = NextRow(row, If(e.Shift, -1, 1), 1) Else col = NextCol(col, If(e.Shift, -1, 1))
+                    row = NextRow(row, If(e.Shift, -1, 1), 1)
                 Case Keys.F2 : StartEditing()
                 Case Keys.Space : If IsBooleanCell(mRow, mCol) Then StartEditing()
                 Case Keys.C : If e.Control AndAlso AutoClipboard Then CopySelection()

@@ -110,9 +110,6 @@ Namespace C1.Win.C1FlexGrid
                     Case "ForeColor" : ForeColor = CType(New ColorConverter().ConvertFromInvariantString(entry.Value), Color)
                     Case "Font" : Font = CType(New FontConverter().ConvertFromInvariantString(entry.Value), Font)
                     Case "TextAlign" : TextAlign = CType([Enum].Parse(GetType(TextAlignEnum), entry.Value), TextAlignEnum)
-                    Case "DataType" : DataType = Type.GetType(entry.Value)
-                    Case "Format" : Format = entry.Value
-                    Case "ComboList" : ComboList = entry.Value
                 End Select
             Next
         End Sub
@@ -175,11 +172,11 @@ Namespace C1.Win.C1FlexGrid
             Parse(styleInfo)
         End Sub
 
-        ''' <summary>The style of that name; a name that is not there throws ArgumentException.</summary>
+        ''' <summary>The style of that name; Nothing when there is none.</summary>
         Default Public ReadOnly Property Item(ByVal name As String) As CellStyle
             Get
                 Dim style As CellStyle = Nothing
-                If Not mStyles.TryGetValue(name, style) Then Throw New ArgumentException("No cell style named '" & name & "'.", "name")
+                mStyles.TryGetValue(name, style)
                 Return style
             End Get
         End Property
@@ -193,9 +190,7 @@ Namespace C1.Win.C1FlexGrid
         ''' </summary>
         Public Function Add(ByVal name As String, ByVal basedOn As CellStyle) As CellStyle
             Dim style As CellStyle = Nothing
-            If mStyles.TryGetValue(name, style) Then
-                If basedOn IsNot Nothing Then style.BasedOn = basedOn
-            Else
+            If Not mStyles.TryGetValue(name, style) Then
                 style = New CellStyle(basedOn)
                 style.Owner = Me
                 mStyles.Add(name, style)
