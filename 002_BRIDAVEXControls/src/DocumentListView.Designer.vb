@@ -22,6 +22,7 @@ partial Class DocumentListView
     '
     'DocumentListView
     '
+    Me.ContextMenuStrip = Me.dvmMenu
     Me.IDColumnName = "id_doc"
     CType(Me, System.ComponentModel.ISupportInitialize).EndInit()
 
