@@ -1,6 +1,5 @@
 Imports BRIDAVEX.Base
 Imports BRIDAVEX.Base.DB
-Imports BRIDAVEX.Base.DB.Executive
 Imports BRIDAVEX.Controls
 Imports BRIDAVEX.Document
 Imports CADTeam.Common
@@ -12,37 +11,33 @@ Imports CADTeam.Common
 ''' </summary>
 Public Module CatTestDB
 
-    Private m_Name As String
-
     ''' <summary>Makes the database current (creating it on first use) and gives its categories.</summary>
     Public Function Use(ByVal fx As SqlServerFixture) As CatDict
-        If m_Name Is Nothing Then
-            m_Name = "Cats"
-            Assert.True(msSqlDBCreator.CreateDatabase(fx.Server, m_Name, "", ""))
-            DBCreator.ConnectDB(fx.Server, m_Name, "", "", Nothing, Settings.eTargetPlatform.none, False)
-            Dim sql As String = "INSERT INTO Categories (branch, version, guid, specification, norm, navigation) VALUES (@p0, @p1, @p2, '', @p3, @p4)"
-            DBCon.Execute(sql, "Screws\Hex\ISO 4017", 10000, "{G1}", 2, "S.H.A")
-            DBCon.Execute(sql, "Screws\Hex\ISO 4017", 20000, "{G1}", 2, "S.H.A")
-            DBCon.Execute(sql, "Screws\Hex\DIN 933", 10000, "{G2}", 1, "S.H.B")
-            DBCon.Execute(sql, "Screws\Socket\ISO 4762", 10000, "{G3}", 2, "S.K.A")
-            DBCon.Execute(sql, "Nuts\Hex\ISO 4032", 10000, "{G4}", 2, "N.A")
-            DBCon.Execute(sql, "Washers\Flat\ISO 7089", 10000, "{G5}", 2, "W.A")
-            DBCon.Execute(sql, "Washers\Plain\ISO 7089", 20000, "{G5}", 2, "W.A")
-            DBCon.Execute(sql, "Pins\Cylindrical", 10000, "{G6}", 1, "")
-            For Each id As Integer In {1, 1, 1, 2, 3, 3}
-                DBCon.Execute("INSERT INTO Documents (id_cat, filepath) VALUES (@p0, 'C:\part.par')", id)
-            Next
-            For Each node As String In {"S=Screws", "S.H=Hex head", "S.K=Socket head", "N=Nuts", "W=Washers"}
-                DBCon.Execute("INSERT INTO VisNavNodes (vnc, id_lang, text) VALUES (@p0, 9, @p1)", node.Split("="c)(0), node.Split("="c)(1))
-            Next
-            Settings.StandardFolder = IO.Path.Combine(fx.DataFolder, "Standard")
-        Else
-            DBCreator.ConnectDB(fx.Server, m_Name, "", "", Nothing, Settings.eTargetPlatform.none, False)
-        End If
+        fx.UseDatabase("Cats", Sub() Fill(fx))
         Dim cats As New CatDict
         cats.DB_Load(Language.English)
         Return cats
     End Function
+
+    ''' <summary>Fills the new database.</summary>
+    Private Sub Fill(ByVal fx As SqlServerFixture)
+        Dim sql As String = "INSERT INTO Categories (branch, version, guid, specification, norm, navigation) VALUES (@p0, @p1, @p2, '', @p3, @p4)"
+        DBCon.Execute(sql, "Screws\Hex\ISO 4017", 10000, "{G1}", 2, "S.H.A")
+        DBCon.Execute(sql, "Screws\Hex\ISO 4017", 20000, "{G1}", 2, "S.H.A")
+        DBCon.Execute(sql, "Screws\Hex\DIN 933", 10000, "{G2}", 1, "S.H.B")
+        DBCon.Execute(sql, "Screws\Socket\ISO 4762", 10000, "{G3}", 2, "S.K.A")
+        DBCon.Execute(sql, "Nuts\Hex\ISO 4032", 10000, "{G4}", 2, "N.A")
+        DBCon.Execute(sql, "Washers\Flat\ISO 7089", 10000, "{G5}", 2, "W.A")
+        DBCon.Execute(sql, "Washers\Plain\ISO 7089", 20000, "{G5}", 2, "W.A")
+        DBCon.Execute(sql, "Pins\Cylindrical", 10000, "{G6}", 1, "")
+        For Each id As Integer In {1, 1, 1, 2, 3, 3}
+            DBCon.Execute("INSERT INTO Documents (id_cat, filepath) VALUES (@p0, 'C:\part.par')", id)
+        Next
+        For Each node As String In {"S=Screws", "S.H=Hex head", "S.K=Socket head", "N=Nuts", "W=Washers"}
+            DBCon.Execute("INSERT INTO VisNavNodes (vnc, id_lang, text) VALUES (@p0, 9, @p1)", node.Split("="c)(0), node.Split("="c)(1))
+        Next
+        Settings.StandardFolder = IO.Path.Combine(fx.DataFolder, "Standard")
+    End Sub
 
     ''' <summary>The texts of the tree, one line a node, indented by level.</summary>
     Public Function TreeText(ByVal nodes As TreeNodeCollection, Optional ByVal indent As String = "") As String

@@ -95,9 +95,7 @@ Public Class DBSelectTests
     Public Sub FrmDB_DeleteDropsTheDatabase_MigrateCopiesAnOlderOneIntoTheCurrentVersion()
         fx.MakeDatabase("DelMe", "xse221_", "SE221")
         fx.MakeDatabase("Old", "xse110_", "ST10")
-        Using c = DBCon.Open(DBCreator.GetConnectionString(S, "xse110_Old", "", ""), DBType.MSSQL)
-            DBCon.Command(c, "INSERT INTO Categories (branch, version) VALUES (@p0, 3)", "\Screws\").ExecuteNonQuery()
-        End Using
+        fx.Query("xse110_Old", "INSERT INTO Categories (branch, version) VALUES (@p0, 3)", "\Screws\")
         Using f As frmDB = OpenFrmDB(S, "")
             ModalUI.AnswerMessageBox(DialogResult.Yes)
             Click(f.DbSelect1, "DelMe", f.DbSelect1.tbDelete)
@@ -107,19 +105,15 @@ Public Class DBSelectTests
             Click(f.DbSelect1, "Old", f.DbSelect1.tbMigrate)
             Assert.Contains("Old SE221", Rows(f.DbSelect1))
         End Using
-        Using c = DBCon.Open(DBCreator.GetConnectionString(S, "xse221_Old", "", ""), DBType.MSSQL)
-            Assert.Equal("\Screws\", DBCon.Command(c, "SELECT branch FROM Categories").ExecuteScalar())
-            Assert.Equal("SE221", DBCon.Command(c, "SELECT version FROM DatabaseInfo").ExecuteScalar())
-        End Using
+        Assert.Equal("\Screws\", fx.Query("xse221_Old", "SELECT branch FROM Categories"))
+        Assert.Equal("SE221", fx.Query("xse221_Old", "SELECT version FROM DatabaseInfo"))
     End Sub
 
     <Fact>
     Public Sub FrmDB_SetWorking_ConnectsTheDatabase_RefusesOneOfAnotherPlatform()
         fx.MakeDatabase("WorkA", "xse221_", "SE221")
         fx.MakeDatabase("WorkWeb", "xse221_", "SE221")
-        Using c = DBCon.Open(DBCreator.GetConnectionString(S, "xse221_WorkWeb", "", ""), DBType.MSSQL)
-            DBCon.Command(c, "INSERT INTO Documents (id_cat, filepath) VALUES (1, @p0)", "http://library/a.par").ExecuteNonQuery()
-        End Using
+        fx.Query("xse221_WorkWeb", "INSERT INTO Documents (id_cat, filepath) VALUES (1, @p0)", "http://library/a.par")
         Settings.TargetPlatform = Settings.eTargetPlatform.localhost
         Try
             Using f As frmDB = OpenFrmDB(S, "")
@@ -160,12 +154,11 @@ Public Class DBSelectTests
     <Fact>
     Public Sub AccessDBSelect_ListsMdbFiles_ReadsLanguages_DeletesAFile()
         Dim folder As String = Path.Combine(fx.DataFolder, "Access")
-        Dim bin As String = Path.GetDirectoryName(New Uri(GetType(DBSelectTests).Assembly.CodeBase).LocalPath)
         Directory.CreateDirectory(folder)
         Dim a As String = Path.Combine(folder, "a.mdb"), b As String = Path.Combine(folder, "b.mdb")
-        File.Copy(Path.Combine(bin, "template.db"), a)
-        File.Copy(Path.Combine(bin, "template.db"), b)
-        File.Copy(Path.Combine(bin, "template.guid"), Path.Combine(folder, "localGUIDdb90.guid"))
+        File.Copy(Path.Combine(SqlServerFixture.BinFolder, "template.db"), a)
+        File.Copy(Path.Combine(SqlServerFixture.BinFolder, "template.db"), b)
+        File.Copy(Path.Combine(SqlServerFixture.BinFolder, "template.guid"), Path.Combine(folder, "localGUIDdb90.guid"))
         ' a.mdb filled as AccessDBSelect's New fills a new file (ChangeContext).
         DBInfo.SetNewDBInfo("", a, DBType.Access, "", "")
         UseNewEMPTYDBInfo()
@@ -209,9 +202,7 @@ Public Class DBSelectTests
         fx.MakeDatabase("Versioned", "xse221_", "SE220")
         Dim ex = Assert.Throws(Of DBWrongVersionException)(Sub() DBCreator.ConnectDB(S, "Versioned", "", "", Nothing, Settings.eTargetPlatform.none, False))
         Assert.EndsWith("SE220", ex.Message)
-        Using c = DBCon.Open(DBCreator.GetConnectionString(S, "master", "", ""), DBType.MSSQL)
-            DBCon.Command(c, "CREATE DATABASE xse221_Foreign").ExecuteNonQuery()
-        End Using
+        fx.Query("master", "CREATE DATABASE xse221_Foreign")
         Assert.Throws(Of DBNotSmapDBException)(Sub() DBCreator.ConnectDB(S, "Foreign", "", "", Nothing, Settings.eTargetPlatform.none, False))
     End Sub
 

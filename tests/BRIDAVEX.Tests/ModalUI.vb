@@ -34,3 +34,16 @@ Public Module ModalUI
     End Sub
 
 End Module
+
+''' <summary>A log that keeps the texts it is given instead of showing them in message boxes.</summary>
+Public Class RecordLog
+    Inherits BRIDAVEX.Base.FileLogMan
+
+    Public ReadOnly Texts As New List(Of String)
+
+    Public Overrides Function Log(ByVal text As String, ByVal style As MsgBoxStyle, ByVal mode As BRIDAVEX.Base.LogMan.LOG_MODE, ByVal title As String) As MsgBoxResult
+        Texts.Add(text)
+        Return MsgBoxResult.Ok
+    End Function
+
+End Class

@@ -12,16 +12,6 @@ Imports BRIDAVEX.Document
 ''' </summary>
 Public Class StreamsTests
 
-    ''' <summary>A log that keeps its messages instead of showing them.</summary>
-    Private Class RecordLog
-        Inherits FileLogMan
-        Public ReadOnly Texts As New List(Of String)
-        Public Overrides Function Log(ByVal text As String, ByVal style As MsgBoxStyle, ByVal mode As LogMan.LOG_MODE, ByVal title As String) As MsgBoxResult
-            Texts.Add(text)
-            Return MsgBoxResult.Ok
-        End Function
-    End Class
-
     Private Shared Function NewPartFile() As String
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "h5_" & Guid.NewGuid().ToString("N") & ".par")
         StreamFile.CreateFile(path)

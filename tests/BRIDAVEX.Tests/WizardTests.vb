@@ -2,7 +2,6 @@ Imports System.IO
 Imports System.IO.Compression
 Imports BRIDAVEX.Base
 Imports BRIDAVEX.Base.DB
-Imports BRIDAVEX.Base.DB.Executive
 Imports BRIDAVEX.BulkPartAdder
 Imports C1.Win.C1FlexGrid
 Imports CADTeam.Common
@@ -21,42 +20,31 @@ Public Class WizardTests
     Private Shared m_Docs As Integer()
     Private Shared ReadOnly Logged As New RecordLog
 
-    ''' <summary>Keeps what the steps log instead of showing it.</summary>
-    Private Class RecordLog
-        Inherits FileLogMan
-        Public ReadOnly Texts As New List(Of String)
-        Public Overrides Function Log(ByVal text As String, ByVal style As MsgBoxStyle, ByVal mode As LogMan.LOG_MODE, ByVal title As String) As MsgBoxResult
-            Texts.Add(text)
-            Return MsgBoxResult.Ok
-        End Function
-    End Class
-
     Public Sub New(ByVal fx As SqlServerFixture)
-        If m_Folder Is Nothing Then
-            m_Folder = Path.Combine(fx.DataFolder, "wizard")
-            Directory.CreateDirectory(m_Folder)
-            Settings.SetValue("GenFolder", Path.Combine(m_Folder, "Gen"))
-            Settings.SetValue("StandardFolder", Path.Combine(m_Folder, "Standard"))
-            Assert.True(msSqlDBCreator.CreateDatabase(fx.Server, "Wizard", "", ""))
-            DBCreator.ConnectDB(fx.Server, "Wizard", "", "", Nothing, Settings.eTargetPlatform.none, True)
-            DBCon.Execute("INSERT INTO Languages (id_lang, isdefault) VALUES (9, 1)")
-            For Each p As Object() In {New Object() {1, 10, "Diameter"}, New Object() {2, 20, "Length"}}
-                DBCon.Execute("INSERT INTO Properties (id_prop, guid, smaptype, unitclass, unit) VALUES (@p0, @p1, @p2, 1, 0)", p(0), PropGuid(CInt(p(0))), p(1))
-                DBCon.Execute("INSERT INTO PropNames (id_prop, id_lang, name) VALUES (@p0, 9, @p1)", p(0), p(2))
-                DBCon.Execute("INSERT INTO CatProps (id_cat, id_prop, position) VALUES (1, @p0, @p0)", p(0))
-            Next
-            DBCon.Execute("INSERT INTO Categories (branch, version, guid, specification, navigation) VALUES ('Fasteners\Bolts', 10000, '{C1}', 'Hex bolts', 'F.1')")
-            DBCon.Execute("INSERT INTO VisNavNodes (vnc, id_lang, text) VALUES ('F', 9, 'Fasteners')")
-            For Each n As String In {"bolt_m6", "bolt_m8"}
-                Cad.Tool.NewPart(PartFile(n), {"Title=Bolt", "Material=Steel", "Supplier=ACME"})
-            Next
-            Cad.Tool.Main({"newfamily", PartFile("flange"), PartFile("flange_1") & ":Diameter=0.05,Width=0.01", PartFile("flange_2") & ":Diameter=0.08,Width=0.012"})
-        Else
-            DBCreator.ConnectDB(fx.Server, "Wizard", "", "", Nothing, Settings.eTargetPlatform.none, True)
-        End If
+        fx.UseDatabase("Wizard", Sub() Fill(fx))
         BulkPartApp.bpa = New BulkPartApp With {.lm = Logged}
         Logged.Texts.Clear()
         ModalUI.Answered.Clear()
+    End Sub
+
+    ''' <summary>Fills the new database, and makes the part files and the family master in a folder of the fixture.</summary>
+    Private Shared Sub Fill(ByVal fx As SqlServerFixture)
+        m_Folder = Path.Combine(fx.DataFolder, "wizard")
+        Directory.CreateDirectory(m_Folder)
+        Settings.SetValue("GenFolder", Path.Combine(m_Folder, "Gen"))
+        Settings.SetValue("StandardFolder", Path.Combine(m_Folder, "Standard"))
+        DBCon.Execute("INSERT INTO Languages (id_lang, isdefault) VALUES (9, 1)")
+        For Each p As Object() In {New Object() {1, 10, "Diameter"}, New Object() {2, 20, "Length"}}
+            DBCon.Execute("INSERT INTO Properties (id_prop, guid, smaptype, unitclass, unit) VALUES (@p0, @p1, @p2, 1, 0)", p(0), PropGuid(CInt(p(0))), p(1))
+            DBCon.Execute("INSERT INTO PropNames (id_prop, id_lang, name) VALUES (@p0, 9, @p1)", p(0), p(2))
+            DBCon.Execute("INSERT INTO CatProps (id_cat, id_prop, position) VALUES (1, @p0, @p0)", p(0))
+        Next
+        DBCon.Execute("INSERT INTO Categories (branch, version, guid, specification, navigation) VALUES ('Fasteners\Bolts', 10000, '{C1}', 'Hex bolts', 'F.1')")
+        DBCon.Execute("INSERT INTO VisNavNodes (vnc, id_lang, text) VALUES ('F', 9, 'Fasteners')")
+        For Each n As String In {"bolt_m6", "bolt_m8"}
+            Cad.Tool.NewPart(PartFile(n), {"Title=Bolt", "Material=Steel", "Supplier=ACME"})
+        Next
+        Cad.Tool.Main({"newfamily", PartFile("flange"), PartFile("flange_1") & ":Diameter=0.05,Width=0.01", PartFile("flange_2") & ":Diameter=0.08,Width=0.012"})
     End Sub
 
     Private Shared Function PropGuid(ByVal id As Integer) As String
