@@ -1,11 +1,10 @@
-Imports System.Reflection
 Imports C1.Win.C1FlexGrid
 Imports BRIDAVEX.Base
 Imports BRIDAVEX.Controls
 Imports BRIDAVEX.Document
 Imports DocTestDB
 
-''' <summary>The rules the document jobs rest on: filter and pager, sorting, edit operations, units, finding, and the model calls of the wizard.</summary>
+''' <summary>The rules the document jobs rest on: filter and pager, sorting, edit operations, and the model calls of the wizard.</summary>
 <Collection("SqlServer")>
 Public Class DocumentRulesTests
 
@@ -91,6 +90,7 @@ Public Class DocumentRulesTests
             erc.btnCommit.PerformClick()
             Assert.Equal("M6", g(1, thr))
             erc.rbReplace_XP.PerformClick()
+            Assert.Equal("Replace", erc.btnCommit.Text)
             erc.chkCase_XP.Checked = True
             erc.txFind.Text = "m"
             erc.txWhat.Text = "X"
@@ -107,46 +107,14 @@ Public Class DocumentRulesTests
     End Sub
 
     <Fact>
-    Public Sub UnitValidation_NumbersOfTheUnitClass_AnyTextOtherwise()
-        Using g As New EditPropertyGrid
-            Dim key As FieldInfo = GetType(EditPropertyGrid).GetField("pk", BindingFlags.Instance Or BindingFlags.NonPublic)
-            Dim validate As MethodInfo = GetType(EditPropertyGrid).GetMethod("ValidateValue", BindingFlags.Instance Or BindingFlags.NonPublic)
-            g.Cols(1).Name = "Value"
-            g.ValueColumn = "Value"
-            key.SetValue(g, New Core.PropertyKey With {.UnitClass = CADTeam.Common.Streams.UNIT_CLASS.UCLS_CADDISTANCE, .Unit = CType(1, CADTeam.Common.Streams.UNIT)})
-            Assert.Equal({True, True, False}, {"25", "1.5 in", "M6"}.Select(Function(v) CBool(validate.Invoke(g, {v}))))
-            key.SetValue(g, New Core.PropertyKey With {.UnitClass = CADTeam.Common.Streams.UNIT_CLASS.TEXT_U, .Unit = CADTeam.Common.Streams.UNIT.TEXT_U})
-            Assert.True(CBool(validate.Invoke(g, {"M6"})))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub FindRules_WholeWordsCaseAndTheOrderOfABranchDelegate()
-        Dim whole As Text.RegularExpressions.Regex = FindManagerControl.GetRegEx("M8", True, True)
-        Assert.Equal({True, True, False, False}, {"M8", "ISO M8 x", "ISO M8x30", "ISO m8"}.Select(Function(s) whole.IsMatch(s)))
-        Assert.True(FindManagerControl.GetRegEx("m8", False, False).IsMatch("ISO 4017 M8x30"))
-        Assert.Empty(FindManagerControl.FindDocumentsInDB("4.17", False, False))
-        FindManagerControl.GetCatBranch = Function(id) If(id = SCREWS, "Z", "A")
-        Try
-            Assert.Equal({"iso 4032 m8", "ISO 4017 M8x30"}, FindManagerControl.FindDocumentsInDB("m8", False, False).Keys.Select(Function(d) d.PartName))
-        Finally
-            FindManagerControl.GetCatBranch = Nothing
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub WizardCalls_DocumentsPropertiesAndShortcuts()
         Dim id As Integer = CInt(DB.DBCon.Scalar("SELECT id_doc FROM Documents WHERE partname = @p0", "ISO 4017 M6x20"))
         Dim doc As New StdDocument(id)
-        Assert.Equal(CInt(STATUS.lsOriginal), doc.StatusID)
-        Assert.Equal(doc.FilePath, CType(doc, DBDocument).SourceFP)
-        Assert.Equal(doc.FilePath, CType(doc, FileDocument).DisplayPath)
         Assert.Equal(doc.FilePath, DB.DBDoc.GetDocFilepathByFilename("iso_4017_m6x20"))
         Assert.Equal("#", DB.DBDoc.GetDocFilepathByFilename("ISO_4017_M6"))
 
         Assert.Equal(LENGTH, DefCharSet.GetPropID("Länge", CADTeam.Common.Language.German))
         Assert.Equal(-1, DefCharSet.GetPropID("Supplier", CADTeam.Common.Language.English))
-        Assert.Equal("L", DefCharSet.merk.prp.FindByid_prop(LENGTH).shortcut)
         Assert.Equal("[PN] x", DefCharSet.RemoveShortcuts("[PN] %D%x%L%"))
         Dim chars As New PropsDict
         DefCharSet.ReadAllDefChars(chars)

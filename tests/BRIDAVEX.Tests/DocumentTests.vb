@@ -194,7 +194,7 @@ Public Class DocumentTests
     End Sub
 
     <Fact>
-    Public Sub FindManager_RaisesFindFirstThenFindNext_AndFindsByPartName()
+    Public Sub FindManager_RaisesItsFindEventsWithItsOptions_AndFindsByPartName()
         Using fm As New FindManagerControl
             Dim seen As New List(Of String)
             AddHandler fm.FindFirst, Sub(sender, e)
@@ -205,13 +205,24 @@ Public Class DocumentTests
             fm.txtFind.Text = "m8"
             TestUI.Raise(fm.btnFind, "OnClick", EventArgs.Empty)
             TestUI.Raise(fm.btnFind, "OnClick", EventArgs.Empty)
-            Assert.Equal({"first m8 False False", "next"}, seen)
+            TestUI.Raise(fm.chkWholeWord, "OnClick", EventArgs.Empty)
+            TestUI.Raise(fm.btnFind, "OnClick", EventArgs.Empty)
+            Assert.Equal({"first m8 False False", "next", "first m8 True False"}, seen)
+            Assert.Equal(4, fm.chkWholeWord.ImageIndex)
         End Using
         Assert.Equal({"ISO 4017 M8x30", "iso 4032 m8"}, FindManagerControl.FindDocumentsInDB("m8", False, False).Keys.Select(Function(d) d.PartName))
         Assert.Equal({"iso 4032 m8"}, FindManagerControl.FindDocumentsInDB("m8", True, False).Keys.Select(Function(d) d.PartName))
         Assert.Empty(FindManagerControl.FindDocumentsInDB("M8", True, True))
+        Assert.Empty(FindManagerControl.FindDocumentsInDB("4.17", False, False))
         Dim d1 As KeyValuePair(Of DBDocument, Long) = FindManagerControl.FindDocumentsInDB("M6x20", False, True).Single()
         Assert.Equal(SCREWS * FindManagerControl.CAT_VER_SHIFT + 10000, d1.Value)
+        ' A host's branch delegate orders the documents found by the branches of their categories.
+        FindManagerControl.GetCatBranch = Function(id) If(id = SCREWS, "Z", "A")
+        Try
+            Assert.Equal({"iso 4032 m8", "ISO 4017 M8x30"}, FindManagerControl.FindDocumentsInDB("m8", False, False).Keys.Select(Function(d) d.PartName))
+        Finally
+            FindManagerControl.GetCatBranch = Nothing
+        End Try
     End Sub
 
 End Class
