@@ -157,6 +157,7 @@ Public Class WizardTests
             Click(frm.btnNext)
             ChooseBolts(frm)
             Dim grid As EditPartGrid = Page(Of PartValEdit)(frm).fxgPartVal
+            Assert.Equal(Core.GetPropColor(PROP_CLASS.PCLS_VARIANT), grid.Cols("Length").Style.BackColor)
             Assert.Equal({"50", "80"}, MappingValues(grid, "Diameter", "Diameter"))
             Assert.Equal({"10", "12"}, MappingValues(grid, "Length", "Width"))
             Click(frm.btnNext)
@@ -261,15 +262,20 @@ Public Class WizardTests
             Click(frm.btnNext)
             Assert.Equal(2, frm.FilesToLoad.Length)
         End Using
-        Using frm As New MainForm
-            ModalUI.AnswerMessageBox(DialogResult.Yes)
-            frm.InitExt(cnode, docs)
-            Assert.Single(ModalUI.Answered)
-            Assert.Equal({"zinc", "black"}, frm.er.ext.ExtPropVal.Select(Function(v) v.strValue))
-            Assert.Contains("Coating", frm.er.Props.Select(Function(p) p.strName))
-            Click(frm.btnBack)
-            Assert.Equal(DialogResult.Retry, frm.DialogResult)
-        End Using
+        ' As the host starts it again: the saved template is offered and taken; Back on the first page goes back to the host.
+        Dim values As String() = Nothing, props As String() = Nothing
+        ModalUI.AnswerMessageBox(DialogResult.Yes)
+        ModalUI.WhenShown(Function(f) TypeOf f Is MainForm,
+                          Sub(f)
+                              Dim frm As MainForm = CType(f, MainForm)
+                              values = frm.er.ext.ExtPropVal.Select(Function(v) v.strValue).ToArray()
+                              props = frm.er.Props.Select(Function(p) p.strName).ToArray()
+                              Click(frm.btnBack)
+                          End Sub)
+        Assert.Equal(BulkPartApp.BulkAddResult.GoBack, New BulkPartApp With {.lm = Logged}.ExtendParts(Nothing, cnode, docs))
+        Assert.Single(ModalUI.Answered)
+        Assert.Equal({"zinc", "black"}, values)
+        Assert.Contains("Coating", props)
     End Sub
 
     <Fact>
