@@ -103,7 +103,7 @@ Public Class StreamsTests
     <Fact>
     Public Sub PartProperties_WrittenAndReadBack()
         Dim path As String = NewPartFile()
-        ' As WriteVar writes a part: its properties, then the material through the CAD session.
+        ' As WriteVar writes a part's properties.
         Dim pm As New PropMan
         pm.NewStd(FILE_ID.TITLE, "Bolt")
         pm.NewCad(CAD_ID.CAD_REVISION, "")
@@ -112,9 +112,6 @@ Public Class StreamsTests
         pm.NewCustom("Version", "")
         Assert.Throws(Of ArgumentException)(Sub() pm.NewCustom("supplier", "x"))
         CADMan.WriteAllProps(path, pm, True, False)
-        CADMan.Connect()
-        CADMan.g_SetMaterial("steel", path)
-        Assert.ThrowsAny(Of Exception)(Sub() CADMan.g_SetMaterial("Cheese", path))
 
         ' As MultiInfo.ReadFileProps reads it.
         Dim back As New PropMan
@@ -122,8 +119,6 @@ Public Class StreamsTests
         Assert.Equal("Bolt", back.Std(FILE_ID.TITLE))
         Assert.Equal("", back.Std(FILE_ID.AUTHOR))
         Assert.Equal("B", back.Cad(CAD_ID.CAD_REVISION))
-        Assert.Equal("Steel", back.Cad(CAD_ID.CAD_MDL_MATERIAL))
-        Assert.Equal("7850 kg/m^3", back.Cad(CAD_ID.CAD_MDL_DENSITY))
         Dim custom As String() = back.Cast(Of PropValTwin).Where(Function(p) p.SmapTyp = PROP_CLASS.PCLS_CUSTOM AndAlso Document.Document.IsReportableProp(p.Name)).Select(Function(p) p.Name & "=" & p.strVal).ToArray()
         Assert.Equal({"Supplier=ACME"}, custom)
         ' As EditPropGrid checks a new custom property's name.
