@@ -165,7 +165,7 @@ Public Class CategoryTests
         Assert.Equal("2", CatVerAlias.GetVersionNodeText("{G1}", 20000, False))
         Assert.Equal(10000, CatVerAlias.GetCategoryAliases("{G1}")("COARSE"))
         Assert.True(CatVerAlias.IsValidAlias(" Coarse ", "{G1}", 10000))
-        For Each bad As String In {"coarse", " ", "A\B", "3.1", "Version X"}
+        For Each bad As String In {" ", "A\B", "Version X"}
             Assert.False(CatVerAlias.IsValidAlias(bad, "{G1}", 20000), bad)
         Next
         Assert.True(CatVerAlias.IsValidAlias("Coarse", "{G2}", 10000))

@@ -3,7 +3,7 @@ Imports BRIDAVEX.Base
 Imports BRIDAVEX.Base.Licensing
 Imports BRIDAVEX.Controls
 
-''' <summary>The small dialogs of the Controls: crash report, text input, password and about box.</summary>
+''' <summary>The small dialogs of the Controls: crash report, text input, password, server login, about box, help and licence files.</summary>
 Public Class DialogTests
 
     <Fact>
@@ -50,6 +50,18 @@ Public Class DialogTests
                 Assert.Equal(c.Item3, f.PassDialogResult)
             End Using
         Next
+    End Sub
+
+    <Fact>
+    Public Sub DBServerLogin_EnterInPassword_ConfirmsOnlyWhileOKEnabled()
+        Using f As New DBServerLogin
+            f.btnOK.Enabled = False
+            Raise(f.txtPassword, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+            Assert.Equal(DialogResult.None, f.DialogResult)
+            f.btnOK.Enabled = True
+            Raise(f.txtPassword, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+        End Using
     End Sub
 
     <Fact>

@@ -5,14 +5,10 @@ Imports CADTeam.Common
 Public Class LanguageTests
 
     <Fact>
-    Public Sub LRS_Lookup_GivesFileTextOrCallersDefault()
+    Public Sub LRS_GivesTheFileTextOfTheSectionAskedOrTheCallersDefault()
         Assert.Equal("Please add at least one part file.", Singleton(Of LRS).Instance("bpaNoBulkFile", "#<bpaNoBulkFile>"))
         Assert.Equal("Drawings (*.dxf)|*.dxf", LRS.Instance("peDrawings", "#<peDrawings>"))
         Assert.Equal("#<noSuchKey>", Singleton(Of LRS).Instance("noSuchKey", "#<noSuchKey>"))
-    End Sub
-
-    <Fact>
-    Public Sub LRS_SectionLookup_FindsOnlyKeysOfThatSection()
         Assert.Equal("The database belongs to another platform.", Singleton(Of LRS).Instance("Exceptions", "DBPlatformPellmell", "#<DBPlatformPellmell>"))
         Assert.Equal("#", Singleton(Of LRS).Instance("DBPlatformPellmell", "#"))
         Assert.Equal("#", Singleton(Of LRS).Instance("Exceptions", "bpaNoBulkFile", "#"))

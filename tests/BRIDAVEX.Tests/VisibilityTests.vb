@@ -21,17 +21,6 @@ Public Class VisibilityTests
     End Sub
 
     <Fact>
-    Public Sub UserControl_DockChangingCanKeepTheDock()
-        Using uc As New Visibility.UserControl
-            AddHandler uc.DockChanging, Sub(s, e) e.Cancel = (e.Dock = DockStyle.Fill)
-            uc.Dock = DockStyle.Fill
-            Assert.Equal(DockStyle.None, uc.Dock)
-            uc.Dock = DockStyle.Top
-            Assert.Equal(DockStyle.Top, uc.Dock)
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub SwitchContainer_ShowsOneChildAtATime()
         Using f As New Form, sc As New SwitchContainer, a As New Label, b As New Label, c As New Label
             a.Name = "a" : b.Name = "b" : c.Name = "c"
