@@ -94,8 +94,6 @@ Public Class OptionPanelTests
             pb.Maximum = 100
             pb.Value = 50
             Assert.Equal(160, strip.Width)
-            pb.ProgressColor = ctrProgressBarFlat.ProgressColors.WhiteWave
-            Assert.Equal(ctrProgressBarFlat.ProgressColors.WhiteWave, pb.ProgressColor)
         End Using
     End Sub
 

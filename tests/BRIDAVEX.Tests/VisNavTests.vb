@@ -123,12 +123,12 @@ Public Class VisNavTests
     Public Sub VisibilityWrappers_AskBeforeDockAndVisibleChange()
         Dim rep As New TableReportCat
         rep.DataSource = cats
-        Using f As New Form, cv As New Visibility.CatViewer, vn As New Visibility.VisNavControl, bm As New Visibility.CatBookmarks, uc As New Visibility.UserControl
-            f.Controls.AddRange({cv, vn, bm, uc})
+        Using f As New Form, cv As New Visibility.CatViewer, vn As New Visibility.VisNavControl, bm As New Visibility.CatBookmarks, uc As New Visibility.UserControl, tc As New Visibility.TabControl
+            f.Controls.AddRange({cv, vn, bm, uc, tc})
             f.Show()
             cv.DataSource = rep
             Assert.Equal(4, cv.Nodes.Count)
-            For Each c As I_VisibilityManageable In {cv, vn, bm, uc}
+            For Each c As I_VisibilityManageable In {cv, vn, bm, uc, tc}
                 Dim changing As Integer = 0
                 AddHandler c.DockChanging, Sub(s, e) e.Cancel = (e.Dock = DockStyle.Fill)
                 AddHandler c.VisibleChanging, Sub(s, e) changing += 1
