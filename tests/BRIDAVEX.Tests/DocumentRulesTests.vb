@@ -108,9 +108,7 @@ Public Class DocumentRulesTests
 
     <Fact>
     Public Sub WizardCalls_DocumentsPropertiesAndShortcuts()
-        Dim id As Integer = CInt(DB.DBCon.Scalar("SELECT id_doc FROM Documents WHERE partname = @p0", "ISO 4017 M6x20"))
-        Dim doc As New StdDocument(id)
-        Assert.Equal(doc.FilePath, DB.DBDoc.GetDocFilepathByFilename("iso_4017_m6x20"))
+        Assert.Equal(DB.DBCon.Scalar("SELECT filepath FROM Documents WHERE partname = @p0", "ISO 4017 M6x20"), DB.DBDoc.GetDocFilepathByFilename("iso_4017_m6x20"))
         Assert.Equal("#", DB.DBDoc.GetDocFilepathByFilename("ISO_4017_M6"))
 
         Assert.Equal(LENGTH, DefCharSet.GetPropID("Länge", CADTeam.Common.Language.German))

@@ -308,7 +308,9 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub Steps_RefuseMissingFilesCategoryMembersAndTooManyVariants()
+    Public Sub Steps_RefuseMissingFilesCategoryMembersAndTooManyVariants_CancelEndsTheWizard()
+        ModalUI.WhenShown(Function(f) TypeOf f Is MainForm, Sub(f) Click(CType(f, MainForm).btnCancel))
+        Assert.Equal(BulkPartApp.BulkAddResult.Cancel, New BulkPartApp With {.lm = Logged}.AddParts(Nothing))
         Using frm As MainForm = NewWizard()
             Click(frm.btnNext)
             ModalUI.AnswerMessageBox(DialogResult.OK)
