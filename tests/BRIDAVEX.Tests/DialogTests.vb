@@ -94,7 +94,7 @@ Public Class DialogTests
     Public Sub LicenceWizard_ApplyCollectsEachFileOnceAndDeletedRowsNot()
         Using f As New frmLicenceWizard
             f.Show()
-            WhenShown(Function(x) x.Modal, Sub(x) x.Close())
+            CancelFileDialog()
             Raise(f.btnSelectFiles, "OnClick", EventArgs.Empty)
             Assert.Equal(1, f.flxFiles.Rows.Count)
             f.flxFiles.Rows.Count = 4

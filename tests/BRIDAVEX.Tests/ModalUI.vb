@@ -24,6 +24,25 @@ Public Module ModalUI
         t.Start()
     End Sub
 
+    ''' <summary>
+    ''' Cancels the next file dialog once it has read its folder: Mono's dialog reads it on a thread of its own,
+    ''' which fails, and ends the whole run, when the dialog is gone before the thread is done.
+    ''' </summary>
+    Public Sub CancelFileDialog()
+        WhenShown(Function(f) f.Modal,
+                  Sub(f)
+                      For Each c As Control In f.Controls
+                          For Each vfs In c.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(fi) fi.FieldType.Name = "MWFVFS").Select(Function(fi) fi.GetValue(c))
+                              For Each worker In vfs.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(fi) fi.FieldType Is GetType(Threading.Thread)).Select(Function(fi) CType(fi.GetValue(vfs), Threading.Thread))
+                                  If worker IsNot Nothing Then worker.Join()
+                              Next
+                          Next
+                      Next
+                      Application.DoEvents()
+                      f.Close()
+                  End Sub)
+    End Sub
+
     ''' <summary>Answers the next message box with <paramref name="result"/> and keeps its text in Answered.</summary>
     Public Sub AnswerMessageBox(ByVal result As DialogResult)
         WhenShown(Function(f) f.GetType().Name = "MessageBoxForm",

@@ -72,7 +72,7 @@ Public Class OptionPanelTests
             Assert.Equal("/data/in.xls", bpIn.txtPath.Text)
             Assert.Equal("/data/out", bpOut.txtPath.Text)
             ' A cancelled file dialog leaves the path as it was.
-            WhenShown(Function(x) x.Modal, Sub(x) x.Close())
+            CancelFileDialog()
             bpIn.bStyle = ctrBrowsePath.browseStyle.bpFileSave
             bpIn.Fire()
             Assert.False(bpIn.bOK)

@@ -28,6 +28,7 @@ Public Module TestUI
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "BRIDAVEX.Tests")
         Environment.SetEnvironmentVariable("BRIDAVEX_SETTINGS", IO.Path.Combine(folder, "Settings.txt"))
         Environment.SetEnvironmentVariable("BRIDAVEX_WEB", IO.Path.Combine(folder, "Web"))
+        IO.Directory.CreateDirectory(folder)
         Return folder
     End Function
 
