@@ -272,7 +272,7 @@ Public Class WizardTests
                               props = frm.er.Props.Select(Function(p) p.strName).ToArray()
                               Click(frm.btnBack)
                           End Sub)
-        Assert.Equal(BulkPartApp.BulkAddResult.GoBack, New BulkPartApp With {.lm = Logged}.ExtendParts(Nothing, cnode, docs))
+        Assert.Equal(BulkPartApp.BulkAddResult.GoBack, BulkPartApp.bpa.ExtendParts(Nothing, cnode, docs))
         Assert.Single(ModalUI.Answered)
         Assert.Equal({"zinc", "black"}, values)
         Assert.Contains("Coating", props)
@@ -310,7 +310,7 @@ Public Class WizardTests
     <Fact>
     Public Sub Steps_RefuseMissingFilesCategoryMembersAndTooManyVariants_CancelEndsTheWizard()
         ModalUI.WhenShown(Function(f) TypeOf f Is MainForm, Sub(f) Click(CType(f, MainForm).btnCancel))
-        Assert.Equal(BulkPartApp.BulkAddResult.Cancel, New BulkPartApp With {.lm = Logged}.AddParts(Nothing))
+        Assert.Equal(BulkPartApp.BulkAddResult.Cancel, BulkPartApp.bpa.AddParts(Nothing))
         Using frm As MainForm = NewWizard()
             Click(frm.btnNext)
             ModalUI.AnswerMessageBox(DialogResult.OK)
