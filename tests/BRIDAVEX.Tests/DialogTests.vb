@@ -3,7 +3,7 @@ Imports BRIDAVEX.Base
 Imports BRIDAVEX.Base.Licensing
 Imports BRIDAVEX.Controls
 
-''' <summary>The small dialogs of the Controls: crash report, text input, password and about box.</summary>
+''' <summary>The small dialogs of the Controls: crash report, text input, password, server login, about box, help and licence files.</summary>
 Public Class DialogTests
 
     <Fact>
@@ -53,6 +53,18 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub DBServerLogin_EnterInPassword_ConfirmsOnlyWhileOKEnabled()
+        Using f As New DBServerLogin
+            f.btnOK.Enabled = False
+            Raise(f.txtPassword, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+            Assert.Equal(DialogResult.None, f.DialogResult)
+            f.btnOK.Enabled = True
+            Raise(f.txtPassword, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub About_ShowsTheLicenceClientWithoutLicenceOrTheApplication()
         LicenseClient.PortNumber = 1
         Using f As New frmAbout(Nothing, "About", "Part Tool", "2.1", New LicenseClient("localhost", "BulkPartAdder"))
@@ -82,7 +94,7 @@ Public Class DialogTests
     Public Sub LicenceWizard_ApplyCollectsEachFileOnceAndDeletedRowsNot()
         Using f As New frmLicenceWizard
             f.Show()
-            WhenShown(Function(x) x.Modal, Sub(x) x.Close())
+            CancelFileDialog()
             Raise(f.btnSelectFiles, "OnClick", EventArgs.Empty)
             Assert.Equal(1, f.flxFiles.Rows.Count)
             f.flxFiles.Rows.Count = 4

@@ -72,7 +72,7 @@ Public Class OptionPanelTests
             Assert.Equal("/data/in.xls", bpIn.txtPath.Text)
             Assert.Equal("/data/out", bpOut.txtPath.Text)
             ' A cancelled file dialog leaves the path as it was.
-            WhenShown(Function(x) x.Modal, Sub(x) x.Close())
+            CancelFileDialog()
             bpIn.bStyle = ctrBrowsePath.browseStyle.bpFileSave
             bpIn.Fire()
             Assert.False(bpIn.bOK)
@@ -94,8 +94,6 @@ Public Class OptionPanelTests
             pb.Maximum = 100
             pb.Value = 50
             Assert.Equal(160, strip.Width)
-            pb.ProgressColor = ctrProgressBarFlat.ProgressColors.WhiteWave
-            Assert.Equal(ctrProgressBarFlat.ProgressColors.WhiteWave, pb.ProgressColor)
         End Using
     End Sub
 

@@ -2,7 +2,6 @@ Imports System.IO
 Imports System.IO.Compression
 Imports BRIDAVEX.Base
 Imports BRIDAVEX.Base.DB
-Imports BRIDAVEX.Base.DB.Executive
 Imports BRIDAVEX.BulkPartAdder
 Imports C1.Win.C1FlexGrid
 Imports CADTeam.Common
@@ -21,42 +20,31 @@ Public Class WizardTests
     Private Shared m_Docs As Integer()
     Private Shared ReadOnly Logged As New RecordLog
 
-    ''' <summary>Keeps what the steps log instead of showing it.</summary>
-    Private Class RecordLog
-        Inherits FileLogMan
-        Public ReadOnly Texts As New List(Of String)
-        Public Overrides Function Log(ByVal text As String, ByVal style As MsgBoxStyle, ByVal mode As LogMan.LOG_MODE, ByVal title As String) As MsgBoxResult
-            Texts.Add(text)
-            Return MsgBoxResult.Ok
-        End Function
-    End Class
-
     Public Sub New(ByVal fx As SqlServerFixture)
-        If m_Folder Is Nothing Then
-            m_Folder = Path.Combine(fx.DataFolder, "wizard")
-            Directory.CreateDirectory(m_Folder)
-            Settings.SetValue("GenFolder", Path.Combine(m_Folder, "Gen"))
-            Settings.SetValue("StandardFolder", Path.Combine(m_Folder, "Standard"))
-            Assert.True(msSqlDBCreator.CreateDatabase(fx.Server, "Wizard", "", ""))
-            DBCreator.ConnectDB(fx.Server, "Wizard", "", "", Nothing, Settings.eTargetPlatform.none, True)
-            DBCon.Execute("INSERT INTO Languages (id_lang, isdefault) VALUES (9, 1)")
-            For Each p As Object() In {New Object() {1, 10, "Diameter"}, New Object() {2, 20, "Length"}}
-                DBCon.Execute("INSERT INTO Properties (id_prop, guid, smaptype, unitclass, unit) VALUES (@p0, @p1, @p2, 1, 0)", p(0), PropGuid(CInt(p(0))), p(1))
-                DBCon.Execute("INSERT INTO PropNames (id_prop, id_lang, name) VALUES (@p0, 9, @p1)", p(0), p(2))
-                DBCon.Execute("INSERT INTO CatProps (id_cat, id_prop, position) VALUES (1, @p0, @p0)", p(0))
-            Next
-            DBCon.Execute("INSERT INTO Categories (branch, version, guid, specification, navigation) VALUES ('Fasteners\Bolts', 10000, '{C1}', 'Hex bolts', 'F.1')")
-            DBCon.Execute("INSERT INTO VisNavNodes (vnc, id_lang, text) VALUES ('F', 9, 'Fasteners')")
-            For Each n As String In {"bolt_m6", "bolt_m8"}
-                Cad.Tool.NewPart(PartFile(n), {"Title=Bolt", "Material=Steel", "Supplier=ACME"})
-            Next
-            Cad.Tool.Main({"newfamily", PartFile("flange"), PartFile("flange_1") & ":Diameter=0.05,Width=0.01", PartFile("flange_2") & ":Diameter=0.08,Width=0.012"})
-        Else
-            DBCreator.ConnectDB(fx.Server, "Wizard", "", "", Nothing, Settings.eTargetPlatform.none, True)
-        End If
+        fx.UseDatabase("Wizard", Sub() Fill(fx))
         BulkPartApp.bpa = New BulkPartApp With {.lm = Logged}
         Logged.Texts.Clear()
         ModalUI.Answered.Clear()
+    End Sub
+
+    ''' <summary>Fills the new database, and makes the part files and the family master in a folder of the fixture.</summary>
+    Private Shared Sub Fill(ByVal fx As SqlServerFixture)
+        m_Folder = Path.Combine(fx.DataFolder, "wizard")
+        Directory.CreateDirectory(m_Folder)
+        Settings.SetValue("GenFolder", Path.Combine(m_Folder, "Gen"))
+        Settings.SetValue("StandardFolder", Path.Combine(m_Folder, "Standard"))
+        DBCon.Execute("INSERT INTO Languages (id_lang, isdefault) VALUES (9, 1)")
+        For Each p As Object() In {New Object() {1, 10, "Diameter"}, New Object() {2, 20, "Length"}}
+            DBCon.Execute("INSERT INTO Properties (id_prop, guid, smaptype, unitclass, unit) VALUES (@p0, @p1, @p2, 1, 0)", p(0), PropGuid(CInt(p(0))), p(1))
+            DBCon.Execute("INSERT INTO PropNames (id_prop, id_lang, name) VALUES (@p0, 9, @p1)", p(0), p(2))
+            DBCon.Execute("INSERT INTO CatProps (id_cat, id_prop, position) VALUES (1, @p0, @p0)", p(0))
+        Next
+        DBCon.Execute("INSERT INTO Categories (branch, version, guid, specification, navigation) VALUES ('Fasteners\Bolts', 10000, '{C1}', 'Hex bolts', 'F.1')")
+        DBCon.Execute("INSERT INTO VisNavNodes (vnc, id_lang, text) VALUES ('F', 9, 'Fasteners')")
+        For Each n As String In {"bolt_m6", "bolt_m8"}
+            Cad.Tool.NewPart(PartFile(n), {"Title=Bolt", "Material=Steel", "Supplier=ACME"})
+        Next
+        Cad.Tool.Main({"newfamily", PartFile("flange"), PartFile("flange_1") & ":Diameter=0.05,Width=0.01", PartFile("flange_2") & ":Diameter=0.08,Width=0.012"})
     End Sub
 
     Private Shared Function PropGuid(ByVal id As Integer) As String
@@ -169,6 +157,7 @@ Public Class WizardTests
             Click(frm.btnNext)
             ChooseBolts(frm)
             Dim grid As EditPartGrid = Page(Of PartValEdit)(frm).fxgPartVal
+            Assert.Equal(Core.GetPropColor(PROP_CLASS.PCLS_VARIANT), grid.Cols("Length").Style.BackColor)
             Assert.Equal({"50", "80"}, MappingValues(grid, "Diameter", "Diameter"))
             Assert.Equal({"10", "12"}, MappingValues(grid, "Length", "Width"))
             Click(frm.btnNext)
@@ -273,15 +262,20 @@ Public Class WizardTests
             Click(frm.btnNext)
             Assert.Equal(2, frm.FilesToLoad.Length)
         End Using
-        Using frm As New MainForm
-            ModalUI.AnswerMessageBox(DialogResult.Yes)
-            frm.InitExt(cnode, docs)
-            Assert.Single(ModalUI.Answered)
-            Assert.Equal({"zinc", "black"}, frm.er.ext.ExtPropVal.Select(Function(v) v.strValue))
-            Assert.Contains("Coating", frm.er.Props.Select(Function(p) p.strName))
-            Click(frm.btnBack)
-            Assert.Equal(DialogResult.Retry, frm.DialogResult)
-        End Using
+        ' As the host starts it again: the saved template is offered and taken; Back on the first page goes back to the host.
+        Dim values As String() = Nothing, props As String() = Nothing
+        ModalUI.AnswerMessageBox(DialogResult.Yes)
+        ModalUI.WhenShown(Function(f) TypeOf f Is MainForm,
+                          Sub(f)
+                              Dim frm As MainForm = CType(f, MainForm)
+                              values = frm.er.ext.ExtPropVal.Select(Function(v) v.strValue).ToArray()
+                              props = frm.er.Props.Select(Function(p) p.strName).ToArray()
+                              Click(frm.btnBack)
+                          End Sub)
+        Assert.Equal(BulkPartApp.BulkAddResult.GoBack, BulkPartApp.bpa.ExtendParts(Nothing, cnode, docs))
+        Assert.Single(ModalUI.Answered)
+        Assert.Equal({"zinc", "black"}, values)
+        Assert.Contains("Coating", props)
     End Sub
 
     <Fact>
@@ -314,7 +308,9 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub Steps_RefuseMissingFilesCategoryMembersAndTooManyVariants()
+    Public Sub Steps_RefuseMissingFilesCategoryMembersAndTooManyVariants_CancelEndsTheWizard()
+        ModalUI.WhenShown(Function(f) TypeOf f Is MainForm, Sub(f) Click(CType(f, MainForm).btnCancel))
+        Assert.Equal(BulkPartApp.BulkAddResult.Cancel, BulkPartApp.bpa.AddParts(Nothing))
         Using frm As MainForm = NewWizard()
             Click(frm.btnNext)
             ModalUI.AnswerMessageBox(DialogResult.OK)
