@@ -137,7 +137,7 @@ Namespace BRIDAVEX.Base
 
         Public Shared Property TargetPlatform() As eTargetPlatform
             Get
-                Return GetEnum("TargetPlatform", eTargetPlatform.none)
+                Return GetEnum("TargetPlatform", eTargetPlatform.localhost)
             End Get
             Set(ByVal value As eTargetPlatform)
                 SetValue("TargetPlatform", value.ToString())

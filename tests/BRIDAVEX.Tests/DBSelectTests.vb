@@ -114,25 +114,20 @@ Public Class DBSelectTests
         fx.MakeDatabase("WorkA", "xse221_", "SE221")
         fx.MakeDatabase("WorkWeb", "xse221_", "SE221")
         fx.Query("xse221_WorkWeb", "INSERT INTO Documents (id_cat, filepath) VALUES (1, @p0)", "http://library/a.par")
-        Settings.TargetPlatform = Settings.eTargetPlatform.localhost
-        Try
-            Using f As frmDB = OpenFrmDB(S, "")
-                Dim changed As Integer
-                AddHandler f.DbSelect1.DatabaseChanged, Sub() changed += 1
-                Click(f.DbSelect1, "WorkA", f.DbSelect1.tbWorking)
-                Assert.Equal(1, changed)
-                Assert.Equal("WorkA", f.DbSelect1.DBNamePending)
-                Assert.Equal("WorkA", Settings.DBName)
-                Assert.Contains("xse221_WorkA", DBCon.ConnectionString)
-                ModalUI.AnswerMessageBox(DialogResult.OK)
-                Click(f.DbSelect1, "WorkWeb", f.DbSelect1.tbWorking)
-                Assert.Equal("The database belongs to another platform.", ModalUI.Answered.Last())
-                Assert.Equal(1, changed)
-                Assert.Equal("WorkA", f.DbSelect1.DBName)
-            End Using
-        Finally
-            Settings.TargetPlatform = Settings.eTargetPlatform.none
-        End Try
+        Using f As frmDB = OpenFrmDB(S, "")
+            Dim changed As Integer
+            AddHandler f.DbSelect1.DatabaseChanged, Sub() changed += 1
+            Click(f.DbSelect1, "WorkA", f.DbSelect1.tbWorking)
+            Assert.Equal(1, changed)
+            Assert.Equal("WorkA", f.DbSelect1.DBNamePending)
+            Assert.Equal("WorkA", Settings.DBName)
+            Assert.Contains("xse221_WorkA", DBCon.ConnectionString)
+            ModalUI.AnswerMessageBox(DialogResult.OK)
+            Click(f.DbSelect1, "WorkWeb", f.DbSelect1.tbWorking)
+            Assert.Equal("The database belongs to another platform.", ModalUI.Answered.Last())
+            Assert.Equal(1, changed)
+            Assert.Equal("WorkA", f.DbSelect1.DBName)
+        End Using
     End Sub
 
     <Fact>
