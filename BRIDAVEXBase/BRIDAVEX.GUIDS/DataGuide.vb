@@ -16,16 +16,22 @@ Namespace BRIDAVEX
 
             Public Shared ReadOnly dg As New DataGuide
 
+            ''' <summary>The GUIDs given to new categories (by path and version) and to their new characteristics (and name).</summary>
+            Private ReadOnly given As New Dictionary(Of String, String)
+
             ''' <summary>
             ''' Gives a GUID to the category, each property and each part of the stream that has none: a characteristic
-            ''' that the current database holds by its name gets the database's GUID, the rest a new one; a GUID
-            ''' that cannot be read counts as none, and is logged through <paramref name="lm"/>.
+            ''' that the current database holds by its name gets the database's GUID, the rest a new one, the same for
+            ''' every stream of that category path and version (and characteristic name); a GUID that cannot be read
+            ''' counts as none, and is logged through <paramref name="lm"/>.
             ''' </summary>
             Public Sub AssignGUIDs(ByVal si As SMAPInfo, ByVal lm As LogMan)
-                si.ss.SH.guidCat = Assigned(si.ss.SH.guidCat, lm)
+                Dim path As DataRow() = si.ids.LangInfo.Select("idLang=" & CInt(Core.DbLanguage))
+                Dim cat As String = If(path.Length > 0, path(0)("strCatPath").ToString(), "") & "|" & si.ss.SH.strPartVersion
+                si.ss.SH.guidCat = Remembered(cat, si.ss.SH.guidCat, lm)
                 For ip As Integer = 0 To si.pm.nPropSum - 1
                     If IsEmptyGuid(si.pm.guidProp(ip)) Then si.pm.guidProp(ip) = DatabaseGuid(si, ip)
-                    si.pm.guidProp(ip) = Assigned(si.pm.guidProp(ip), lm)
+                    si.pm.guidProp(ip) = Remembered(cat & "|" & si.pm.strName(Core.DbLanguage, ip), si.pm.guidProp(ip), lm)
                 Next
                 For Each r As DataRow In si.ids.PartInfo.Rows
                     r("guidPart") = Assigned(r("guidPart").ToString(), lm)
@@ -41,6 +47,14 @@ Namespace BRIDAVEX
                     If p.SmapType >= PROP_CLASS.PCLS_SPECIFIC AndAlso p.SmapType <= PROP_CLASS.PC_OPTION_PROP AndAlso p.Names.ContainsValue(name) Then Return p.GUIDProp
                 Next
                 Return ""
+            End Function
+
+            ''' <summary><paramref name="guid"/> when it is one, else the GUID given before under <paramref name="key"/>, else a new one.</summary>
+            Private Function Remembered(ByVal key As String, ByVal guid As String, ByVal lm As LogMan) As String
+                Dim g As String = Assigned(guid, lm)
+                If g = guid Then Return guid
+                If Not given.ContainsKey(key) Then given.Add(key, g)
+                Return given(key)
             End Function
 
             Private Shared Function Assigned(ByVal guid As String, ByVal lm As LogMan) As String

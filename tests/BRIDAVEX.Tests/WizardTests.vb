@@ -117,8 +117,10 @@ Public Class WizardTests
             ModalUI.AnswerMessageBox(DialogResult.Yes)
             Page(Of CatPropEditor)(frm).ctrCatEdit.SelectNode("Fasteners\Bolts")
             Assert.True(frm.er.CheckMyCatVer(frm))
+            frm.er.Props.FindBy_idProp(frm.er.DataSource.AddChar().idProp).strName = "Pitch"
             Click(frm.btnNext)
             For Each row As SingleLangEditSet.PartValRow In frm.er.PartVal
+                row("Pitch") = "1"
                 row("Diameter") = If(row._idPart = 0, "6", "8")
                 row("Length") = "30"
                 row("Thread") = If(row._idPart = 0, "M6", "M8")
@@ -138,6 +140,11 @@ Public Class WizardTests
             Assert.Equal("2", si.ss.SH.strPartVersion)
             Dim diameter As PropItem = si.pm(si.pm.FindPropGUID(PropGuid(1)), 0, si.nAnyLang())
             Assert.Equal("8", diameter.strDisplayValue)
+            ' Both parts of the new version carry one category GUID, and its new characteristic one GUID.
+            Dim first As New SMAPInfo
+            Assert.True(first.Read(frm.FilesToLoad(0), True, False, False))
+            Assert.Equal(si.ss.SH.guidCat, first.ss.SH.guidCat)
+            Assert.Equal(Enumerable.Range(0, si.pm.nPropSum).Select(Function(i) si.pm.guidProp(i)), Enumerable.Range(0, first.pm.nPropSum).Select(Function(i) first.pm.guidProp(i)))
             Dim pm As New Document.PropMan
             Cad.CadServer.CADMan.ReadAllProps(pm, written, True)
             Assert.Equal("Steel", pm.Cad(CAD_ID.CAD_MDL_MATERIAL))
