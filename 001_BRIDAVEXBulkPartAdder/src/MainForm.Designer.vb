@@ -172,13 +172,13 @@ Partial Class MainForm
         '
         'MainForm
         '
-        Me.ClientSize = New System.Drawing.Size(624, 482)
+        Me.ClientSize = New System.Drawing.Size(736, 686)
         Me.Controls.Add(Me.pnlPage)
         Me.Controls.Add(Me.pnlInfo)
         Me.Controls.Add(Me.pnlTop)
         Me.Controls.Add(Me.pnlButtons)
         Me.MinimizeBox = False
-        Me.MinimumSize = New System.Drawing.Size(560, 400)
+        Me.MinimumSize = New System.Drawing.Size(752, 725)
         Me.Name = "MainForm"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
