@@ -26,6 +26,7 @@ Namespace BRIDAVEX
             ''' counts as none, and is logged through <paramref name="lm"/>.
             ''' </summary>
             Public Sub AssignGUIDs(ByVal si As SMAPInfo, ByVal lm As LogMan)
+                ' Read from the table, as ss.LH would add a row for a language the stream lacks.
                 Dim path As DataRow() = si.ids.LangInfo.Select("idLang=" & CInt(Core.DbLanguage))
                 Dim cat As String = If(path.Length > 0, path(0)("strCatPath").ToString(), "") & "|" & si.ss.SH.strPartVersion
                 si.ss.SH.guidCat = Remembered(cat, si.ss.SH.guidCat, lm)
