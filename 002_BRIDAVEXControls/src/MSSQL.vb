@@ -723,8 +723,8 @@ Public Class MSSQL
             Return False
         End If
 
-        flexDbs(flexDbs.RowSel, 0) = "SE221"
-        flexDbs(flexDbs.RowSel, 1) = newName
+        flexDbs(flexDbs.RowSel, 0) = newName.Substring("xse221_".Length)
+        flexDbs(flexDbs.RowSel, 1) = "SE221"
         flexDbs.Rows(flexDbs.RowSel).UserData = "xse221_"
 
         Return True
@@ -774,8 +774,8 @@ Public Class MSSQL
 
             End If
 
-            flexDbs(flexDbs.RowSel, 0) = "SE221"
-            flexDbs(flexDbs.RowSel, 1) = dbname
+            flexDbs(flexDbs.RowSel, 0) = dbname.Substring("xse221_".Length)
+            flexDbs(flexDbs.RowSel, 1) = "SE221"
             flexDbs.Rows(flexDbs.RowSel).UserData = "xse221_"
 
         End If

@@ -25,8 +25,8 @@ Public Class frmLocalDBSrv
 
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
-        ' localServer keeps its empty default unless OK is clicked.
-        localServer = Base.DB.Administrative.GetUndecoratedLocalInstanceString(cmbInstance.SelectedItem.ToString())
+        ' localServer keeps its empty default unless OK is clicked with an instance selected.
+        If cmbInstance.SelectedItem IsNot Nothing Then localServer = Base.DB.Administrative.GetUndecoratedLocalInstanceString(cmbInstance.SelectedItem.ToString())
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub

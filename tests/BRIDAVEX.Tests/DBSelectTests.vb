@@ -104,6 +104,10 @@ Public Class DBSelectTests
             ModalUI.AnswerMessageBox(DialogResult.Yes)
             Click(f.DbSelect1, "Old", f.DbSelect1.tbMigrate)
             Assert.Contains("Old SE221", Rows(f.DbSelect1))
+            ' Migrating under a new name shows that name and the current version in the row.
+            Grid(f.DbSelect1).Select(Array.IndexOf(Rows(f.DbSelect1), "Old ST10") + 1, 0)
+            Assert.True(f.DbSelect1.MigrateDB(S, "Old", "Renamed", "xse110_", ""))
+            Assert.Contains("Renamed SE221", Rows(f.DbSelect1))
         End Using
         Assert.Equal("\Screws\", fx.Query("xse221_Old", "SELECT branch FROM Categories"))
         Assert.Equal("SE221", fx.Query("xse221_Old", "SELECT version FROM DatabaseInfo"))
@@ -225,13 +229,17 @@ Public Class DBSelectTests
     End Sub
 
     <Fact>
-    Public Sub FrmLocalDBSrv_ShowsInstancesWithComputerName_GivesChosenServer()
+    Public Sub FrmLocalDBSrv_ShowsInstancesWithComputerName_GivesChosenServer_OrNoneWithoutInstances()
         Dim instances As New List(Of Tuple(Of String, String, String)) From {Tuple.Create("localhost,1433", "A", "16.0"), Tuple.Create("localhost\B", "B", "16.0")}
         Using f As New frmLocalDBSrv(instances)
             Assert.Equal({Environment.MachineName & ",1433", Environment.MachineName & "\B"}, f.cmbInstance.Items.Cast(Of String))
             f.cmbInstance.SelectedIndex = 1
             Raise(f.btnOk, "OnClick", EventArgs.Empty)
             Assert.Equal("localhost\B", f.localServer)
+        End Using
+        Using f As New frmLocalDBSrv(New List(Of Tuple(Of String, String, String)))
+            Raise(f.btnOk, "OnClick", EventArgs.Empty)
+            Assert.Equal("", f.localServer)
         End Using
     End Sub
 
