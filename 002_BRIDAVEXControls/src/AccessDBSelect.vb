@@ -36,7 +36,8 @@ Public Class AccessDBSelect
             bpAcc.txtPath.Text = Base.FileServer.GetParentFolderName(DBName)
             m_LoadACC(Me.bpAcc.Text)
         Else
-            ' Any exception from loading is ignored, and onSelect still runs.
+            ' An exception from loading is not shown: the grid, emptied before the scan, is ended
+            ' with no row selected, and onSelect still runs.
             Try
                 If (bpAcc.txtPath.Text.Trim() <> "") Then
                     m_LoadACC(Me.bpAcc.Text)
@@ -46,7 +47,8 @@ Public Class AccessDBSelect
                     Me.flexDbs.Rows.Count = 0
                 End If
             Catch ex As Exception
-
+                m_select = -1
+                Me.flexDbs.EndInit()
             End Try
 
         End If
@@ -63,6 +65,8 @@ Public Class AccessDBSelect
         Me.flexDbs.BeginInit()
         Me.flexDbs.Clear()
         Me.flexDbs.Rows.Count = 0
+        ' An old GUID file counts only while the scanned folder holds one.
+        m_OldGUIDPresent = False
 
         files = RecurseTree(folder, True, False, "mdb", "guid")
 

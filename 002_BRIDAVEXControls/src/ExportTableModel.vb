@@ -17,29 +17,32 @@ Public MustInherit Class ExportTableModel
         ' A missing table returns before any file is created.
         If table Is Nothing Then Exit Sub
         startExport(filePath)
+        Try
 
-        Dim i As Integer
-        Dim j As Integer
-        Dim ColCount As Integer = table.Columns.Count
-        StartLineHeader()
-        For i = 0 To ColCount - 1
-            ' Header and rows use the same hidden test, so the columns stay aligned.
-            If Me.IsHidden(table.Columns(i).ColumnName) = False Then
-                writeCell(table.Columns(i).Caption)
-            End If
-        Next
-        endLine()
-        For i = 0 To table.Rows.Count - 1
-            startLine()
-            For j = 0 To ColCount - 1
-                If Me.IsHidden(table.Columns(j).ColumnName) = False Then
-                    writeCell(GetString(table.Rows(i).Item(j)))
+            Dim i As Integer
+            Dim j As Integer
+            Dim ColCount As Integer = table.Columns.Count
+            StartLineHeader()
+            For i = 0 To ColCount - 1
+                ' Header and rows use the same hidden test, so the columns stay aligned.
+                If Me.IsHidden(table.Columns(i).ColumnName) = False Then
+                    writeCell(table.Columns(i).Caption)
                 End If
             Next
             endLine()
-        Next
+            For i = 0 To table.Rows.Count - 1
+                startLine()
+                For j = 0 To ColCount - 1
+                    If Me.IsHidden(table.Columns(j).ColumnName) = False Then
+                        writeCell(GetString(table.Rows(i).Item(j)))
+                    End If
+                Next
+                endLine()
+            Next
 
-        endExport()
+        Finally
+            endExport()
+        End Try
     End Sub
     ''' <summary>
     ''' Rows follow the view's sort and filter, and columns come from the underlying table.
@@ -47,29 +50,32 @@ Public MustInherit Class ExportTableModel
     Public Sub ExportData(ByVal filePath As String, ByVal view As DataView)
         If view Is Nothing OrElse view.Table Is Nothing Then Exit Sub
         startExport(filePath)
+        Try
 
-        Dim i As Integer
-        Dim j As Integer
-        Dim table As DataTable = view.Table
-        Dim ColCount As Integer = table.Columns.Count
-        StartLineHeader()
-        For i = 0 To ColCount - 1
-            If Me.IsHidden(table.Columns(i).ColumnName) = False Then
-                writeCell(table.Columns(i).Caption)
-            End If
-        Next
-        endLine()
-        For i = 0 To view.Count - 1
-            startLine()
-            For j = 0 To ColCount - 1
-                If Me.IsHidden(table.Columns(j).ColumnName) = False Then
-                    writeCell(GetString(view(i).Row(j)))
+            Dim i As Integer
+            Dim j As Integer
+            Dim table As DataTable = view.Table
+            Dim ColCount As Integer = table.Columns.Count
+            StartLineHeader()
+            For i = 0 To ColCount - 1
+                If Me.IsHidden(table.Columns(i).ColumnName) = False Then
+                    writeCell(table.Columns(i).Caption)
                 End If
             Next
             endLine()
-        Next
+            For i = 0 To view.Count - 1
+                startLine()
+                For j = 0 To ColCount - 1
+                    If Me.IsHidden(table.Columns(j).ColumnName) = False Then
+                        writeCell(GetString(view(i).Row(j)))
+                    End If
+                Next
+                endLine()
+            Next
 
-        endExport()
+        Finally
+            endExport()
+        End Try
     End Sub
 
     ''' <summary>
@@ -97,58 +103,61 @@ Public MustInherit Class ExportTableModel
 
         Dim finder As New ChildFinder(colRelation)
         startExport(filePath)
+        Try
 
-        Dim i As Integer
-        Dim j As Integer
-        Dim ColCount As Integer = colRelation.ParentTable.Rows.Count
-        StartLineHeader()
-        ' Fixed columns from other tables are skipped here and in the rows by the same test. An
-        ' empty list gives an upper bound of -1, so nothing is written.
-        For i = 0 To fixRowColumn.GetUpperBound(0)
-            If fixRowColumn(i).Table Is rowRelation.ParentTable Then
-                writeCell(fixRowColumn(i).Caption)
-            End If
-        Next
-        Dim colName As String
-        For i = 0 To ColCount - 1
-            ' A DBNull name makes CStr throw.
-            colName = CStr(colRelation.ParentTable.Rows(i).Item(colNameColumn))
-            If Me.IsHidden(colName) = False Then
-                writeCell(colName)
-            End If
-        Next
-        endLine()
-        For i = 0 To rowRelation.ParentTable.Rows.Count - 1
-            Dim rowParent As DataRow = rowRelation.ParentTable.Rows(i)
-            startLine()
-            For j = 0 To fixRowColumn.GetUpperBound(0)
-                If fixRowColumn(j).Table Is rowRelation.ParentTable Then
-                    writeCell(GetString(rowParent.Item(fixRowColumn(j))))
+            Dim i As Integer
+            Dim j As Integer
+            Dim ColCount As Integer = colRelation.ParentTable.Rows.Count
+            StartLineHeader()
+            ' Fixed columns from other tables are skipped here and in the rows by the same test. An
+            ' empty list gives an upper bound of -1, so nothing is written.
+            For i = 0 To fixRowColumn.GetUpperBound(0)
+                If fixRowColumn(i).Table Is rowRelation.ParentTable Then
+                    writeCell(fixRowColumn(i).Caption)
                 End If
             Next
-
-
-            finder.ChildRows = rowParent.GetChildRows(rowRelation)
-            For j = 0 To ColCount - 1
-                ' for each Col
-
-                Dim colParent As DataRow = colRelation.ParentTable.Rows(j)
-                If Me.IsHidden(CStr(colParent(colNameColumn))) = False Then
-                    ' With no matching child the cell stays empty, which keeps the columns
-                    ' aligned.
-                    Dim strValue As String = ""
-                    Dim rowChild As DataRow = finder.Find(colParent)
-                    If rowChild IsNot Nothing Then
-                        strValue = GetString(rowChild(valueColumn))
-                    End If
-                    writeCell(strValue)
+            Dim colName As String
+            For i = 0 To ColCount - 1
+                ' A DBNull name makes CStr throw.
+                colName = CStr(colRelation.ParentTable.Rows(i).Item(colNameColumn))
+                If Me.IsHidden(colName) = False Then
+                    writeCell(colName)
                 End If
             Next
-
             endLine()
-        Next
+            For i = 0 To rowRelation.ParentTable.Rows.Count - 1
+                Dim rowParent As DataRow = rowRelation.ParentTable.Rows(i)
+                startLine()
+                For j = 0 To fixRowColumn.GetUpperBound(0)
+                    If fixRowColumn(j).Table Is rowRelation.ParentTable Then
+                        writeCell(GetString(rowParent.Item(fixRowColumn(j))))
+                    End If
+                Next
 
-        endExport()
+
+                finder.ChildRows = rowParent.GetChildRows(rowRelation)
+                For j = 0 To ColCount - 1
+                    ' for each Col
+
+                    Dim colParent As DataRow = colRelation.ParentTable.Rows(j)
+                    If Me.IsHidden(CStr(colParent(colNameColumn))) = False Then
+                        ' With no matching child the cell stays empty, which keeps the columns
+                        ' aligned.
+                        Dim strValue As String = ""
+                        Dim rowChild As DataRow = finder.Find(colParent)
+                        If rowChild IsNot Nothing Then
+                            strValue = GetString(rowChild(valueColumn))
+                        End If
+                        writeCell(strValue)
+                    End If
+                Next
+
+                endLine()
+            Next
+
+        Finally
+            endExport()
+        End Try
     End Sub
     Public Property Encoding() As System.Text.Encoding
         Get

@@ -52,6 +52,7 @@ Public Class FindManagerControl
       End If
 
     Catch ex As Exception
+      MessageBox.Show(Me.FindForm, ex.Message, txtFind.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Try
   End Sub
 

@@ -325,15 +325,17 @@ Public Class MSSQL
         flexDbs.Rows.Fixed = 1
         flexDbs.Cols.Count = 2
 
-        errs = DB.Executive.msSqlDBCreator.getDBList(Me.Server, dt, Me.m_User, Me.m_Pwd)
+        errs = DB.Executive.msSqlDBCreator.getDBList(server, dt, Me.m_User, Me.m_Pwd)
 
         ' Either error leaves the grid with only its header row.
         If errs = DB.Executive.DefaultDBCreatorERR.ServerCouldNotConnect Then
             Dim _text As String = Singleton(Of LRS).Instance("DBCannotConnect", "#<DBCannotConnect>")
+            flexDbs.EndInit()
             MessageBox.Show(_text, Me.FindForm.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         ElseIf errs = DB.Executive.DefaultDBCreatorERR.ServerCouldNotGetDBList Then
             Dim _text As String = Singleton(Of LRS).Instance("DBListError", "#<DBListError>")
+            flexDbs.EndInit()
             MessageBox.Show(_text, Me.FindForm.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If

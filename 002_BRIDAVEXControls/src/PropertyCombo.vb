@@ -48,9 +48,11 @@ Public Class PropertyCombo
             bc = c
             fc = e.ForeColor
         End If
-        e.Graphics.FillRectangle(New SolidBrush(bc), e.Bounds)
+        Using bb As New SolidBrush(bc), fb As New SolidBrush(fc)
+            e.Graphics.FillRectangle(bb, e.Bounds)
 
-        e.Graphics.DrawString(CStr(dr(Me.DisplayMember)), Me.Font, New SolidBrush(fc), e.Bounds.X + 2, e.Bounds.Y + 2)
+            e.Graphics.DrawString(CStr(dr(Me.DisplayMember)), Me.Font, fb, e.Bounds.X + 2, e.Bounds.Y + 2)
+        End Using
         MyBase.OnDrawItem(e)
     End Sub
 

@@ -118,6 +118,8 @@ Public Class SmapOpenFileDialog
             End If
 
         Catch ex As Exception
+            ' As in the save dialog, a failure while browsing is reported as a cancel.
+            Return DialogResult.Cancel
         End Try
     End Function
 

@@ -488,9 +488,9 @@ Public Class dbSelect
             m_DBName = oldName : m_select = oldsel
             ChangeContext()
         End Try
-        If flexDbs.Rows.Count > 0 Then
+        If flexDbs.Rows.Count > 0 AndAlso m_select >= 0 Then
             Dim buff As String
-            buff = CStr(flexDbs(flexDbs.Row, 1))
+            buff = CStr(flexDbs(m_select, 1))
             txtDB.Text = Server & " [" & CStr(flexDbs(m_select, 0)) & " (" & buff & ")]"
         Else
             txtDB.Text = ""
@@ -619,6 +619,7 @@ Public Class dbSelect
             Catch ex As Exception
 
             End Try
+            connection.Close()
 
             If Not DocpathColumnValue Is Nothing Then
                 Dim docpath As String = CStr(DocpathColumnValue)
@@ -785,6 +786,7 @@ Public Class dbSelect
             Catch ex As Exception
 
             End Try
+            connection.Close()
 
             ' When the query fails or the table has no rows, DocpathColumnValue stays Nothing
             ' and the database counts as matching. A NULL filepath makes CStr throw, and the
