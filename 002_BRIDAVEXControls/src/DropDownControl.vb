@@ -106,11 +106,12 @@ Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
 End Sub
 
 ''' <summary>
-''' Runs on the thread started in chkDropDown_CheckedChanged, not on the UI thread.
+''' Runs on the thread started in chkDropDown_CheckedChanged, not on the UI thread: the menu's handle
+''' is read and the toggle unchecked through Invoke, on the UI thread.
 ''' </summary>
 Protected Overridable Sub MenuThread()
-    Core.WaitFor(ContextMenu.Handle, 0)
-    chkDropDown.Checked = False
+    Core.WaitFor(CType(Me.Invoke(New Func(Of IntPtr)(Function() ContextMenu.Handle)), IntPtr), 0)
+    Me.Invoke(New MethodInvoker(Sub() chkDropDown.Checked = False))
 End Sub
 
 ''' <summary>

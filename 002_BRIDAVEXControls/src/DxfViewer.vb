@@ -46,6 +46,7 @@ Public Class DxfViewer
                 Return Nothing
             End If
             If Not dxfInitView(nWidth, nHeight) Then
+                dxfClose()
                 Return Nothing
             End If
             Dim img As New System.Drawing.Bitmap(nWidth, nHeight, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
@@ -55,6 +56,9 @@ Public Class DxfViewer
             Dim bDrawn As Boolean = dxfDrawView(dc, 0, 0, 1)
             g.ReleaseHdc(dc)
             If Not bDrawn Then
+                dxfClose()
+                g.Dispose()
+                img.Dispose()
                 Return Nothing
             End If
             dxfClose()
@@ -68,6 +72,7 @@ Public Class DxfViewer
     Public Sub LoadFile(ByVal strFileName As String)
         If bLoaded Then
             dxfClose()
+            bLoaded = False
         End If
         ' Only the DXF extension is accepted, in any case. Anything else throws, with the file
         ' name as the message.
@@ -101,9 +106,10 @@ Public Class DxfViewer
 			' The DC must be released before e.Graphics is used again, so the overlay is drawn
 			' after this.
 			e.Graphics.ReleaseHdc(dc)
-			Dim f As New Font("Tahoma", 10)
-			' The overlay shows the offset and zoom, for example "[4:-3] 2.25x".
-			e.Graphics.DrawString("[" & x & ":" & y & "] " & nZoom & "x", f, Brushes.WhiteSmoke, 0, 0)
+			Using f As New Font("Tahoma", 10)
+				' The overlay shows the offset and zoom, for example "[4:-3] 2.25x".
+				e.Graphics.DrawString("[" & x & ":" & y & "] " & nZoom & "x", f, Brushes.WhiteSmoke, 0, 0)
+			End Using
 		End If
 	End Sub
 
@@ -148,11 +154,11 @@ Public Class DxfViewer
 			Select Case e.Button
 				Case System.Windows.Forms.MouseButtons.Left
 					If bPan Then
-						' Holds only the movement since the last MouseMove, because px and py
-						' advance after each repaint. Moving from (100,50) to (104,47) gives x=4
-						' and y=-3.
-						x = e.X - px
-						y = e.Y - py
+						' Adds the movement since the last MouseMove, because px and py advance
+						' after each repaint. Moving from (100,50) to (104,47) adds 4 to x and -3
+						' to y.
+						x += e.X - px
+						y += e.Y - py
 						Me.Refresh()
 						px = e.X
 						py = e.Y

@@ -102,6 +102,7 @@ Namespace Visibility
         End Sub
 
         Protected Overrides Sub OnControlAdded(ByVal e As System.Windows.Forms.ControlEventArgs)
+            MyBase.OnControlAdded(e)
             AddHandler e.Control.VisibleChanged, AddressOf Me.ctr_VisibleChanged
             Try
                 ' Controls without the interface fail the cast; they only drive ManageVisibility.
@@ -111,6 +112,7 @@ Namespace Visibility
         End Sub
 
         Protected Overrides Sub OnControlRemoved(ByVal e As System.Windows.Forms.ControlEventArgs)
+            MyBase.OnControlRemoved(e)
             RemoveHandler e.Control.VisibleChanged, AddressOf Me.ctr_VisibleChanged
             Try
                 RemoveHandler DirectCast(CObj(e.Control), I_VisibilityManageable).VisibleChanging, AddressOf Me.ctr_VisibleChanging
