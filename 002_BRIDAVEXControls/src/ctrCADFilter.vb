@@ -203,6 +203,7 @@ Public Class ctrCADFilter
     End Sub
 
     Protected Overrides Sub OnValidating(ByVal e As System.ComponentModel.CancelEventArgs)
+        MyBase.OnValidating(e)
         FilterSizeChanged()
     End Sub
 

@@ -37,8 +37,13 @@ Public Class ctrFlexDataGrid
         ds = New DataSet
       End If
       ' Appends to the current data set instead of replacing it, so earlier tables stay
-      ' selectable.
-      ds.Tables.Add(value)
+      ' selectable. A table of this data set is not added again; one of another data set
+      ' (a table belongs to one only) is added as a copy.
+      If value.DataSet Is Nothing Then
+        ds.Tables.Add(value)
+      ElseIf value.DataSet IsNot ds Then
+        ds.Tables.Add(value.Copy())
+      End If
       Rebind()
     End Set
   End Property
@@ -73,8 +78,8 @@ Public Class ctrFlexDataGrid
     ' button was built for.
     fxg.DataSource = ds.Tables(e.Button.Text)
   End Sub
-  Private Sub ctrFlexDataGrid_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
-    If Control.ModifierKeys = Keys.F5 Then Rebind() : e.Handled = True
+  Private Sub ctrFlexDataGrid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown, fxg.KeyDown
+    If e.KeyCode = Keys.F5 Then Rebind() : e.Handled = True
   End Sub
 
 End Class

@@ -28,9 +28,9 @@ Public Class ctrProgressBarFlat
             ' A nonzero Integer reads as True, so this skips the division when the range is empty
             ' and leaves an empty strip.
             If iMax - iMin Then
-                ' Integer division on the raw value, for example Width 320, value 50, range 0 to
-                ' 100 gives 160.
-                lblProgress.Width = Width * iValue \ (iMax - iMin)
+                ' Integer division on the value's offset from the minimum, for example Width 320,
+                ' value 75, range 50 to 100 gives 160.
+                lblProgress.Width = Width * (iValue - iMin) \ (iMax - iMin)
             Else
                 lblProgress.Width = 0
             End If
@@ -82,7 +82,7 @@ Public Class ctrProgressBarFlat
             ' Skips Log of 0, which is negative infinity and would overflow CInt.
             If iMax Then
                 ' Digit count minus one, for example 100 gives 2 and 99 gives 1.
-                iRequiredLen = CInt(Int(Math.Log(iMax, 10)))
+                iRequiredLen = CInt(Int(Math.Log10(iMax)))
             End If
 
             sngRatio = Core.GetScreenRatioX()
@@ -203,10 +203,10 @@ Public Class ctrProgressBarFlat
 
     Public Property CounterColor() As CounterColors
         Get
-            ' Any colour but Control reads as Automatic, so a counter set to Same also reads back
-            ' as Automatic.
+            ' Control reads as Standard and the strip's colour as Same; any other colour reads as
+            ' Automatic.
             CounterColor = CType(IIf(lblCounter.BackColor.Name = System.Drawing.SystemColors.Control.Name, _
-                CounterColors.Standard, CounterColors.Automatic), CounterColors)
+                CounterColors.Standard, IIf(lblCounter.BackColor = lblProgress.BackColor, CounterColors.Same, CounterColors.Automatic)), CounterColors)
         End Get
         Set(ByVal Value As CounterColors)
             Select Case Value
@@ -234,7 +234,7 @@ Public Class ctrProgressBarFlat
         lblCounter.Left = ((Width - lblCounter.Width) / 2) - 1
         lblCounter.Top = ((Height - lblCounter.Height) / 2) - 1
         If iMax - iMin Then
-            lblProgress.Width = Width * iValue \ (iMax - iMin)
+            lblProgress.Width = Width * (iValue - iMin) \ (iMax - iMin)
         Else
             lblProgress.Width = 0
         End If

@@ -65,11 +65,15 @@ Public Class ExportTableTests
             Dim norms As New DataTable("Norms")
             norms.Columns.Add("Norm")
             g.BindDataTable = norms
-            Assert.Equal({"Parts", "Norms"}, g.tlb.Buttons.Cast(Of ToolBarButton)().Select(Function(b) b.Text))
+            g.BindDataTable = norms
+            g.BindDataTable = New DataSet().Tables.Add("Sizes")
+            Assert.Equal({"Parts", "Norms", "Sizes"}, g.tlb.Buttons.Cast(Of ToolBarButton)().Select(Function(b) b.Text))
             Assert.Same(ds.Tables("Parts"), g.fxg.DataSource)
             Raise(g.tlb, "OnButtonClick", New ToolBarButtonClickEventArgs(g.tlb.Buttons(1)))
             Assert.Same(norms, g.fxg.DataSource)
             Assert.False(g.tlb.Buttons(0).Pushed)
+            Raise(g.fxg, "OnKeyDown", New KeyEventArgs(Keys.F5))
+            Assert.Same(ds.Tables("Parts"), g.fxg.DataSource)
         End Using
     End Sub
 

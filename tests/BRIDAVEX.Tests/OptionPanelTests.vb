@@ -94,6 +94,9 @@ Public Class OptionPanelTests
             pb.Maximum = 100
             pb.Value = 50
             Assert.Equal(160, strip.Width)
+            pb.Minimum = 50
+            pb.Value = 75
+            Assert.Equal(160, strip.Width)
         End Using
     End Sub
 
