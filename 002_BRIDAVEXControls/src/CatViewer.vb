@@ -62,6 +62,7 @@ Public Class CatViewer
             RemoveHandler m_DS.ReportDataChanged, AddressOf On_ReportDataChanged
         Catch ex As Exception
         End Try
+        MyBase.Dispose(d)
     End Sub
 #End Region
 

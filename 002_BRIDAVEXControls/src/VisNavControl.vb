@@ -163,13 +163,15 @@ Public Class VisNavControl : Inherits System.Windows.Forms.UserControl
     Protected Overridable Sub Rebind(ByVal parentVNC As String)
 
         ' State is reset before the null check, so without a data source the control shows
-        ' nothing and currVNC is Nothing.
+        ' nothing, its level buttons are off and currVNC is Nothing.
         Me.lvLevel.Clear()
         Me.imView.Images.Clear()
         Me.htNormRowByMenuItem.Clear()
         Me.cmNorms.MenuItems.Clear()
         Me.currVNC = Nothing
         Me.currVNCChildNodes = New VisNavSet.VisualNodeRow() {}
+        Me.btnLevelUp.Enabled = False
+        Me.btnLevelTop.Enabled = False
         If Me.mDS Is Nothing Then Exit Sub
 
         Dim rowParent As VisNavSet.VisualNodeRow
@@ -228,12 +230,12 @@ Public Class VisNavControl : Inherits System.Windows.Forms.UserControl
         If Me.SelectedVisualNode Is Nothing _
 OrElse Me.SelectedVisualNode.ID_cat > 0 Then Exit Sub
         ' Only group nodes (ID_cat <= 0) can be entered. Entering a -2 node selects its first
-        ' child. suspendSelection keeps both the Rebind notification and that selection from
-        ' raising events or updating the last-known values.
+        ' child, if it has one. suspendSelection keeps both the Rebind notification and that
+        ' selection from raising events or updating the last-known values.
         Dim b As Boolean = Me.SelectedVisualNode.ID_cat = -2
         Me.flags.suspendSelection = b
         Rebind(Me.SelectedVisualNode.VNC)
-        If b Then
+        If b AndAlso Me.lvLevel.Items.Count > 0 Then
             Me.lvLevel.Items(0).Selected = True
         End If
         Me.flags.suspendSelection = False
@@ -304,11 +306,16 @@ OrElse Me.SelectedVisualNode.ID_cat > 0 Then Exit Sub
 
         If originImage Is Nothing Then
             ' draw in nodes without icons
-            If rowNode.ID_cat <> -1 Then gr.DrawRectangle(New Pen(Me.lvLevel.ForeColor), 0, 0, sizeImage.Width - 1, sizeImage.Height - 1)
+            If rowNode.ID_cat <> -1 Then
+                Using pn As New Pen(Me.lvLevel.ForeColor)
+                    gr.DrawRectangle(pn, 0, 0, sizeImage.Width - 1, sizeImage.Height - 1)
+                End Using
+            End If
             Dim fnRaisedCatName As New Font(lvLevel.Font.FontFamily, 10, FontStyle.Bold)
             Dim sizeFactor As SizeF = gr.MeasureString(rowNode.VNC, fnRaisedCatName)
             ' Centred in the tile, e.g. x = (90 - text width) / 2 for the 90x64 tile size.
             gr.DrawString(rowNode.VNC, fnRaisedCatName, br, (sizeImage.Width - sizeFactor.Width) / 2, (sizeImage.Height - sizeFactor.Height) / 2)
+            fnRaisedCatName.Dispose()
         Else
             gr.DrawImage(originImage, 0, 0, sizeImage.Width, sizeImage.Height)
         End If
@@ -323,6 +330,8 @@ OrElse Me.SelectedVisualNode.ID_cat > 0 Then Exit Sub
                 gr.DrawString(strVersion, Me.lvLevel.Font, br, sizeImage.Width - sizVersion.Width, 0)
             End If
         End If
+        br.Dispose()
+        gr.Dispose()
         Return bitimage
 
     End Function

@@ -123,6 +123,7 @@ Public Class CategoryTests
             cv1.NodesHT("Nuts\Hex\ISO 4032").Checked = True
             Assert.Equal({3, 5}, cv1.CheckedCatIDs)
             f1.Close()
+            Assert.True(cv1.IsDisposed)
         End Using
         Using f2 As New Form, cv2 As New CatViewer With {.SaveFileName = "CategoryTests.xml", .CheckBoxes = True}
             f2.Controls.Add(cv2)

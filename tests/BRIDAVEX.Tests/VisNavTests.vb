@@ -56,6 +56,13 @@ Public Class VisNavTests
             Assert.Equal("Screws\Hex\ISO 4017", vn.SelectedTopBranch)
             Assert.True(vn.ContainsID(5))
             Assert.False(vn.ContainsID(8))
+            ' A group of versions left without any enters as an empty level; without a data source no level button is left on.
+            rep.VisualNode.AddVisualNodeRow("S.H.C", 0, -2, "Empty", rep.VisualNode.FindByVNCVersion("S.H", 0), rep.AddNormRow(0))
+            Raise(vn.btnLevelUp, "OnClick", EventArgs.Empty)
+            Enter(vn, "Empty")
+            Assert.Equal("Screws\Hex head\Empty: ", Tiles(vn))
+            vn.DataSource = Nothing
+            Assert.False(vn.btnLevelTop.Enabled)
         End Using
     End Sub
 

@@ -104,8 +104,10 @@ Inherits System.Windows.Forms.ListView
     Protected Overrides Sub WndProc(ByRef m As Message)
         If m.Msg = WM_PAINT Then
             ' Every WM_PAINT goes through OnPaint so the frames are redrawn after each native
-            ' paint.
-            OnPaint(New PaintEventArgs(CreateGraphics, ClientRectangle))
+            ' paint. The Graphics made for it is disposed after the paint.
+            Using g As Graphics = CreateGraphics()
+                OnPaint(New PaintEventArgs(g, ClientRectangle))
+            End Using
         Else
             MyBase.WndProc(m)    'By default .Net component should handle all other messages
         End If
