@@ -49,7 +49,7 @@ Public Class AssignVNCForm
 
         If repVisNav.HasUserNode(VNC) Then
             ' An existing code is accepted only if the user presses OK.
-            If MsgBox(CADTeam.Common.Singleton(Of CADTeam.Common.LRS).Instance("peUserNodeAlreadyExist", "#<peUserNodeAlreadyExist>"), MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.OkCancel, LogMan.strApp) <> MsgBoxResult.Ok Then
+            If MsgBox(CADTeam.Common.Singleton(Of CADTeam.Common.LRS).Instance("peUserNodeAlreadyExist", "#<peUserNodeAlreadyExist>"), MsgBoxStyle.Question Or MsgBoxStyle.OkCancel, LogMan.strApp) <> MsgBoxResult.Ok Then
                 Return False
             End If
         End If

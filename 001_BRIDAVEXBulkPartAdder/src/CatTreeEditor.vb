@@ -44,8 +44,11 @@ Public Class CatTreeEditor
                 Me.Nodes.Add(ncn)
             Else
                 ' EndEdit(False) commits a pending rename, which runs OnAfterLabelEdit before the
-                ' child is added.
-                If cnode.IsEditing Then cnode.EndEdit(False)
+                ' child is added; the child goes to the renamed node, which it selects.
+                If cnode.IsEditing Then
+                    cnode.EndEdit(False)
+                    cnode = Me.SelectedNode
+                End If
                 cnode.Nodes.Add(ncn)
                 cnode.Specification = ""
             End If
@@ -147,9 +150,9 @@ Public Class CatTreeEditor
             End If
         Catch ex As Exception
         End Try
-        Me.SelectedNode = cnodeSel
         ' When this is False, OnSelectedNodeChanged keeps the selection cleared.
         bNodeSelected = (cnodeSel IsNot Nothing)
+        Me.SelectedNode = cnodeSel
     End Sub
 
     Protected Overrides Sub OnSelectedNodeChanged(ByVal e As System.EventArgs)
@@ -163,8 +166,9 @@ Public Class CatTreeEditor
 
 #Region "Renaming -------------------------------------------------------------"
     ''' <summary>
-    ''' A rename replaces the edited node with a new user node at the end of the sibling list. The
-    ''' duplicate check also matches the node itself, so a change of case alone is rejected.
+    ''' A rename replaces the edited node with a new user node at the end of the sibling list, and
+    ''' its child categories move to the new node. The duplicate check also matches the node
+    ''' itself, so a change of case alone is rejected.
     ''' </summary>
     Protected Overrides Sub OnAfterLabelEdit(ByVal e As NodeLabelEditEventArgs)
         Try
@@ -195,6 +199,7 @@ Public Class CatTreeEditor
                 MsgBox(Singleton(Of LRS).Instance("peInvalidCategoryName", "#<peInvalidCategoryName>") _
                     & vbCrLf & vbCrLf + "'" + e.Label + "'", MsgBoxStyle.Exclamation, LogMan.strApp)
                 e.CancelEdit = True
+                LabelEdit = False
                 Exit Sub
             End If
 
@@ -202,6 +207,10 @@ Public Class CatTreeEditor
             children.Remove(e.Node)
 
             Dim cn As New CatNode(e.Label, "", -1, Streams.Guids.EMPTY_GUID, 0, 0, 0)
+            For Each child As TreeNode In e.Node.Nodes.Cast(Of TreeNode).ToArray()
+                child.Remove()
+                cn.Nodes.Add(child)
+            Next
             children.Add(cn)
             ' Any non-Nothing Tag makes IsUserNode true, so the new node stays editable and
             ' deletable.

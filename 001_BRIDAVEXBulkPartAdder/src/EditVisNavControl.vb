@@ -101,15 +101,16 @@ Public Class EditVisNavControl
             vncform.ParentVNC = CurrentLevelVNC
             If vncform.ShowDialog(Me) = DialogResult.OK Then
                 Dim newNode As VisualNodeRow = DataSource.AddUserNode(vncform.VNC())
+                ' The Contains check keeps each VNC in the list only once. It is recorded before
+                ' the selection, so the selection finds it deletable.
+                If Not (arrAddedNodes.Contains(vncform.VNC)) Then
+                    arrAddedNodes.Add(vncform.VNC)
+                End If
                 Rebind()
                 ' Select the new node after Rebind and open its label so the user names it
                 ' straight away.
                 SelectedVisualNode = newNode
                 lvLevel.EditLabel()
-                ' The Contains check keeps each VNC in the list only once.
-                If Not (arrAddedNodes.Contains(vncform.VNC)) Then
-                    arrAddedNodes.Add(vncform.VNC)
-                End If
             End If
         Catch ex As Exception
             BulkPartApp.bpa.Log(ex)

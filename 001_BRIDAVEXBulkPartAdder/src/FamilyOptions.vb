@@ -220,15 +220,20 @@ Public Class FamilyOptions
             ' Alerts are off only around the open, read and close steps.
             CADMan.DisplayAlerts = False
 
-            CADMan.g_DocOpen(txtMaster.Text, False)
-            fi = CADMan.DocFamilyInfo(txtMaster.Text)
-            CADMan.DocumentClose(txtMaster.Text, False)
+            ' A master that cannot be read keeps no family data of the master before it.
+            fi = Nothing
+            Try
+                CADMan.g_DocOpen(txtMaster.Text, False)
+                fi = CADMan.DocFamilyInfo(txtMaster.Text)
+                CADMan.DocumentClose(txtMaster.Text, False)
+            Finally
+                ' Also when the file cannot be opened or read.
+                CADMan.DisplayAlerts = True
 
-            CADMan.DisplayAlerts = True
-
-            If iopen Then
-                CADMan.Quit()
-            End If
+                If iopen Then
+                    CADMan.Quit()
+                End If
+            End Try
 
             ' Check states are keyed by column 1, so members that are still there keep their ticks
             ' after a reload.

@@ -165,7 +165,7 @@ Public Class MainForm
         FormSet.SaveSet(Me, "BulkPartAdd")
     End Sub
 
-    ''' <summary>Disposing the report also releases the shared category cache.</summary>
+    ''' <summary>Disposing the report also releases the shared category cache, once no other report holds it.</summary>
     Private Sub MainForm_Disposed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Disposed
         If er IsNot Nothing Then er.Dispose()
     End Sub

@@ -45,6 +45,7 @@ Partial Public Class ManualOptions
                 colFiles.Add(er.DataSource.VarDef.FindByidVar(pvr._idPart).strPath)
             End If
         Next
+        RefreshList()
     End Sub
     Public Function UpdateReport(ByVal onPrev As Boolean) As Boolean Implements I_SingleLangConsumer.UpdateReport
         er.DataSource.LoadVars(GetFilesArray())

@@ -77,7 +77,7 @@ Public Class MultiInfo
             End Try
         End Get
         Set(ByVal value As CADTeam.Common.Streams.CATALOG_ID)
-            Me.rowHeader.strCatalog = value.ToString
+            Me.rowHeader.strCatalog = CInt(value).ToString
         End Set
     End Property
 
@@ -162,8 +162,8 @@ Public Class MultiInfo
     End Property
 
     Function HasLang(ByVal id_lang As CADTeam.Common.Language) As Boolean
-        Me.LangDef.DefaultView.RowFilter = "idLang=" & id_lang.ToString
-        Return (Me.LangDef.DefaultView.Count > 1)
+        Me.LangDef.DefaultView.RowFilter = "idLang=" & CInt(id_lang)
+        Return (Me.LangDef.DefaultView.Count > 0)
     End Function
 
     Public Sub ClearLangs()
@@ -439,7 +439,7 @@ Public Class MultiInfo
         End If
         Me.Header.AddHeaderRow(ver, _
                            DateTime.Now.ToShortDateString, _
-                           cat.Catalog.ToString, _
+                           CInt(cat.Catalog).ToString, _
                            CADTeam.Common.Streams.StreamHeader.NormToString(cat.Norma), _
                            cat.GUIDVer.GUID, _
                            NoHash(cat.Navigation), NoHash(cat.DXFcode))

@@ -22,18 +22,21 @@ Public Class SingleLangEditReport
     Public SourceFiles, TargetFiles As System.Collections.Hashtable 'key as strFilePath, value as StdDocument
     Public SourceCatID As Integer
     Public MyCat As Boolean = True
+    Private Shared nInstances As Integer = 0 'instances sharing cats
     ''' <summary>
-    ''' Every new instance replaces the shared cats dictionary, and disposing any instance disposes
-    ''' it for all.
+    ''' The first instance creates the shared cats dictionary, and disposing the last instance
+    ''' disposes it.
     ''' </summary>
     Public Sub New(ByVal lang As Language, Optional ByVal mapping As InputMappingType = InputMappingType.None)
         MyBase.New()
         m_lang = lang
         map = mapping
-        cats = New CatDict
+        nInstances += 1
+        If cats Is Nothing Then cats = New CatDict
     End Sub
     Private Sub SingleLangEditReport_Disposed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Disposed
-        If Not cats Is Nothing Then
+        nInstances -= 1
+        If nInstances = 0 AndAlso Not cats Is Nothing Then
             cats.Dispose()
             cats = Nothing
         End If
@@ -612,7 +615,7 @@ Public Class SingleLangEditReport
             mi.rowHeader.guidCat = ""
             For Each itemLang As Language In mi.Langs
                 Dim lr As MultiInfoSet.LangDefRow = mi.LangDef.FindByidLang(itemLang)
-                If lr Is Nothing Then lr = mi.LangDef.AddLangDefRow(m_lang, "", "")
+                If lr Is Nothing Then lr = mi.LangDef.AddLangDefRow(itemLang, "", "")
                 lr.strCatName = rowHeader.strCatBranch
                 lr.strCatSpec = rowHeader.strCatSpec
             Next

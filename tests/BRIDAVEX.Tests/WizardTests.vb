@@ -111,6 +111,7 @@ Public Class WizardTests
             ' The files the file dialog gave, as the file page hands them to the data.
             frm.er.DataSource.LoadVars({PartFile("bolt_m6"), PartFile("bolt_m8")})
             Click(frm.btnNext)
+            Assert.Equal({PartFile("bolt_m6"), PartFile("bolt_m8")}, Page(Of ManualOptions)(frm).lbxFiles.Items.Cast(Of String))
             Click(frm.btnNext)
             Page(Of FeatureSelect)(frm).rdbFastener.Checked = True
             Click(frm.btnNext)
@@ -157,7 +158,20 @@ Public Class WizardTests
         Using frm As MainForm = NewWizard()
             Page(Of InputMethod)(frm).rdbFamily.Checked = True
             Click(frm.btnNext)
-            ' As the browse button does.
+            ' As the browse button does; a damaged master chosen after it, with no CAD session running, ends the
+            ' session started for it, turns the alerts back on and is refused by Next (which reads it again and logs
+            ' only its error).
+            Page(Of FamilyOptions)(frm).txtMaster.Text = PartFile("flange")
+            Page(Of FamilyOptions)(frm).ReadFamilyInfo()
+            Cad.CadServer.CADMan.Quit()
+            File.WriteAllText(PartFile("damaged"), "no part")
+            Page(Of FamilyOptions)(frm).txtMaster.Text = PartFile("damaged")
+            Page(Of FamilyOptions)(frm).ReadFamilyInfo()
+            Assert.False(Cad.CadServer.CADMan.CAD_Get_Object())
+            Assert.True(Cad.CadServer.CADMan.DisplayAlerts)
+            Click(frm.btnNext)
+            Assert.IsType(Of FamilyOptions)(frm.cur.Control)
+            Assert.Single(Logged.Texts.Distinct())
             Page(Of FamilyOptions)(frm).txtMaster.Text = PartFile("flange")
             Page(Of FamilyOptions)(frm).ReadFamilyInfo()
             Click(frm.btnNext)
@@ -367,6 +381,35 @@ Public Class WizardTests
         Assert.Equal({"bpaSelectCategory", "bpaAddChar", "strCategory"}.Select(Function(k) Singleton(Of LRS).Instance(k, "")), ModalUI.Answered.Select(Function(t) t.Split(":"c)(0)))
         cat.Report.rowHeader.strCatBranch = "Fasteners\Bolts"
         Assert.True(cat.Validate(Logged))
+        ' Another report, disposed, leaves the shared categories to this one.
+        Call New SingleLangEditReport(Core.DbLanguage).Dispose()
+        Assert.Equal("Fasteners\Bolts", cat.Report.LoadCat(BOLTS).Branch)
+        Assert.True(cat.DataSource.HasLang(Core.DbLanguage))
+
+        ' The page's tree: a refused name ends the editing; a category named while a child is added, or renamed,
+        ' keeps its child categories.
+        Using f As New Form
+            Dim tree As New CatTreeEditor
+            f.Controls.Add(tree)
+            f.Show()
+            tree.Nodes.Add(New CatNode("Fasteners", "", BOLTS, "{C1}", 0, 0, 10000))
+            Dim enterName = Sub(name As String) tree.Controls.OfType(Of TextBox).Single().Text = name
+            tree.AddCategoryToSelected()
+            enterName("Fasteners")
+            ModalUI.AnswerMessageBox(DialogResult.OK)
+            tree.SelectedNode.EndEdit(False)
+            Assert.False(tree.LabelEdit)
+            tree.EditSelectedCategory()
+            enterName("Special")
+            tree.AddCategoryToSelected()
+            enterName("Hex")
+            tree.SelectedNode.EndEdit(False)
+            tree.SelectedNode = CType(tree.Nodes(1), CatNode)
+            tree.EditSelectedCategory()
+            enterName("Specials")
+            tree.SelectedNode.EndEdit(False)
+            Assert.Equal("Specials\Hex", CType(tree.Nodes(1).Nodes(0), CatNode).CatBranch)
+        End Using
     End Sub
 
     ''' <summary>An .xlsx file whose first sheet holds <paramref name="rows"/> as text cells.</summary>
