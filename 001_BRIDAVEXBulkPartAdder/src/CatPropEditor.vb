@@ -117,6 +117,8 @@ Public Class CatPropEditor
 		' Ignores selections made by OnHeaderChanged, which sets bLoading while it syncs the tree
 		' to the header.
 		If bLoading Then Return
+		' The branch of the properties shown, kept when the selected category fails to load.
+		Dim prevCatBranch As String = lastCatBranch
 		Try
 			fxgProps.BeginUpdate()
 
@@ -128,6 +130,8 @@ Public Class CatPropEditor
 
 			er.LoadCat(cnode.SuperID)
 		Catch ex As Exception
+			lastCatBranch = prevCatBranch
+			BulkPartApp.bpa.Log(ex)
 		Finally
 			' EndUpdate runs in Finally so the grid redraws again even when loading fails.
 			Try
@@ -174,6 +178,8 @@ Public Class CatPropEditor
 				txtVersion.Items.Add(alias_)
 			Next
 		Catch ex As Exception
+			' No aliases of another category are kept for txtVersion_Leave.
+			htCatVerAliases = New Hashtable
 		End Try
 
 		cmbNorm.SelectedItem = er.rowHeader.strNorm
@@ -320,6 +326,7 @@ Public Class CatPropEditor
 		Try
 			Report.DataSource.DeleteProp(idProp)
 		Catch ex As Exception
+			BulkPartApp.bpa.Log(ex)
 		End Try
 		cmdDeleteProp.Enabled = False
 	End Sub

@@ -107,7 +107,10 @@ Public Class WizardTests
 
     <Fact>
     Public Sub AddParts_FromChosenFiles_AsFastenersOfANewCategoryVersion()
+        DBCon.Execute("INSERT INTO Categories (branch, version, guid) VALUES ('Fasteners\Nuts', 10000, '{C2}')")
         Using frm As MainForm = NewWizard()
+            ' A category that is gone from the database by the time it is chosen.
+            DBCon.Execute("DELETE FROM Categories WHERE branch = 'Fasteners\Nuts'")
             ' The files the file dialog gave, as the file page hands them to the data.
             frm.er.DataSource.LoadVars({PartFile("bolt_m6"), PartFile("bolt_m8")})
             Click(frm.btnNext)
@@ -116,6 +119,10 @@ Public Class WizardTests
             Click(frm.btnNext)
             ModalUI.AnswerMessageBox(DialogResult.Yes)
             Page(Of CatPropEditor)(frm).ctrCatEdit.SelectNode("Fasteners\Bolts")
+            Page(Of CatPropEditor)(frm).ctrCatEdit.SelectNode("Fasteners\Nuts")
+            Assert.Single(Logged.Texts)
+            Assert.True(Page(Of CatPropEditor)(frm).UpdateReport(False))
+            Assert.Equal("Fasteners\Bolts", frm.er.rowHeader.strCatBranch)
             Assert.True(frm.er.CheckMyCatVer(frm))
             frm.er.Props.FindBy_idProp(frm.er.DataSource.AddChar().idProp).strName = "Pitch"
             Click(frm.btnNext)
