@@ -62,7 +62,7 @@ Public Class PartValEdit
             ' The grid is rebuilt so its rows match the report after the removal.
             Me.fxgPartVal.SetGrid()
         Catch ex As Exception
-
+            BulkPartApp.bpa.Log(ex)
         End Try
     End Sub
 
@@ -78,7 +78,8 @@ Public Class PartValEdit
 
     Private Sub fxgPartVal_SelChange(sender As System.Object, e As System.EventArgs) Handles fxgPartVal.SelChange
         Try
-            Me.mnuRemovePartRow.Enabled = Me.fxgPartVal.SelectedVar >= 0
+            ' As on a mouse-down, the last part row cannot be removed.
+            Me.mnuRemovePartRow.Enabled = Me.fxgPartVal.SelectedVar >= 0 AndAlso Report.DataSource.VarCount >= 2
         Catch ex As Exception
             Me.mnuRemovePartRow.Enabled = False
         End Try

@@ -95,7 +95,7 @@ Public Class WizPartValStep
             CType(Me.Control, PartValEdit).fxgPartVal.SetGrid()
             CType(Me.Control, PartValEdit).fxgPartVal.UpdateView()
         Catch ex As Exception
-
+            BulkPartApp.bpa.Log(ex)
         End Try
     End Sub
 

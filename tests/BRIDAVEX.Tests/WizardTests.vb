@@ -318,6 +318,14 @@ Public Class WizardTests
             Next
             Click(frm.btnNext)
             Assert.IsType(Of WriteLog)(frm.cur.Control)
+            ' Back on the part values, one part is removed; the last one cannot be.
+            Click(frm.btnBack)
+            Dim edit As PartValEdit = Page(Of PartValEdit)(frm)
+            edit.fxgPartVal.Select(2, 1)
+            edit.mnuRemovePartRow.PerformClick()
+            edit.fxgPartVal.Select(1, 2)
+            Assert.Equal(1, frm.er.DataSource.VarCount)
+            Assert.False(edit.mnuRemovePartRow.Enabled)
         End Using
     End Sub
 
