@@ -63,8 +63,8 @@ Public Class ExtPropValues
 
         UpdateView()
 
-        ' Props must hold at least one row, or this lookup fails.
-        OnPropRowSelected(Report.ext.Props(0)._idProp)
+        ' With no extension property there are no values to show.
+        If Report.ext.Props.Count > 0 Then OnPropRowSelected(Report.ext.Props(0)._idProp)
     End Sub
 
     Public Overridable Sub UpdateView()

@@ -74,7 +74,8 @@ Public Class WizExtValueStep
     ''' not exceed ExtMaxVariants.
     ''' </summary>
     Public Overrides Function Validate(ByVal lm As LogMan) As Boolean
-        Dim vars As Integer = 1
+        ' A Double, so a product past the Integer range is still refused with the warning.
+        Dim vars As Double = 1
         For Each ep As ExtPropSet.PropsRow In Report.ext.Props
             vars *= ep.nExtValCount
         Next

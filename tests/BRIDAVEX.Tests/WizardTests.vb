@@ -359,10 +359,12 @@ Public Class WizardTests
         Assert.Equal({"bpaNoBulkFile"}.Select(Function(k) Singleton(Of LRS).Instance(k, "")), ModalUI.Answered)
 
         Dim rep As New SingleLangEditReport(Core.DbLanguage) With {.DataSource = New MultiInfo, .ext = New ExtPropSet}
+        ' Bound first while there is no extension property.
+        Dim values As New WizExtValueStep With {.Report = rep}
         For i As Integer = 1 To 3
             rep.ext.Props.AddPropsRow(i, 10, "P" & i, 36, True, "", "", "")
         Next
-        Dim values As New WizExtValueStep With {.Report = rep}
+        values.RebindReport()
         Logged.Texts.Clear()
         Assert.True(values.Validate(Logged))
         values.Report.ext.Props(0).nExtValCount = 37
