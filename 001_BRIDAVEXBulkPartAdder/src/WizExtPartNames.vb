@@ -31,7 +31,7 @@ Public Class WizExtPartNames
     Public Overrides Function GetPrevStep(ByVal sht As StepHashTable) As WizardStep
         ' Any answer but Yes returns Nothing instead of the previous step, because leaving this
         ' step discards the variants built here.
-        If MsgBox(Singleton(Of LRS).Instance("bpaConfirmGoBack", "#<bpaConfirmGoBack>"), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, LogMan.strApp) <> MsgBoxResult.Yes Then Return Nothing
+        If MsgBox(Singleton(Of LRS).Instance("bpaConfirmGoBack", "#<bpaConfirmGoBack>"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, LogMan.strApp) <> MsgBoxResult.Yes Then Return Nothing
         Return sht(GetType(WizExtValueStep))
     End Function
 
@@ -73,7 +73,7 @@ Public Class WizExtPartNames
                     pm.ReadFile(fp)
                 End If
             Catch ex As Exception
-
+                BulkPartApp.bpa.Log(ex)
             End Try
             Dim ss As SingleStream
             ' A multi-stream file uses the document's variant index for both the stream and its
@@ -156,8 +156,8 @@ Public Class WizExtPartNames
                     strPattern = strPattern.Replace(s, sca)
                     cnt_loc = cnt_loc \ ext.nExtValCount
                 Next
-                ' This closes the gaps that empty placeholders leave behind.
-                strPattern = strPattern.Replace("  ", " ").Trim
+                ' This closes the gaps that empty placeholders leave behind, however many are side by side.
+                strPattern = Text.RegularExpressions.Regex.Replace(strPattern, " {2,}", " ").Trim
 
                 ' This finds the first free suffix counter. A suffix is taken only when the lookup
                 ' returns "#" for the candidate name and again for that name with the version
