@@ -28,15 +28,16 @@ Public Class VisNavEditor
         End Get
         Set(ByVal Value As SingleLangEditReport)
             er = Value
-            RebindReport()
             ' The data sources are set only on the first assignment, so later reports reuse the
-            ' same shared category tree and any nodes the user has added to it.
+            ' same shared category tree and any nodes the user has added to it. They are set
+            ' before RebindReport, which looks the report's node up in them.
             If repVisNav.DataSource Is Nothing Then
                 repVisNav.DataSource = SingleLangEditReport.cats
             End If
             If ctrVisNav.DataSource Is Nothing Then
                 ctrVisNav.DataSource = repVisNav
             End If
+            RebindReport()
         End Set
     End Property
 
@@ -164,6 +165,8 @@ Public Class VisNavEditor
     End Sub
 
     Private Sub LoadImage()
+        ' The image shown before is released first.
+        DisposeImage()
         If FileServer.FileExists(txtEndImage.Text) Then
             'must read the image value
             pbxEndCat.Image = FileServer.ReadBitmap(txtEndImage.Text)
