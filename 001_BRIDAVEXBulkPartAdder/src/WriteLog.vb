@@ -75,8 +75,9 @@ Public Class WriteLog
 
             Base.FileServer.CreateDirIfNotExist(CustomPartsFolder)
             Dim fd As Document.FileDocument = Nothing
-            ' A copy failure is only logged, and the write below still runs. fd is set only for a
-            ' family of parts on a web file system.
+            ' A copy failure ends the run as failed before any part is written (the outer Catch logs
+            ' it), as the parts would lack their family file. fd is set only for a family of parts
+            ' on a web file system.
             Try 'To copy cfp file
                 If er.Mapping = InputMappingType.FamilyOfParts Then
                     Select Case Base.FileServer.GetFileSystem(CustomPartsFolder)
@@ -93,7 +94,7 @@ Public Class WriteLog
                     End Select
                 End If
             Catch ex As Exception
-                lm.Log(ex, LogMan.LOG_MODE.GUI_FOLLOW_LOG)
+                Throw
             End Try 'To copy cfp file
 
             If er.Mapping = InputMappingType.ExtendExisting Then
