@@ -107,7 +107,10 @@ Public Class WizardTests
 
     <Fact>
     Public Sub AddParts_FromChosenFiles_AsFastenersOfANewCategoryVersion()
+        DBCon.Execute("INSERT INTO Categories (branch, version, guid) VALUES ('Fasteners\Nuts', 10000, '{C2}')")
         Using frm As MainForm = NewWizard()
+            ' A category that is gone from the database by the time it is chosen.
+            DBCon.Execute("DELETE FROM Categories WHERE branch = 'Fasteners\Nuts'")
             ' The files the file dialog gave, as the file page hands them to the data.
             frm.er.DataSource.LoadVars({PartFile("bolt_m6"), PartFile("bolt_m8")})
             Click(frm.btnNext)
@@ -117,6 +120,10 @@ Public Class WizardTests
             Click(frm.btnNext)
             ModalUI.AnswerMessageBox(DialogResult.Yes)
             Page(Of CatPropEditor)(frm).ctrCatEdit.SelectNode("Fasteners\Bolts")
+            Page(Of CatPropEditor)(frm).ctrCatEdit.SelectNode("Fasteners\Nuts")
+            Assert.Single(Logged.Texts)
+            Assert.True(Page(Of CatPropEditor)(frm).UpdateReport(False))
+            Assert.Equal("Fasteners\Bolts", frm.er.rowHeader.strCatBranch)
             Assert.True(frm.er.CheckMyCatVer(frm))
             frm.er.Props.FindBy_idProp(frm.er.DataSource.AddChar().idProp).strName = "Pitch"
             Click(frm.btnNext)
@@ -325,6 +332,14 @@ Public Class WizardTests
             Next
             Click(frm.btnNext)
             Assert.IsType(Of WriteLog)(frm.cur.Control)
+            ' Back on the part values, one part is removed; the last one cannot be.
+            Click(frm.btnBack)
+            Dim edit As PartValEdit = Page(Of PartValEdit)(frm)
+            edit.fxgPartVal.Select(2, 1)
+            edit.mnuRemovePartRow.PerformClick()
+            edit.fxgPartVal.Select(1, 2)
+            Assert.Equal(1, frm.er.DataSource.VarCount)
+            Assert.False(edit.mnuRemovePartRow.Enabled)
         End Using
     End Sub
 
@@ -358,10 +373,12 @@ Public Class WizardTests
         Assert.Equal({"bpaNoBulkFile"}.Select(Function(k) Singleton(Of LRS).Instance(k, "")), ModalUI.Answered)
 
         Dim rep As New SingleLangEditReport(Core.DbLanguage) With {.DataSource = New MultiInfo, .ext = New ExtPropSet}
+        ' Bound first while there is no extension property.
+        Dim values As New WizExtValueStep With {.Report = rep}
         For i As Integer = 1 To 3
             rep.ext.Props.AddPropsRow(i, 10, "P" & i, 36, True, "", "", "")
         Next
-        Dim values As New WizExtValueStep With {.Report = rep}
+        values.RebindReport()
         Logged.Texts.Clear()
         Assert.True(values.Validate(Logged))
         values.Report.ext.Props(0).nExtValCount = 37
