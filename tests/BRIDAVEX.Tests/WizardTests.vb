@@ -101,6 +101,7 @@ Public Class WizardTests
                 DBCon.Execute("INSERT INTO Documents (id_cat, filepath, partname) VALUES (1, @p0, @p1)", v.strOutputPath, "Bolt " & v.idVar)
             Next
             m_Docs = DBCon.Table("SELECT id_doc FROM Documents ORDER BY id_doc").Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))).ToArray()
+            er.Dispose()
         End If
         Return m_Docs
     End Function
@@ -384,6 +385,7 @@ Public Class WizardTests
         values.Report.ext.Props(0).nExtValCount = 37
         Assert.False(values.Validate(Logged))
         Assert.StartsWith(Singleton(Of LRS).Instance("bpaExtTooManyVariants", ""), Logged.Texts.Single())
+        rep.Dispose()
     End Sub
 
     <Fact>
@@ -427,6 +429,7 @@ Public Class WizardTests
             tree.SelectedNode.EndEdit(False)
             Assert.Equal("Specials\Hex", CType(tree.Nodes(1).Nodes(0), CatNode).CatBranch)
         End Using
+        cat.Report.Dispose()
     End Sub
 
     ''' <summary>An .xlsx file whose first sheet holds <paramref name="rows"/> as text cells.</summary>
