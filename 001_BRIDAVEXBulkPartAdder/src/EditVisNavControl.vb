@@ -154,6 +154,9 @@ Public Class EditVisNavControl
             mnuRenameNode.Enabled = If(SelectedVisualNode Is Nothing OrElse Not VisNavHelper.IsUserNode(SelectedVisualNode.VNC), False, True)
             btnChangePic.Enabled = If(SelectedVisualNode Is Nothing OrElse Not VisNavHelper.IsUserNode(SelectedVisualNode.VNC), False, True)
             mnuChangePic.Enabled = If(SelectedVisualNode Is Nothing OrElse Not VisNavHelper.IsUserNode(SelectedVisualNode.VNC), False, True)
+            ' A click on the selected tile starts a label edit only where it may be renamed: Mono's list view
+            ' fails inside that click when OnBeforeLabelEdit cancels the edit, which ends the wizard.
+            lvLevel.LabelEdit = mnuRenameNode.Enabled
         Catch ex As Exception
         End Try
 

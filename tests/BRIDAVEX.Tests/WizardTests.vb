@@ -136,6 +136,10 @@ Public Class WizardTests
             Next
             Click(frm.btnNext)
             Assert.IsType(Of VisNavEditor)(frm.cur.Control)
+            ' A standard tile, selected, is not renamed by a click on it.
+            Dim nav As EditVisNavControl = Page(Of VisNavEditor)(frm).ctrVisNav
+            nav.lvLevel.Items(0).Selected = True
+            Assert.False(nav.lvLevel.LabelEdit)
             Click(frm.btnNext)
             Assert.True(frm.btnFinish.Enabled)
             Click(frm.btnFinish)
