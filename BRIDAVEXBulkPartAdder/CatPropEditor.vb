@@ -194,7 +194,7 @@ Public Class CatPropEditor
 		UpdateReport(False)
 		Dim idNew As Integer = er.DataSource.AddChar.idProp
 		Report.Props.FindBy_idProp(idNew).strName = _
-			Singleton(Of LRS).Instance("strCharactrisistic", "#<strCharactrisistic>") & " " & CStr(idNew - 10 + 1)
+			Singleton(Of LRS).Instance("strCharactrisistic", "#<strCharactrisistic>") & " " & CStr(idNew - PROP_CLASS.PCLS_SPECIFIC + 1)
 		' PropSelected turns this back on once a deletable property is selected.
 		cmdDeleteProp.Enabled = False
 	End Sub
@@ -203,7 +203,7 @@ Public Class CatPropEditor
 		UpdateReport(False)
 		Dim idNew As Integer = er.DataSource.AddCustom.idProp
 		Report.Props.FindBy_idProp(idNew).strName = _
-			Singleton(Of LRS).Instance("strCustom", "#<strCustom>") & " " & CStr(idNew - 400 + 1)
+			Singleton(Of LRS).Instance("strCustom", "#<strCustom>") & " " & CStr(idNew - PROP_CLASS.PCLS_CUSTOM + 1)
 		cmdDeleteProp.Enabled = False
 	End Sub
 
@@ -293,7 +293,7 @@ Public Class CatPropEditor
 
 	Private Sub txtVersion_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtVersion.KeyPress
 		' Enter applies the version the same way leaving the field does.
-		If CStr(e.KeyChar) = Chr(&HD) Then ' catch Enter key ?!!!
+		If e.KeyChar = ControlChars.Cr Then ' catch Enter key ?!!!
 			txtVersion_Leave(sender, e)
 		End If
 	End Sub

@@ -36,7 +36,7 @@ Public Class CatTreeEditor
                 Next
             Loop While (bAddingFound)
 
-            Dim ncn As New CatNode(sNewName, "", -1, Streams.Guids.EMPTY_GUID, 0, 0, 0) ' title, spec, idx, dbid, catid, normid, level
+            Dim ncn As New CatNode(sNewName, "", -1, Streams.Guids.EMPTY_GUID, NORM_ID.NORM_NONE, CATALOG_ID.STANDARD, 0)
             ncn.Tag = "my"
 
             ncn.ForeColor = Color.Green
@@ -206,7 +206,7 @@ Public Class CatTreeEditor
             'Re-setting...
             children.Remove(e.Node)
 
-            Dim cn As New CatNode(e.Label, "", -1, Streams.Guids.EMPTY_GUID, 0, 0, 0)
+            Dim cn As New CatNode(e.Label, "", -1, Streams.Guids.EMPTY_GUID, NORM_ID.NORM_NONE, CATALOG_ID.STANDARD, 0)
             For Each child As TreeNode In e.Node.Nodes.Cast(Of TreeNode).ToArray()
                 child.Remove()
                 cn.Nodes.Add(child)

@@ -356,7 +356,7 @@ Partial Public Class EditPropGrid
                     End If
 
                     Select Case CType(SelectedProp._nPropClass, PROP_CLASS)
-                        Case PROP_CLASS.PC_NUM To CType(40, PROP_CLASS)
+                        Case PROP_CLASS.PC_NUM To PROP_CLASS.PC_ENUM
 
                             '** tratta caratteri di definizione **
                             'controlla se e' un carattere di definizione

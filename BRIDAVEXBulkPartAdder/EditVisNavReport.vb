@@ -44,7 +44,7 @@ Public Class EditVisNavReport
     End Function
 
     Public Function AddUserNode(ByVal vnc As String) As Document.VisNavSet.VisualNodeRow
-        Return AddNodeRow(-1, vnc, 0, AddNormRow(0), Nothing)
+        Return AddNodeRow(-1, vnc, 0, AddNormRow(NORM_ID.NORM_NONE), Nothing)
     End Function
 
     ''' <summary>

@@ -73,7 +73,7 @@ Public Class MultiInfo
                 ' Any stored text that CInt cannot convert reads as catalog 0.
                 Return CInt(Me.rowHeader.strCatalog)
             Catch
-                Return 0
+                Return CADTeam.Common.Streams.CATALOG_ID.STANDARD
             End Try
         End Get
         Set(ByVal value As CADTeam.Common.Streams.CATALOG_ID)
@@ -87,7 +87,7 @@ Public Class MultiInfo
                 ' An unparsable norm string reads as 0.
                 Return CADTeam.Common.Streams.StreamHeader.NormFromString(Me.rowHeader.strNorm)
             Catch
-                Return 0
+                Return CADTeam.Common.Streams.NORM_ID.NORM_NONE
             End Try
         End Get
         Set(ByVal value As CADTeam.Common.Streams.NORM_ID)
@@ -312,7 +312,7 @@ Public Class MultiInfo
             ' Enum.GetValues list members in the same order, so the index of the name in one
             ' array picks the value in the other. A name that is not in BC_CLASS makes IndexOf
             ' return -1, and the indexing then throws.
-            If fp Is Nothing Then Return 0 Else Return CType([Enum].GetValues(GetType(CADTeam.Common.Streams.BCStream.BC_CLASS)), Integer())(Array.IndexOf([Enum].GetNames(GetType(CADTeam.Common.Streams.BCStream.BC_CLASS)), fp.strVal))
+            If fp Is Nothing Then Return CADTeam.Common.Streams.BCStream.BC_CLASS.BC_NONE Else Return CType([Enum].GetValues(GetType(CADTeam.Common.Streams.BCStream.BC_CLASS)), Integer())(Array.IndexOf([Enum].GetNames(GetType(CADTeam.Common.Streams.BCStream.BC_CLASS)), fp.strVal))
         End Get
     End Property
 
@@ -463,13 +463,13 @@ Public Class MultiInfo
         Me.ClearProps(CADTeam.Common.Streams.PROP_CLASS.PCLS_VARIABLE)
         ' Class 40 counts as a characteristic class together with specific, variant and
         ' variable. It is cleared and copied the same way.
-        Me.ClearProps(CType(40, CADTeam.Common.Streams.PROP_CLASS))
+        Me.ClearProps(CADTeam.Common.Streams.PROP_CLASS.PC_OPTION_PROP)
         'copy props
         For Each [pr] As [BRIDAVEX].Base.I_SMAPProperty In cat.Props
             If pr.SmapType = CADTeam.Common.Streams.PROP_CLASS.PCLS_SPECIFIC Or _
                pr.SmapType = CADTeam.Common.Streams.PROP_CLASS.PCLS_VARIANT Or _
                pr.SmapType = CADTeam.Common.Streams.PROP_CLASS.PCLS_VARIABLE Or _
-               pr.SmapType = CType(40, CADTeam.Common.Streams.PROP_CLASS) Then
+               pr.SmapType = CADTeam.Common.Streams.PROP_CLASS.PC_OPTION_PROP Then
                 BRIDAVEX.Base.DB.DBProp.AddPropLangNames(pr)
                 Dim prd As MultiInfoSet.PropDefRow = Me.PropDef.AddPropDefRow(Me.GetNewPropID, pr.SmapType, CADTeam.Common.Streams.UnitMan.UnitClassToString(pr.UnitClass), CADTeam.Common.Streams.UnitMan.UnitToString(pr.UnitClass, pr.Unit), pr.Variable, "", pr.GUIDProp, "", CType(pr.Flags, CADTeam.Common.Streams.PROP_FLAG))
                 ' "#" in the catalog stands for no variable name.
@@ -490,7 +490,7 @@ Public Class MultiInfo
 
     Public Function AddChar() As MultiInfoSet.PropDefRow
         'assign new prop
-        Me.PropDef.DefaultView.RowFilter = "nPropClass >= " & CADTeam.Common.Streams.PROP_CLASS.PCLS_SPECIFIC & " AND nPropClass <= " & CType(40, CADTeam.Common.Streams.PROP_CLASS)
+        Me.PropDef.DefaultView.RowFilter = "nPropClass >= " & CADTeam.Common.Streams.PROP_CLASS.PCLS_SPECIFIC & " AND nPropClass <= " & CADTeam.Common.Streams.PROP_CLASS.PC_OPTION_PROP
         Me.PropDef.DefaultView.Sort = "idProp DESC"
         Dim nID As Integer = CADTeam.Common.Streams.PROP_CLASS.PCLS_SPECIFIC
         If Me.PropDef.DefaultView.Count > 0 Then
@@ -536,7 +536,7 @@ Public Class MultiInfo
 
     Public ReadOnly Property CharCount() As Integer
         Get
-            Me.PropDef.DefaultView.RowFilter = "nPropClass >= " & CADTeam.Common.Streams.PROP_CLASS.PCLS_SPECIFIC & " AND nPropClass <= " & CType(40, CADTeam.Common.Streams.PROP_CLASS)
+            Me.PropDef.DefaultView.RowFilter = "nPropClass >= " & CADTeam.Common.Streams.PROP_CLASS.PCLS_SPECIFIC & " AND nPropClass <= " & CADTeam.Common.Streams.PROP_CLASS.PC_OPTION_PROP
             Return Me.PropDef.DefaultView.Count
         End Get
     End Property
@@ -670,7 +670,7 @@ Public Class MultiInfo
         For Each fid As CADTeam.Common.Streams.FILE_ID In [BRIDAVEX].Document.PropMan.StdProps
             ' Standard file props use ids 300 + FILE_ID and CAD props use 350 + CAD_ID.
             ' ReadFileProps and ToFileProps look them up the same way.
-            Dim pdr As MultiInfoSet.PropDefRow = Me.PropDef.AddPropDefRow(300 + fid, CADTeam.Common.Streams.PROP_CLASS.PCLS_FILEPROPS, CADTeam.Common.Streams.UnitMan.UnitClassToString(CADTeam.Common.Streams.UNIT_CLASS.UCLS_CADDISTANCE), "", "", "", "", "", 0)
+            Dim pdr As MultiInfoSet.PropDefRow = Me.PropDef.AddPropDefRow(CADTeam.Common.Streams.PROP_CLASS.PCLS_FILEPROPS + fid, CADTeam.Common.Streams.PROP_CLASS.PCLS_FILEPROPS, CADTeam.Common.Streams.UnitMan.UnitClassToString(CADTeam.Common.Streams.UNIT_CLASS.UCLS_CADDISTANCE), "", "", "", "", "", 0)
             For Each l As CADTeam.Common.Language In [BRIDAVEX].Base.Settings.SupportedLanguages
                 Me.PropNames.AddPropNamesRow(pdr, Me.LangDef.FindByidLang(l), [BRIDAVEX].Document.PropMan.StdName(fid))
             Next
@@ -679,7 +679,7 @@ Public Class MultiInfo
         'assign cad props
         Me.ClearProps(CADTeam.Common.Streams.PROP_CLASS.PCLS_CADPROPS)
         For Each cid As CADTeam.Common.Streams.CAD_ID In [BRIDAVEX].Document.PropMan.CadProps
-            Dim pdr As MultiInfoSet.PropDefRow = Me.PropDef.AddPropDefRow(350 + cid, CADTeam.Common.Streams.PROP_CLASS.PCLS_CADPROPS, CADTeam.Common.Streams.UnitMan.UnitClassToString(CADTeam.Common.Streams.UNIT_CLASS.UCLS_CADDISTANCE), "", "", "", "", "", 0)
+            Dim pdr As MultiInfoSet.PropDefRow = Me.PropDef.AddPropDefRow(CADTeam.Common.Streams.PROP_CLASS.PCLS_CADPROPS + cid, CADTeam.Common.Streams.PROP_CLASS.PCLS_CADPROPS, CADTeam.Common.Streams.UnitMan.UnitClassToString(CADTeam.Common.Streams.UNIT_CLASS.UCLS_CADDISTANCE), "", "", "", "", "", 0)
             For Each l As CADTeam.Common.Language In [BRIDAVEX].Base.Settings.SupportedLanguages
                 Me.PropNames.AddPropNamesRow(pdr, Me.LangDef.FindByidLang(l), [BRIDAVEX].Document.PropMan.CadName(cid))
             Next
@@ -718,7 +718,7 @@ Public Class MultiInfo
         For Each stid As CADTeam.Common.Streams.FILE_ID In [BRIDAVEX].Document.PropMan.StdProps
             ' File props use ids 300 + FILE_ID and CAD props use 350 + CAD_ID, the same as in
             ' LoadFileProps. Variants with no stored value keep what the source file had.
-            Dim pv As MultiInfoSet.PropValsRow = Me.PropVals.FindByidPropidVar(300 + stid, idVar)
+            Dim pv As MultiInfoSet.PropValsRow = Me.PropVals.FindByidPropidVar(CADTeam.Common.Streams.PROP_CLASS.PCLS_FILEPROPS + stid, idVar)
             If Not pv Is Nothing Then
                 pm.NewStd(stid, pv.strVal)
             End If
@@ -731,7 +731,7 @@ Public Class MultiInfo
             If (BRIDAVEX.Base.Settings.TargetPlatform = BRIDAVEX.Base.Settings.eTargetPlatform.Edmt And cid <> CADTeam.Common.Streams.CAD_ID.CAD_MDL_MATERIAL) Then
                 pm.NewCad(cid, "")
             End If
-            Dim pv As MultiInfoSet.PropValsRow = Me.PropVals.FindByidPropidVar(350 + cid, idVar)
+            Dim pv As MultiInfoSet.PropValsRow = Me.PropVals.FindByidPropidVar(CADTeam.Common.Streams.PROP_CLASS.PCLS_CADPROPS + cid, idVar)
             If Not pv Is Nothing Then
                 pm.NewCad(cid, pv.strVal)
             End If
@@ -783,7 +783,7 @@ Public Class MultiInfo
         For Each stid As CADTeam.Common.Streams.FILE_ID In [BRIDAVEX].Document.PropMan.StdProps
             Try
                 'find prop with proper class and beahvior
-                Me.PropVals.AddPropValsRow(Me.PropDef.FindByidProp(300 + stid), vdr, pm.Std(stid))
+                Me.PropVals.AddPropValsRow(Me.PropDef.FindByidProp(CADTeam.Common.Streams.PROP_CLASS.PCLS_FILEPROPS + stid), vdr, pm.Std(stid))
             Catch ex As Exception
 
             End Try
@@ -793,7 +793,7 @@ Public Class MultiInfo
         For Each cid As CADTeam.Common.Streams.CAD_ID In [BRIDAVEX].Document.PropMan.CadProps
             Try
                 'find prop with proper class and beahvior
-                Me.PropVals.AddPropValsRow(Me.PropDef.FindByidProp(350 + cid), vdr, pm.Cad(cid))
+                Me.PropVals.AddPropValsRow(Me.PropDef.FindByidProp(CADTeam.Common.Streams.PROP_CLASS.PCLS_CADPROPS + cid), vdr, pm.Cad(cid))
             Catch ex As Exception
 
             End Try

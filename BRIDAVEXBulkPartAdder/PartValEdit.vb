@@ -32,7 +32,7 @@ Public Class PartValEdit
                 grCol.ComboList = "|" + String.Join("|", CadServer.CADMan.GetMaterialList(True))
             End If
         Next
-        Me.btnShowHelp.Enabled = Report.DataSource.FeatureType <> 0
+        Me.btnShowHelp.Enabled = Report.DataSource.FeatureType <> MultiInfo.FEATURE_TYPE.COMMON
     End Sub
 
     Public Property Report As SingleLangEditReport Implements I_SingleLangConsumer.Report

@@ -283,7 +283,7 @@ Public Class VisNavEditor
                     FileServer.ValidatePathPart(txtPreviewCode.Text, Language.English, 0, 1, True)
                 End If
             Catch ex As Exception
-                BulkPartApp.bpa.Log(Singleton(Of LRS).Instance("peInvalidPreviewCode", "#<peInvalidPreviewCode>") & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, CType(15, LogMan.LOG_MODE))
+                BulkPartApp.bpa.Log(Singleton(Of LRS).Instance("peInvalidPreviewCode", "#<peInvalidPreviewCode>") & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, LogMan.LOG_MODE.ALL)
                 txtPreviewCode.Text = Me.er.rowHeader.strPreviewCode
             End Try
         End If

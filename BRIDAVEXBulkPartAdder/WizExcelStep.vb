@@ -34,7 +34,7 @@ Public Class WizExcelStep
         ' refuses to load by returning False.
         If Not ExcelControl.LoadExcel Then
             parent.Activate()
-            BulkPartApp.bpa.Log(Singleton(Of LRS).Instance("bpaNoExcelSheetSelected", "#<bpaNoExcelSheetSelected>"), vbExclamation, 15)
+            BulkPartApp.bpa.Log(Singleton(Of LRS).Instance("bpaNoExcelSheetSelected", "#<bpaNoExcelSheetSelected>"), vbExclamation, LogMan.LOG_MODE.ALL)
             Return False
         Else
             Return True

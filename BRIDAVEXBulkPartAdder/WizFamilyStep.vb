@@ -38,7 +38,7 @@ Public Class WizFamilyStep
     Public Overrides Function Validate(ByVal lm As LogMan) As Boolean
         ' A family master must be chosen before the family information is read.
         If FamilyControl.txtMaster.Text.Length = 0 Then
-            lm.Log(Singleton(Of LRS).Instance("bpaSelectFamilyMaster", "#<bpaSelectFamilyMaster>"), vbInformation, 15, Nothing)
+            lm.Log(Singleton(Of LRS).Instance("bpaSelectFamilyMaster", "#<bpaSelectFamilyMaster>"), vbInformation, LogMan.LOG_MODE.ALL, Nothing)
             Return False
         End If
         ' The family is read only while its status is unchecked, so later validations reuse the
@@ -50,10 +50,10 @@ Public Class WizFamilyStep
             Case FamilyOptions.FAM_STATUS.OK
                 Return True
             Case FamilyOptions.FAM_STATUS.NOT_UPTODATE
-                lm.Log(Singleton(Of LRS).Instance("bpaFamilyMemberStatus", "#<bpaFamilyMemberStatus>"), vbExclamation, 15, Nothing)
+                lm.Log(Singleton(Of LRS).Instance("bpaFamilyMemberStatus", "#<bpaFamilyMemberStatus>"), vbExclamation, LogMan.LOG_MODE.ALL, Nothing)
                 Return False
             Case FamilyOptions.FAM_STATUS.NO_CHECKED
-                lm.Log(Singleton(Of LRS).Instance("bpaFamilyMemberNotSelected", "#<bpaFamilyMemberNotSelected>"), vbExclamation, 15, Nothing)
+                lm.Log(Singleton(Of LRS).Instance("bpaFamilyMemberNotSelected", "#<bpaFamilyMemberNotSelected>"), vbExclamation, LogMan.LOG_MODE.ALL, Nothing)
                 Return False
         End Select
     End Function

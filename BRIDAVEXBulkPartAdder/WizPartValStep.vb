@@ -58,13 +58,13 @@ Public Class WizPartValStep
                 Dim posInvalidPathChar As Integer = FileServer.IsValidPathPart(row.strFileName, Settings.DefaultLanguage)
                 If posInvalidPathChar >= 0 Then
                     lm.Log(Singleton(Of LRS).Instance("strInvalidPathChar", "#<strInvalidPathChar>") & ": '" & row.strFileName(posInvalidPathChar) &
-                        "'" & vbCrLf & vbCrLf & row.strFileName, vbExclamation, 15, Nothing)
+                        "'" & vbCrLf & vbCrLf & row.strFileName, vbExclamation, LogMan.LOG_MODE.ALL, Nothing)
                     Return False
                 End If
             Else
                 Dim tmpFullPath As String = Nothing
                 If (Not FileServer.IsValidPath(row.strFileName, Settings.DefaultLanguage, tmpFullPath, 0, 0)) Then
-                    lm.Log(Singleton(Of LRS).Instance("strInvalidPathChar", "#<strInvalidPathChar>") & vbCrLf & vbCrLf & row.strFileName, vbExclamation, 15, Nothing)
+                    lm.Log(Singleton(Of LRS).Instance("strInvalidPathChar", "#<strInvalidPathChar>") & vbCrLf & vbCrLf & row.strFileName, vbExclamation, LogMan.LOG_MODE.ALL, Nothing)
                     Return False
                 End If
             End If
@@ -72,14 +72,14 @@ Public Class WizPartValStep
             ' The extension comparison ignores case, so "a.PRT" matches a VarDef path ending in
             ' ".prt".
             If Not FileServer.GetExtensionName(row.strFileName).Equals(FileServer.GetExtensionName(Report.DataSource.VarDef.FirstOrDefault.strPath), StringComparison.InvariantCultureIgnoreCase) Then
-                lm.Log(Singleton(Of LRS).Instance("bpaFileNameExtensionMismatch", "#<bpaFileNameExtensionMismatch>") & vbCrLf & vbCrLf & row.strFileName, vbExclamation, 15, Nothing)
+                lm.Log(Singleton(Of LRS).Instance("bpaFileNameExtensionMismatch", "#<bpaFileNameExtensionMismatch>") & vbCrLf & vbCrLf & row.strFileName, vbExclamation, LogMan.LOG_MODE.ALL, Nothing)
                 Return False
             End If
             ' File names are compared case-insensitively, so "Bolt.prt" and "bolt.PRT" count as a
             ' duplicate.
             Dim key As String = row.strFileName.ToLowerInvariant()
             If parts.ContainsKey(key) Then
-                lm.Log(Singleton(Of LRS).Instance("bpaFileNamesNotUnique", "#<bpaFileNamesNotUnique>") & vbCrLf & vbCrLf & row.strFileName, vbExclamation, 15, Nothing)
+                lm.Log(Singleton(Of LRS).Instance("bpaFileNamesNotUnique", "#<bpaFileNamesNotUnique>") & vbCrLf & vbCrLf & row.strFileName, vbExclamation, LogMan.LOG_MODE.ALL, Nothing)
                 Return False
             End If
             parts.Add(key, row.strFileName)

@@ -358,7 +358,7 @@ Public Class SingleLangEditReport
             Return row
         End If
         'Multiple instances of a custom property are not allowed
-        dv.RowFilter = "strName='" & name.Replace("'", "''") & "' AND _nPropClass<=" & CStr(40)
+        dv.RowFilter = "strName='" & name.Replace("'", "''") & "' AND _nPropClass<=" & CStr(PROP_CLASS.PC_OPTION_PROP)
         If dv.Count = 1 Then
             Dim row As SingleLangEditSet.PropsRow = dv(0).Row
             dv.Dispose()
