@@ -129,7 +129,7 @@ Public Class EditPartGrid
       If propRow Is Nothing Then
        propclass = SingleLangEditReport.GetPropClass(dc.Name)
       Else
-       propclass = CType(CShort(propRow._nPropClass), PROP_CLASS)
+       propclass = CType(propRow._nPropClass, PROP_CLASS)
       End If
       If Me.m_ShowAllProps Then
        dc.Visible = True

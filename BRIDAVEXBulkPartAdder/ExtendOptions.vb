@@ -35,8 +35,6 @@ Partial Public Class ExtendOptions
     Protected docRep As TableReport
     Protected stdDocs As MultiDocArray
 
-    Private docAttrs() As DOCATTRIB
-
     Public Sub RebindReport() Implements I_SingleLangConsumer.RebindReport
 
         ' Each source is assigned only while still Nothing, so repeated rebinds keep existing

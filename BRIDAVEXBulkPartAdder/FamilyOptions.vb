@@ -160,7 +160,6 @@ Public Class FamilyOptions
             If fi Is Nothing Then Return FAM_STATUS.UNCHECKED
             Dim atLeastOneChecked As Boolean = False
             For m As Integer = 0 To fi.Members.Length - 1
-                Dim fli As New ListViewItem
                 If Me.IsChecked(m) Then
                     atLeastOneChecked = True
                     ' The first checked member that is not OK decides the result, and the rest are

@@ -471,7 +471,7 @@ Public Class MultiInfo
                pr.SmapType = CADTeam.Common.Streams.PROP_CLASS.PCLS_VARIABLE Or _
                pr.SmapType = CADTeam.Common.Streams.PROP_CLASS.PC_OPTION_PROP Then
                 BRIDAVEX.Base.DB.DBProp.AddPropLangNames(pr)
-                Dim prd As MultiInfoSet.PropDefRow = Me.PropDef.AddPropDefRow(Me.GetNewPropID, pr.SmapType, CADTeam.Common.Streams.UnitMan.UnitClassToString(pr.UnitClass), CADTeam.Common.Streams.UnitMan.UnitToString(pr.UnitClass, pr.Unit), pr.Variable, "", pr.GUIDProp, "", CType(pr.Flags, CADTeam.Common.Streams.PROP_FLAG))
+                Dim prd As MultiInfoSet.PropDefRow = Me.PropDef.AddPropDefRow(Me.GetNewPropID, pr.SmapType, CADTeam.Common.Streams.UnitMan.UnitClassToString(pr.UnitClass), CADTeam.Common.Streams.UnitMan.UnitToString(pr.UnitClass, pr.Unit), pr.Variable, "", pr.GUIDProp, "", pr.Flags)
                 ' "#" in the catalog stands for no variable name.
                 If prd.strVariable = "#" Then prd.strVariable = ""
                 For Each l As CADTeam.Common.Language In [BRIDAVEX].Base.Settings.SupportedLanguages
@@ -801,8 +801,7 @@ Public Class MultiInfo
 
         'save the custom prop
         For Each p As Base.PropValTwin In pm
-            ' Only custom properties get through this double negative.
-            If Not p.SmapTyp <> CADTeam.Common.Streams.PROP_CLASS.PCLS_CUSTOM Then
+            If p.SmapTyp = CADTeam.Common.Streams.PROP_CLASS.PCLS_CUSTOM Then
                 If Document.Document.IsReportableProp(p.Name) Then
                     ' Custom properties are matched by their name in the first language. A new
                     ' name creates one custom property with that name in every supported
@@ -1257,9 +1256,9 @@ Public Class MultiInfo
                             If map = InputMappingType.FamilyOfParts Then
                                 'modify FOP links.
                                 Dim masterDoc As [BRIDAVEX].Document.FileDocument = New [BRIDAVEX].Document.FileDocument(targetAsmPath)
-                                Base.Cad.CadServer.CADMan.rvmGetMainLinks(CType(masterDoc, [BRIDAVEX].Base.I_LinkHolder))
+                                Base.Cad.CadServer.CADMan.rvmGetMainLinks(masterDoc)
                                 masterDoc.Links(0) = fopdoc
-                                Base.Cad.CadServer.CADMan.rvmSaveMainLinks(CType(masterDoc, [BRIDAVEX].Base.I_LinkHolder))
+                                Base.Cad.CadServer.CADMan.rvmSaveMainLinks(masterDoc)
                             End If
                             lm.Log("  >> " & strAsmPath)
                             'assign to the var path to out path

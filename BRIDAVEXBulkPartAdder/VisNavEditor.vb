@@ -187,9 +187,9 @@ Public Class VisNavEditor
             If er.Mapping = InputMappingType.ExtendExisting Then
                 Dim doc As StdDocument = CType(er.SourceFiles.Values(0), StdDocument)
                 If doc.StatusID = STATUS.SMAPOK Then
-                    strSource = CType(doc, DBDocument).SourceFP
+                    strSource = doc.SourceFP
                 Else
-                    strSource = CType(doc, FileDocument).FilePath
+                    strSource = doc.FilePath
                 End If
             Else
                 'File preview

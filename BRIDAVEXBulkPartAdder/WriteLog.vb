@@ -78,24 +78,20 @@ Public Class WriteLog
             ' A copy failure ends the run as failed before any part is written (the outer Catch logs
             ' it), as the parts would lack their family file. fd is set only for a family of parts
             ' on a web file system.
-            Try 'To copy cfp file
-                If er.Mapping = InputMappingType.FamilyOfParts Then
-                    Select Case Base.FileServer.GetFileSystem(CustomPartsFolder)
-                        Case Base.FILE_SYSTEM.WEB_FS
-                            ' On the web file system the family file is copied to its local upload
-                            ' path, and links are read from that copy; fd is later saved and
-                            ' uploaded.
-                            fd = New Document.FileDocument(Base.ConnectWebFileMan.GetUploadPath(Me.er.TargetFOP))
-                            'copy fop from to cache and take it from there
-                            Base.FileServer.Copy(er.ParentFOP, fd.FilePath, True)
-                            Base.Cad.CadServer.CADMan.rvmGetMainLinks(fd)
-                        Case Base.FILE_SYSTEM.LOCAL_FS
-                            Base.FileServer.Copy(er.ParentFOP, er.TargetFOP, True)
-                    End Select
-                End If
-            Catch ex As Exception
-                Throw
-            End Try 'To copy cfp file
+            If er.Mapping = InputMappingType.FamilyOfParts Then
+                Select Case Base.FileServer.GetFileSystem(CustomPartsFolder)
+                    Case Base.FILE_SYSTEM.WEB_FS
+                        ' On the web file system the family file is copied to its local upload
+                        ' path, and links are read from that copy; fd is later saved and
+                        ' uploaded.
+                        fd = New Document.FileDocument(Base.ConnectWebFileMan.GetUploadPath(Me.er.TargetFOP))
+                        'copy fop from to cache and take it from there
+                        Base.FileServer.Copy(er.ParentFOP, fd.FilePath, True)
+                        Base.Cad.CadServer.CADMan.rvmGetMainLinks(fd)
+                    Case Base.FILE_SYSTEM.LOCAL_FS
+                        Base.FileServer.Copy(er.ParentFOP, er.TargetFOP, True)
+                End Select
+            End If
 
             If er.Mapping = InputMappingType.ExtendExisting Then
                 'write extend data to xml

@@ -186,7 +186,6 @@ Public Class SingleLangEditReport
     Public Function CheckMyCatVer(ByVal msgParent As IWin32Window) As Boolean
         If MyCatVer Then Return True
         Dim ver As SmapVersion = GetFreeCatVer()
-        Dim b As String = FileServer.TrimSlash(rowHeader.strCatBranch)
         If MessageBox.Show(msgParent, Singleton(Of LRS).Instance("bpaCatVerChangeNeeded1", "#<bpaCatVerChangeNeeded1>") & vbNewLine & vbNewLine & String.Format(Singleton(Of LRS).Instance("bpaCatVerChangeNeeded2", "#<bpaCatVerChangeNeeded2>"), ver.ToString()) & vbNewLine & Singleton(Of LRS).Instance("bpaCatVerChangeNeeded3", "#<bpaCatVerChangeNeeded3>") & vbNewLine, LogMan.strApp, MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Return False
 
         rowHeader.PartVersion = ver.ToString
@@ -251,8 +250,8 @@ Public Class SingleLangEditReport
             'Add custom props from all parts to the applied category
             Try
                 Dim pc As PropMan = New PropMan
-                If d.StatusID = 0 Then 'DBDocument
-                    strFile = DirectCast(d, DBDocument).SourceFP
+                If d.StatusID = STATUS.lsOriginal Then 'DBDocument
+                    strFile = d.SourceFP
                 End If
                 CadServer.CADMan.ReadAllProps(pc, strFile, True, True)
                 For Each pv As PropValTwin In pc
@@ -440,7 +439,7 @@ Public Class SingleLangEditReport
                         ' range; higher numbers are converted to a CAD id in the CAD picture
                         ' range.
                         If Settings.WritePartNameInStandard <= PropCadStart() Then
-                            idprop = PROP_CLASS.PropList_StandardProp + CInt(Settings.WritePartNameInStandard)
+                            idprop = PROP_CLASS.PropList_StandardProp + Settings.WritePartNameInStandard
                         Else
                             idprop = PROP_CLASS.PropList_CADPict + CInt(Core.GetCADID(Settings.WritePartNameInStandard))
                         End If
