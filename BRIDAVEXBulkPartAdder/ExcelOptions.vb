@@ -78,20 +78,19 @@ Public Class ExcelOptions
 
         Next
 
-        Dim row As Integer = 1
+        Dim col As Integer = 1
 
         Dim loadValue As Boolean
-        Dim currRow(nparts - 1) As String
+        Dim colValues(nparts - 1) As String
 
         Dim prop_col As String
         ' Columns 1 to 49 are always read. After that, reading goes on only while the current
-        ' column has a value in some part row, so it stops at the first empty column past 49. Note
-        ' that "row" counts sheet columns and j counts sheet rows.
-        While (row < 50) Or loadValue
+        ' column has a value in some part row, so it stops at the first empty column past 49.
+        While (col < 50) Or loadValue
             loadValue = False
             For j = first To last
-                currRow(j - first) = Trim(sht.Cell(j, row))
-                If Len(currRow(j - first)) > 0 Then
+                colValues(j - first) = Trim(sht.Cell(j, col))
+                If Len(colValues(j - first)) > 0 Then
                     loadValue = True
                 End If
             Next
@@ -102,10 +101,10 @@ Public Class ExcelOptions
                 ' is 1, the box is unchecked or that cell is empty, the column's generated name is
                 ' used instead.
                 If chkPropNames.Checked And first > 1 Then
-                    prop_col = sht.Cell(first - 1, row)
+                    prop_col = sht.Cell(first - 1, col)
                 End If
                 If prop_col.Length = 0 Then
-                    prop_col = Sheet.GetColumnName(row)
+                    prop_col = Sheet.GetColumnName(col)
                 End If
 
                 If Not Report.DataSource.InputMap.Columns.Contains(prop_col) Then
@@ -113,11 +112,11 @@ Public Class ExcelOptions
                 End If
 
                 For i = 0 To nparts - 1
-                    Report.DataSource.InputMap.FindByidVar(i)(prop_col) = currRow(i)
+                    Report.DataSource.InputMap.FindByidVar(i)(prop_col) = colValues(i)
                 Next
 
             End If
-            row = row + 1
+            col = col + 1
         End While
 
 

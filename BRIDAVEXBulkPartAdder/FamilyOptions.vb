@@ -82,27 +82,27 @@ Public Class FamilyOptions
         End If
 
         Dim MasterFile As String = txtMaster.Text
-        Dim nFamilyOptions As Integer
-        Dim me_members() As String
+        Dim nChecked As Integer
+        Dim checkedPaths() As String
 
         Report.ParentFOP = MasterFile
 
-        ' Sized for every member and filled only up to nFamilyOptions, so checked paths stay
+        ' Sized for every member and filled only up to nChecked, so checked paths stay
         ' packed at the front in member order.
-        ReDim me_members(fi.Members.Length - 1)
-        nFamilyOptions = 0
+        ReDim checkedPaths(fi.Members.Length - 1)
+        nChecked = 0
         For m As Integer = 0 To fi.Members.Length - 1
             If (IsChecked(m)) Then
-                me_members(nFamilyOptions) = fi.Members(m).Path
-                nFamilyOptions += 1
+                checkedPaths(nChecked) = fi.Members(m).Path
+                nChecked += 1
             End If
         Next
 
-        Dim rr() As String
-        ' With nothing checked this is ReDim rr(-1), an empty array, and LoadVars gets no paths.
-        ReDim rr(nFamilyOptions - 1)
-        Array.Copy(me_members, rr, nFamilyOptions)
-        Report.DataSource.LoadVars(rr)
+        Dim paths() As String
+        ' With nothing checked this is ReDim paths(-1), an empty array, and LoadVars gets no paths.
+        ReDim paths(nChecked - 1)
+        Array.Copy(checkedPaths, paths, nChecked)
+        Report.DataSource.LoadVars(paths)
         Report.DataSource.InputMap.Clear()
 
         ' Goes backwards so removing a column does not shift the ones still to visit. Only the
@@ -121,18 +121,18 @@ Public Class FamilyOptions
             End If
         Next
 
-        nFamilyOptions = 0
+        nChecked = 0
         For m As Integer = 0 To fi.Members.Length - 1
             If (IsChecked(m)) Then
-                Dim rr2 As MultiInfoSet.InputMapRow = Report.DataSource.InputMap.NewInputMapRow
+                Dim mapRow As MultiInfoSet.InputMapRow = Report.DataSource.InputMap.NewInputMapRow
                 ' idVar counts checked members in the same order as the paths passed to LoadVars,
                 ' so row n matches path n.
-                rr2.idVar = nFamilyOptions
+                mapRow.idVar = nChecked
                 For Each k As String In fi.Members(m).Variables.Keys
-                    rr2.Item(k) = fi.Members(m).Variables(k)
+                    mapRow.Item(k) = fi.Members(m).Variables(k)
                 Next
-                Report.DataSource.InputMap.Rows.Add(rr2)
-                nFamilyOptions += 1
+                Report.DataSource.InputMap.Rows.Add(mapRow)
+                nChecked += 1
             End If
         Next
 

@@ -126,11 +126,10 @@ Partial Public Class ManualOptions
             fileTypes.Add("PWD", Nothing, Nothing, Nothing)
             fileTypes.Add("ASM", Nothing, Nothing, Nothing)
             fileTypes.Add("DFT", Nothing, Nothing, Nothing)
-            ' This local shadows the field, but Add still writes to the field.
-            Dim colFiles As New Collection
+            Dim foundFiles As New Collection
             FileServer.RecurseTree(bd.FileName, True, True,
-                                   colFiles, fileTypes)
-            For Each file As String In colFiles
+                                   foundFiles, fileTypes)
+            For Each file As String In foundFiles
                 Add(file)
             Next
         Catch ex As Exception

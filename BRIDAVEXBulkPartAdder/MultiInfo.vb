@@ -1089,13 +1089,13 @@ Public Class MultiInfo
             If ivar >= 0 AndAlso gsSource.HasStream(strSourceFilePath) Then
                 gsSource.Read(strSourceFilePath)
                 Dim varrs() As DataRow = gsSource.gds.Vars.Select("idVariant=" & ivar.ToString())
-                For varsiz As Integer = 0 To varrs.Count - 1
-                    Dim VariantsRows As CADTeam.Common.Streams.Datasets.GenStreamSet.VarsRow = CType(varrs(varsiz), CADTeam.Common.Streams.Datasets.GenStreamSet.VarsRow)
-                    For partiz = 0 To si.ms.nPartCount - 1
+                For iRow As Integer = 0 To varrs.Count - 1
+                    Dim varRow As CADTeam.Common.Streams.Datasets.GenStreamSet.VarsRow = CType(varrs(iRow), CADTeam.Common.Streams.Datasets.GenStreamSet.VarsRow)
+                    For iPart = 0 To si.ms.nPartCount - 1
                         ' The variable rows of the chosen source variant are copied once for
                         ' every part index from 0 to nPartCount - 1. This is why each part of
                         ' the multi file carries the same variant values.
-                        si.gs.gds.Vars.AddVarsRow(VariantsRows.strVariable, partiz, VariantsRows.nValue, VariantsRows.strUnit)
+                        si.gs.gds.Vars.AddVarsRow(varRow.strVariable, iPart, varRow.nValue, varRow.strUnit)
                     Next
                 Next
 
@@ -1104,10 +1104,10 @@ Public Class MultiInfo
                 ' ten. For example, with cspairs = 2 the systems run 0 to 3 and the ids are
                 ' 1000-1005, 1010-1015, 1020-1025 and 1030-1035.
                 Dim thrrs() As DataRow = gsSource.gds.Threads.Select("idVariant=" & ivar.ToString())
-                For thrsiz As Integer = 0 To thrrs.Count - 1
-                    Dim ThreadsRows As CADTeam.Common.Streams.Datasets.GenStreamSet.ThreadsRow = CType(thrrs(thrsiz), CADTeam.Common.Streams.Datasets.GenStreamSet.ThreadsRow)
-                    For partiz = 0 To si.ms.nPartCount - 1
-                        si.gs.gds.Threads.AddThreadsRow(partiz, ThreadsRows.strFeature, ThreadsRows.strValue)
+                For iRow As Integer = 0 To thrrs.Count - 1
+                    Dim threadRow As CADTeam.Common.Streams.Datasets.GenStreamSet.ThreadsRow = CType(thrrs(iRow), CADTeam.Common.Streams.Datasets.GenStreamSet.ThreadsRow)
+                    For iPart = 0 To si.ms.nPartCount - 1
+                        si.gs.gds.Threads.AddThreadsRow(iPart, threadRow.strFeature, threadRow.strValue)
                     Next
                 Next
             End If
@@ -1135,13 +1135,13 @@ Public Class MultiInfo
                     ' rows are copied to the other parts.
                     If Not bc.IsSingle Then bc = bc.Separate(ivar)
                     Dim varrs() As DataRow = bc.bcs.Var.Select()
-                    For varsiz As Integer = 0 To varrs.Count - 1
-                        Dim VariantsRows As CADTeam.Common.Streams.Datasets.BCDataSet.VarRow = CType(varrs(varsiz), CADTeam.Common.Streams.Datasets.BCDataSet.VarRow)
+                    For iRow As Integer = 0 To varrs.Count - 1
+                        Dim varRow As CADTeam.Common.Streams.Datasets.BCDataSet.VarRow = CType(varrs(iRow), CADTeam.Common.Streams.Datasets.BCDataSet.VarRow)
                         ' After Separate the stream holds only part 0, so rows are added for
                         ' parts 1 and up. For example, with nPartCount = 3 the rows are copied
                         ' to parts 1 and 2.
-                        For partiz = 1 To si.ms.nPartCount - 1
-                            bc.bcs.Var.AddVarRow(partiz, VariantsRows.idAttr, VariantsRows.strVal, VariantsRows.numVal, VariantsRows.nValFormat, VariantsRows.nUnit)
+                        For iPart = 1 To si.ms.nPartCount - 1
+                            bc.bcs.Var.AddVarRow(iPart, varRow.idAttr, varRow.strVal, varRow.numVal, varRow.nValFormat, varRow.nUnit)
                         Next
                     Next
                     bc.Write(strWriteFilePath)
@@ -1158,10 +1158,10 @@ Public Class MultiInfo
                     Piping.Read(strSourceFilePath)
                     If Not Piping.IsSingle Then Piping = Piping.Separate(ivar)
                     Dim varrs() As DataRow = Piping.pps.Var.Select()
-                    For varsiz As Integer = 0 To varrs.Count - 1
-                        Dim VariantsRows As CADTeam.Common.Streams.Datasets.PipingStreamSet.VarRow = CType(varrs(varsiz), CADTeam.Common.Streams.Datasets.PipingStreamSet.VarRow)
-                        For partiz = 1 To si.ms.nPartCount - 1
-                            Piping.pps.Var.AddVarRow(partiz, VariantsRows.iCS, VariantsRows.strAttr, VariantsRows.strVal, VariantsRows.numVal, VariantsRows.nValFormat)
+                    For iRow As Integer = 0 To varrs.Count - 1
+                        Dim varRow As CADTeam.Common.Streams.Datasets.PipingStreamSet.VarRow = CType(varrs(iRow), CADTeam.Common.Streams.Datasets.PipingStreamSet.VarRow)
+                        For iPart = 1 To si.ms.nPartCount - 1
+                            Piping.pps.Var.AddVarRow(iPart, varRow.iCS, varRow.strAttr, varRow.strVal, varRow.numVal, varRow.nValFormat)
                         Next
                     Next
                     Piping.Write(strWriteFilePath)

@@ -87,7 +87,7 @@ Public Class WizExtPartNames
                 Case Else
                     Throw New InvalidSmapInfoException(fileName)
             End Select
-            Dim cnt2 As Integer = 0
+            Dim nSuffix As Integer = 0
             For j As Integer = 0 To cnt - 1
                 ' The id is unique across files. For example, with cnt 6, file index 2 and j 4,
                 ' the id is 16.
@@ -140,20 +140,20 @@ Public Class WizExtPartNames
                     ' significant digit. It relies on the same Props order used for cnt. For
                     ' example, with counts 3 and 4, j 7 gives 7 \ 4 = 1 and then 3 \ 1 = 3, so
                     ' values (1, 3).
-                    Dim vari As Integer = (j Mod cnt_loc) \ (cnt_loc \ ext.nExtValCount)
-                    Dim sca As String = ""
-                    Dim ev As ExtPropSet.ExtPropValRow = Report.ext.ExtPropVal.FindBy_idProp_idVal(ext._idProp, vari)
-                    If ev IsNot Nothing Then sca = ev.strValue
+                    Dim idVal As Integer = (j Mod cnt_loc) \ (cnt_loc \ ext.nExtValCount)
+                    Dim valText As String = ""
+                    Dim ev As ExtPropSet.ExtPropValRow = Report.ext.ExtPropVal.FindBy_idProp_idVal(ext._idProp, idVal)
+                    If ev IsNot Nothing Then valText = ev.strValue
                     ' A value already taken from the source file is kept. The chosen extension
                     ' value only fills a missing one.
-                    If mi.PropVals.FindByidPropidVar(ext._idProp, vardef.idVar) Is Nothing Then mi.PropVals.AddPropValsRow(mi.PropDef.FindByidProp(ext._idProp), vardef, sca)
+                    If mi.PropVals.FindByidPropidVar(ext._idProp, vardef.idVar) Is Nothing Then mi.PropVals.AddPropValsRow(mi.PropDef.FindByidProp(ext._idProp), vardef, valText)
                     Dim s As String = "[" + ext.strName + "]"
                     ' The name pattern uses the norm code when one is set, and the value text
                     ' otherwise.
                     If (ev IsNot Nothing) AndAlso (Len(ev.strNormCode) > 0) Then
-                        sca = ev.strNormCode
+                        valText = ev.strNormCode
                     End If
-                    strPattern = strPattern.Replace(s, sca)
+                    strPattern = strPattern.Replace(s, valText)
                     cnt_loc = cnt_loc \ ext.nExtValCount
                 Next
                 ' This closes the gaps that empty placeholders leave behind, however many are side by side.
@@ -165,13 +165,13 @@ Public Class WizExtPartNames
                 For Each ldr As MultiInfoSet.LangDefRow In mi.LangDef
                     Dim ldd As LangData = ss.LD(ldr.idLang)
                     Do
-                        Dim strFilename As String = Base.FileServer.GetFileNameWithoutExtension(ldd.strPartFileName()).Replace("_v" + ss.SH.strPartVersion, "") + "_" + Report.GetVarSuffix(cnt2)
+                        Dim strFilename As String = Base.FileServer.GetFileNameWithoutExtension(ldd.strPartFileName()).Replace("_v" + ss.SH.strPartVersion, "") + "_" + Report.GetVarSuffix(nSuffix)
                         If Settings.AddVersion Then strFilename += "_v" + Report.Header(0).partVersion
                         If DB.DBDoc.GetDocFilepathByFilename(strFilename) = "#" Then
                             strFilename += "_v" + Report.Header(0).partVersion
                             If DB.DBDoc.GetDocFilepathByFilename(strFilename) = "#" Then Exit Do
                         End If
-                        cnt2 += 1
+                        nSuffix += 1
                     Loop
                 Next
 
@@ -215,7 +215,7 @@ Public Class WizExtPartNames
                     Else
                         ' The counter found above gives the suffix, after the source version tag
                         ' is removed.
-                        strFilename = Base.FileServer.GetFileNameWithoutExtension(partFile.Replace("_v" + ss.SH.strPartVersion, "")) + "_" + Report.GetVarSuffix(cnt2)
+                        strFilename = Base.FileServer.GetFileNameWithoutExtension(partFile.Replace("_v" + ss.SH.strPartVersion, "")) + "_" + Report.GetVarSuffix(nSuffix)
                     End If
                     ' The extension is always taken from the source file.
                     strFilename = Base.FileServer.AddExtension(strFilename, BRIDAVEX.Base.FileServer.GetExtensionName(fileName))
@@ -223,7 +223,7 @@ Public Class WizExtPartNames
                 Next
                 ' The counter moves on once per variant, so the next variant's search starts past
                 ' this suffix.
-                cnt2 += 1
+                nSuffix += 1
             Next
         Next
         ' Listeners are notified once, after all rows exist.

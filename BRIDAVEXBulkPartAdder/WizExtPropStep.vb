@@ -136,28 +136,28 @@ Public Class WizExtPropStep
                 Case PROP_CLASS.PC_UNIT_PROP, PROP_CLASS.PC_UNIT_VARPROP, PROP_CLASS.PC_SET_PROP, PROP_CLASS.PC_OPTION_PROP
                     If Not sc.Contains(pd.guidProp) Then
                         Dim pr As SingleLangEditSet.PropsRow = Report.Props.FindBy_idProp(pd.idProp)
-                        Dim er As ExtPropSet.PropsRow = Report.ext.Props.FindBy_idProp(pd.idProp)
+                        Dim epr As ExtPropSet.PropsRow = Report.ext.Props.FindBy_idProp(pd.idProp)
                         ' A new property, or one whose name has changed, gets a fresh row. An
                         ' unchanged one only has its class, unit and variable refreshed, so the
                         ' user's other settings on it are kept.
-                        If (er Is Nothing OrElse pr.strName <> er.strName) Then
-                            If Not er Is Nothing Then er.Delete()
+                        If (epr Is Nothing OrElse pr.strName <> epr.strName) Then
+                            If Not epr Is Nothing Then epr.Delete()
                             Report.ext.Props.AddPropsRow(pd.idProp, pr._nPropClass, pr.strName, 1, True, pr.strVariable, pr.strUnitClass, pr.strUnit)
                         Else
-                            er._nPropClass = pr._nPropClass
-                            er.strUnitClass = pr.strUnitClass
-                            er.strUnit = pr.strUnit
-                            er.strVariable = pr.strVariable
+                            epr._nPropClass = pr._nPropClass
+                            epr.strUnitClass = pr.strUnitClass
+                            epr.strUnit = pr.strUnit
+                            epr.strVariable = pr.strVariable
                         End If
                     End If
             End Select
         Next
         ' Select() returns a snapshot array, so rows can be deleted while it is looped over. Rows
         ' whose property is gone, or renamed in the report language, are removed.
-        For Each er As ExtPropSet.PropsRow In Report.ext.Props.Select()
-            Dim pr As MultiInfoSet.PropDefRow = Report.DataSource.PropDef.FindByidProp(er._idProp)
-            If (pr Is Nothing) OrElse (Report.DataSource.PropNames.FindByidPropidLang(pr.idProp, Report.Lang).strName <> er.strName) Then
-                er.Delete()
+        For Each epr As ExtPropSet.PropsRow In Report.ext.Props.Select()
+            Dim pr As MultiInfoSet.PropDefRow = Report.DataSource.PropDef.FindByidProp(epr._idProp)
+            If (pr Is Nothing) OrElse (Report.DataSource.PropNames.FindByidPropidLang(pr.idProp, Report.Lang).strName <> epr.strName) Then
+                epr.Delete()
             End If
         Next
         Return True

@@ -33,8 +33,8 @@ Public Class WizVisualStep
         Try
             ' The form only grows here: with a screen ratio of 1.5 its height becomes at least
             ' 765.
-            Const MinClientHeight As Integer = 510
-            Dim fh As Integer = CInt(Core.GetScreenRatioY * MinClientHeight)
+            Const MinFormHeight As Integer = 510
+            Dim fh As Integer = CInt(Core.GetScreenRatioY * MinFormHeight)
             If Control.FindForm.Height < fh Then Control.FindForm.Height = fh
         Catch ex As Exception
 

@@ -567,11 +567,11 @@ Public Class SingleLangEditReport
         For Each pr As MultiInfoSet.VarDefRow In mi.VarDef
             Dim prv As SingleLangEditSet.PartValRow = PartVal.NewPartValRow
             prv._idPart = pr.idVar
-            Dim VarNames As MultiInfoSet.VarNamesRow = mi.VarNames.FindByidVaridLang(pr.idVar, m_lang)
+            Dim vnr As MultiInfoSet.VarNamesRow = mi.VarNames.FindByidVaridLang(pr.idVar, m_lang)
             prv.strPriority = pr.strPriority
-            If Not VarNames Is Nothing Then
-                prv.strPartName = VarNames.strName
-                prv.strFileName = VarNames.strFile
+            If Not vnr Is Nothing Then
+                prv.strPartName = vnr.strName
+                prv.strFileName = vnr.strFile
             End If
             ' An empty file name falls back to the variant's path; with WorkSheet mapping the path
             ' always wins.
@@ -661,11 +661,11 @@ Public Class SingleLangEditReport
                 ' value always replaces it.
                 If (Len(vd.strPath) = 0 AndAlso Not pr.IsstrFileNameNull()) Or Mapping = InputMappingType.WorkSheet Then vd.strPath = pr.strFileName
                 If Not pr.IsstrPriorityNull Then vd.strPriority = pr.strPriority
-                Dim VarNames As MultiInfoSet.VarNamesRow = mi.VarNames.FindByidVaridLang(vd.idVar, m_lang)
-                If VarNames Is Nothing Then VarNames = mi.VarNames.AddVarNamesRow(vd, mi.LangDef.FindByidLang(m_lang), "", "", "")
-                If Not pr.IsstrPartNameNull Then VarNames.strName = pr.strPartName
+                Dim vnr As MultiInfoSet.VarNamesRow = mi.VarNames.FindByidVaridLang(vd.idVar, m_lang)
+                If vnr Is Nothing Then vnr = mi.VarNames.AddVarNamesRow(vd, mi.LangDef.FindByidLang(m_lang), "", "", "")
+                If Not pr.IsstrPartNameNull Then vnr.strName = pr.strPartName
                 ' Only the file name without folder is kept per language.
-                If Not pr.IsstrFileNameNull Then VarNames.strFile = FileServer.GetFileName(pr.strFileName)
+                If Not pr.IsstrFileNameNull Then vnr.strFile = FileServer.GetFileName(pr.strFileName)
                 For Each propVar As SingleLangEditSet.PropsRow In Props
                     ' Null cells leave the stored value untouched; they never clear it.
                     If Not pr.IsNull(GetPropColName(propVar)) Then
