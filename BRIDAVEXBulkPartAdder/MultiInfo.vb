@@ -226,9 +226,9 @@ Public Class MultiInfo
             ' but no names or props.
             vndr = Me.VarDef.AddVarDefRow(i, "1", "", paths(i), "")
             If Len(paths(i)) > 0 Then
-                fn = [BRIDAVEX].Base.FileServer.GetFileName(paths(i))
-                Dim name As String = [BRIDAVEX].Base.FileServer.GetFileNameWithoutExtension(fn)
-                For Each li_lang As CADTeam.Common.Language In [BRIDAVEX].Base.Settings.SupportedLanguages
+                fn = BRIDAVEX.Base.FileServer.GetFileName(paths(i))
+                Dim name As String = BRIDAVEX.Base.FileServer.GetFileNameWithoutExtension(fn)
+                For Each li_lang As CADTeam.Common.Language In BRIDAVEX.Base.Settings.SupportedLanguages
                     Dim vnnr As MultiInfoSet.VarNamesRow = Me.VarNames.FindByidVaridLang(vndr.idVar, li_lang)
                     If vnnr Is Nothing Then
                         vnnr = Me.VarNames.AddVarNamesRow(vndr, Me.LangDef.FindByidLang(li_lang), "", "", "")
@@ -239,7 +239,7 @@ Public Class MultiInfo
                 Try
                     ' Props are read only for files that exist. Read errors leave the variant
                     ' without file props.
-                    If [BRIDAVEX].Base.FileServer.FileExists(paths(i)) Then ReadFileProps(vndr.idVar)
+                    If BRIDAVEX.Base.FileServer.FileExists(paths(i)) Then ReadFileProps(vndr.idVar)
                 Catch ex As Exception
                 End Try
             End If
@@ -334,7 +334,7 @@ Public Class MultiInfo
                                                                          it.strUnitClass, _
                                                                          it.strUnit, "", "", "", "", 0)
             'define prop names
-            For Each l As CADTeam.Common.Language In [BRIDAVEX].Base.Settings.SupportedLanguages
+            For Each l As CADTeam.Common.Language In BRIDAVEX.Base.Settings.SupportedLanguages
                 Me.PropNames.AddPropNamesRow(prd, Me.LangDef.FindByidLang(l), CADTeam.Common.Streams.BCStream.AttrToString(attr))
             Next
         Next
@@ -393,7 +393,7 @@ Public Class MultiInfo
                                                                              it.strUnitClass, _
                                                                              it.strUnit, "", "", "", "", 0)
                 'define prop names
-                For Each l As CADTeam.Common.Language In [BRIDAVEX].Base.Settings.SupportedLanguages
+                For Each l As CADTeam.Common.Language In BRIDAVEX.Base.Settings.SupportedLanguages
                     Me.PropNames.AddPropNamesRow(prd, Me.LangDef.FindByidLang(l), CADTeam.Common.Streams.PipingStream.DefaultCSName(cspid) & "." & CADTeam.Common.Streams.PipingStream.DefaultAttrName(attrid))
                 Next
             Next
@@ -431,7 +431,7 @@ Public Class MultiInfo
         If s = "#" Then Return "" Else Return s
     End Function
 
-    Public Sub LoadCat(ByVal cat As [BRIDAVEX].Document.Category, Optional ByVal ver As String = Nothing)
+    Public Sub LoadCat(ByVal cat As BRIDAVEX.Document.Category, Optional ByVal ver As String = Nothing)
         'Clean RowHeader 
         Me.Header.Clear()
         If ver Is Nothing Then
@@ -449,7 +449,7 @@ Public Class MultiInfo
         ' is then set back to the database language, because cat is shared.
         cat.GetML()
 
-        For Each l As CADTeam.Common.Language In [BRIDAVEX].Base.Settings.SupportedLanguages
+        For Each l As CADTeam.Common.Language In BRIDAVEX.Base.Settings.SupportedLanguages
             cat.Lang = l
             Dim ldr As MultiInfoSet.LangDefRow = Me.LangDef.FindByidLang(l)
             ldr.strCatName = cat.Branch
@@ -465,7 +465,7 @@ Public Class MultiInfo
         ' variable. It is cleared and copied the same way.
         Me.ClearProps(CADTeam.Common.Streams.PROP_CLASS.PC_OPTION_PROP)
         'copy props
-        For Each [pr] As [BRIDAVEX].Base.I_SMAPProperty In cat.Props
+        For Each pr As BRIDAVEX.Base.I_SMAPProperty In cat.Props
             If pr.SmapType = CADTeam.Common.Streams.PROP_CLASS.PCLS_SPECIFIC Or _
                pr.SmapType = CADTeam.Common.Streams.PROP_CLASS.PCLS_VARIANT Or _
                pr.SmapType = CADTeam.Common.Streams.PROP_CLASS.PCLS_VARIABLE Or _
@@ -474,7 +474,7 @@ Public Class MultiInfo
                 Dim prd As MultiInfoSet.PropDefRow = Me.PropDef.AddPropDefRow(Me.GetNewPropID, pr.SmapType, CADTeam.Common.Streams.UnitMan.UnitClassToString(pr.UnitClass), CADTeam.Common.Streams.UnitMan.UnitToString(pr.UnitClass, pr.Unit), pr.Variable, "", pr.GUIDProp, "", pr.Flags)
                 ' "#" in the catalog stands for no variable name.
                 If prd.strVariable = "#" Then prd.strVariable = ""
-                For Each l As CADTeam.Common.Language In [BRIDAVEX].Base.Settings.SupportedLanguages
+                For Each l As CADTeam.Common.Language In BRIDAVEX.Base.Settings.SupportedLanguages
                     pr.Lang = l
                     Me.PropNames.AddPropNamesRow(prd, Me.LangDef.FindByidLang(l), pr.Name)
                 Next
@@ -503,7 +503,7 @@ Public Class MultiInfo
         Return pr
     End Function
 
-    Public Sub SetProp(ByVal idProp As Integer, ByVal p As [BRIDAVEX].Base.I_Property)
+    Public Sub SetProp(ByVal idProp As Integer, ByVal p As BRIDAVEX.Base.I_Property)
         Dim pr As MultiInfoSet.PropDefRow = Me.PropDef.FindByidProp(idProp)
         If Not pr Is Nothing Then
             pr.nPropClass = p.SmapType
@@ -629,15 +629,15 @@ Public Class MultiInfo
             ' parts of the multi stream.
             Me.PropDef.DefaultView.Sort = "idProp"
             For i As Int32 = 0 To Me.PropDef.DefaultView.Count - 1
-                Dim [pr] As MultiInfoSet.PropDefRow = CType(Me.PropDef.DefaultView(i).Row, MultiInfoSet.PropDefRow)
+                Dim pr As MultiInfoSet.PropDefRow = CType(Me.PropDef.DefaultView(i).Row, MultiInfoSet.PropDefRow)
                 Dim pi As New CADTeam.Common.Streams.PropItem(i, ifi, 0)
-                pi.strVariable = [pr].strVariable
-                pi.strUnitClass = [pr].strUnitClass
-                If Len([pr].strUnit) > 0 Then pi.strUnit = [pr].strUnit Else pi.nUnit = CType(1, CADTeam.Common.Streams.UNIT)
-                pi.strLabel = [pr].strLabel
-                pi.nFlags = CType([pr].nFlags, CADTeam.Common.Streams.PROP_FLAG)
-                Dim prv As MultiInfoSet.PropValsRow = Me.PropVals.FindByidPropidVar([pr].idProp, vdr.idVar)
-                If prv Is Nothing Then Throw New CADTeam.Common.Streams.EmptyCharValueException(Me.PropNames.FindByidPropidLang([pr].idProp, Me.Langs(0)).strName, [pr].idProp)
+                pi.strVariable = pr.strVariable
+                pi.strUnitClass = pr.strUnitClass
+                If Len(pr.strUnit) > 0 Then pi.strUnit = pr.strUnit Else pi.nUnit = CType(1, CADTeam.Common.Streams.UNIT)
+                pi.strLabel = pr.strLabel
+                pi.nFlags = CType(pr.nFlags, CADTeam.Common.Streams.PROP_FLAG)
+                Dim prv As MultiInfoSet.PropValsRow = Me.PropVals.FindByidPropidVar(pr.idProp, vdr.idVar)
+                If prv Is Nothing Then Throw New CADTeam.Common.Streams.EmptyCharValueException(Me.PropNames.FindByidPropidLang(pr.idProp, Me.Langs(0)).strName, pr.idProp)
                 pi.setDisplayValue(prv.strVal)
                 si.pm.SetItem(pi)
 
@@ -645,7 +645,7 @@ Public Class MultiInfo
                 ' the first part.
                 If ifi = 0 Then
                     For Each lr As MultiInfoSet.LangDefRow In Me.LangDef
-                        Dim pnr As MultiInfoSet.PropNamesRow = Me.PropNames.FindByidPropidLang([pr].idProp, lr.idLang)
+                        Dim pnr As MultiInfoSet.PropNamesRow = Me.PropNames.FindByidPropidLang(pr.idProp, lr.idLang)
                         If Not pnr Is Nothing Then
                             si.pm.pds.Lang.AddLangRow(pi.iProp, lr.idLang, pnr.strName)
                         End If
@@ -667,21 +667,21 @@ Public Class MultiInfo
     Public Sub LoadFileProps()
         'first of all assign std file props
         Me.ClearProps(CADTeam.Common.Streams.PROP_CLASS.PCLS_FILEPROPS)
-        For Each fid As CADTeam.Common.Streams.FILE_ID In [BRIDAVEX].Document.PropMan.StdProps
+        For Each fid As CADTeam.Common.Streams.FILE_ID In BRIDAVEX.Document.PropMan.StdProps
             ' Standard file props use ids 300 + FILE_ID and CAD props use 350 + CAD_ID.
             ' ReadFileProps and ToFileProps look them up the same way.
             Dim pdr As MultiInfoSet.PropDefRow = Me.PropDef.AddPropDefRow(CADTeam.Common.Streams.PROP_CLASS.PCLS_FILEPROPS + fid, CADTeam.Common.Streams.PROP_CLASS.PCLS_FILEPROPS, CADTeam.Common.Streams.UnitMan.UnitClassToString(CADTeam.Common.Streams.UNIT_CLASS.UCLS_CADDISTANCE), "", "", "", "", "", 0)
-            For Each l As CADTeam.Common.Language In [BRIDAVEX].Base.Settings.SupportedLanguages
-                Me.PropNames.AddPropNamesRow(pdr, Me.LangDef.FindByidLang(l), [BRIDAVEX].Document.PropMan.StdName(fid))
+            For Each l As CADTeam.Common.Language In BRIDAVEX.Base.Settings.SupportedLanguages
+                Me.PropNames.AddPropNamesRow(pdr, Me.LangDef.FindByidLang(l), BRIDAVEX.Document.PropMan.StdName(fid))
             Next
         Next
 
         'assign cad props
         Me.ClearProps(CADTeam.Common.Streams.PROP_CLASS.PCLS_CADPROPS)
-        For Each cid As CADTeam.Common.Streams.CAD_ID In [BRIDAVEX].Document.PropMan.CadProps
+        For Each cid As CADTeam.Common.Streams.CAD_ID In BRIDAVEX.Document.PropMan.CadProps
             Dim pdr As MultiInfoSet.PropDefRow = Me.PropDef.AddPropDefRow(CADTeam.Common.Streams.PROP_CLASS.PCLS_CADPROPS + cid, CADTeam.Common.Streams.PROP_CLASS.PCLS_CADPROPS, CADTeam.Common.Streams.UnitMan.UnitClassToString(CADTeam.Common.Streams.UNIT_CLASS.UCLS_CADDISTANCE), "", "", "", "", "", 0)
-            For Each l As CADTeam.Common.Language In [BRIDAVEX].Base.Settings.SupportedLanguages
-                Me.PropNames.AddPropNamesRow(pdr, Me.LangDef.FindByidLang(l), [BRIDAVEX].Document.PropMan.CadName(cid))
+            For Each l As CADTeam.Common.Language In BRIDAVEX.Base.Settings.SupportedLanguages
+                Me.PropNames.AddPropNamesRow(pdr, Me.LangDef.FindByidLang(l), BRIDAVEX.Document.PropMan.CadName(cid))
             Next
         Next
         Me.OnPropsChanged()
@@ -711,11 +711,11 @@ Public Class MultiInfo
     End Function
 
     Public Function ToFileProps(ByVal idVar As Integer) As Document.PropMan
-        Dim pm As New [BRIDAVEX].Document.PropMan
+        Dim pm As New BRIDAVEX.Document.PropMan
         'Add all props of the source file.
         Base.Cad.CadServer.CADMan.ReadAllProps(pm, Me.VarDef.FindByidVar(idVar).strPath, True)
         'save all file props
-        For Each stid As CADTeam.Common.Streams.FILE_ID In [BRIDAVEX].Document.PropMan.StdProps
+        For Each stid As CADTeam.Common.Streams.FILE_ID In BRIDAVEX.Document.PropMan.StdProps
             ' File props use ids 300 + FILE_ID and CAD props use 350 + CAD_ID, the same as in
             ' LoadFileProps. Variants with no stored value keep what the source file had.
             Dim pv As MultiInfoSet.PropValsRow = Me.PropVals.FindByidPropidVar(CADTeam.Common.Streams.PROP_CLASS.PCLS_FILEPROPS + stid, idVar)
@@ -725,7 +725,7 @@ Public Class MultiInfo
         Next
 
         'save all cad props
-        For Each cid As CADTeam.Common.Streams.CAD_ID In [BRIDAVEX].Document.PropMan.CadProps
+        For Each cid As CADTeam.Common.Streams.CAD_ID In BRIDAVEX.Document.PropMan.CadProps
             ' On the Edmt platform every CAD property except material is created empty first.
             ' Stored values then overwrite them below.
             If (BRIDAVEX.Base.Settings.TargetPlatform = BRIDAVEX.Base.Settings.eTargetPlatform.Edmt And cid <> CADTeam.Common.Streams.CAD_ID.CAD_MDL_MATERIAL) Then
@@ -776,11 +776,11 @@ Public Class MultiInfo
     End Function
 
     Public Sub ReadFileProps(ByVal idVar As Integer)
-        Dim pm As New [BRIDAVEX].Document.PropMan
+        Dim pm As New BRIDAVEX.Document.PropMan
         Dim vdr As MultiInfoSet.VarDefRow = Me.VarDef.FindByidVar(idVar)
         Base.Cad.CadServer.CADMan.ReadAllProps(pm, vdr.strPath, True)
         'save all file props
-        For Each stid As CADTeam.Common.Streams.FILE_ID In [BRIDAVEX].Document.PropMan.StdProps
+        For Each stid As CADTeam.Common.Streams.FILE_ID In BRIDAVEX.Document.PropMan.StdProps
             Try
                 'find prop with proper class and beahvior
                 Me.PropVals.AddPropValsRow(Me.PropDef.FindByidProp(CADTeam.Common.Streams.PROP_CLASS.PCLS_FILEPROPS + stid), vdr, pm.Std(stid))
@@ -790,7 +790,7 @@ Public Class MultiInfo
         Next
 
         'save all cad props
-        For Each cid As CADTeam.Common.Streams.CAD_ID In [BRIDAVEX].Document.PropMan.CadProps
+        For Each cid As CADTeam.Common.Streams.CAD_ID In BRIDAVEX.Document.PropMan.CadProps
             Try
                 'find prop with proper class and beahvior
                 Me.PropVals.AddPropValsRow(Me.PropDef.FindByidProp(CADTeam.Common.Streams.PROP_CLASS.PCLS_CADPROPS + cid), vdr, pm.Cad(cid))
@@ -809,7 +809,7 @@ Public Class MultiInfo
                     Dim pr As MultiInfoSet.PropDefRow = Me.FindPropByName(p.Name, Me.Langs(0), CADTeam.Common.Streams.PROP_CLASS.PCLS_CUSTOM)
                     If pr Is Nothing Then
                         pr = Me.AddCustom()
-                        For Each l As CADTeam.Common.Language In [BRIDAVEX].Base.Settings.SupportedLanguages
+                        For Each l As CADTeam.Common.Language In BRIDAVEX.Base.Settings.SupportedLanguages
                             Me.PropNames.AddPropNamesRow(pr, Me.LangDef.FindByidLang(l), p.Name)
                         Next
                     End If
@@ -824,7 +824,7 @@ Public Class MultiInfo
 
 #Region " WRITE FILES "
 
-    Public Function WriteVar(ByVal idVar As Integer, ByVal path As String, ByVal lm As [BRIDAVEX].Base.LogMan) As Boolean
+    Public Function WriteVar(ByVal idVar As Integer, ByVal path As String, ByVal lm As BRIDAVEX.Base.LogMan) As Boolean
         Dim vdr As MultiInfoSet.VarDefRow = Me.VarDef.FindByidVar(idVar)
 
         Try
@@ -834,17 +834,17 @@ Public Class MultiInfo
             Dim filepath As String = path
             ' On a managed platform a target that does not exist yet is not downloaded. Its
             ' local path is used instead.
-            If [BRIDAVEX].Base.Settings.ManagedPlatform Then
-                If [BRIDAVEX].Base.FileServer.FileExists(path) Then filepath = [BRIDAVEX].Base.FileServer.DownloadForEdit(path) Else filepath = [BRIDAVEX].Base.FileServer.GetLocalPath(path)
+            If BRIDAVEX.Base.Settings.ManagedPlatform Then
+                If BRIDAVEX.Base.FileServer.FileExists(path) Then filepath = BRIDAVEX.Base.FileServer.DownloadForEdit(path) Else filepath = BRIDAVEX.Base.FileServer.GetLocalPath(path)
             Else
-                filepath = [BRIDAVEX].Base.FileServer.DownloadForEdit(path)
+                filepath = BRIDAVEX.Base.FileServer.DownloadForEdit(path)
             End If
 
             'Copy Cad Props
-            Dim pm As [BRIDAVEX].Document.PropMan
+            Dim pm As BRIDAVEX.Document.PropMan
 
-            Dim langDefault As CADTeam.Common.Language = [BRIDAVEX].Base.Settings.DefaultLanguage
-            Dim langCurrent As CADTeam.Common.Language = [BRIDAVEX].Base.Core.DbLanguage
+            Dim langDefault As CADTeam.Common.Language = BRIDAVEX.Base.Settings.DefaultLanguage
+            Dim langCurrent As CADTeam.Common.Language = BRIDAVEX.Base.Core.DbLanguage
 
             If langCurrent <> langDefault Then
                 'synchronize part names
@@ -868,7 +868,7 @@ Public Class MultiInfo
                 'assign guids
                 Try
                     Base.SharedLogBase.lm = lm
-                    [BRIDAVEX].GUIDS.DataGuide.dg.AssignGUIDs(si, lm)
+                    BRIDAVEX.GUIDS.DataGuide.dg.AssignGUIDs(si, lm)
                 Catch ex As Exception
                     lm.Log(ex)
                     Return False
@@ -900,7 +900,7 @@ Public Class MultiInfo
                                     .setName(langDefault, ip, p1.Name)
                                     ' The cached PropDef is shared, so its language is set
                                     ' back to the database language after it is read.
-                                    p1.Lang = [BRIDAVEX].Base.Core.DbLanguage
+                                    p1.Lang = BRIDAVEX.Base.Core.DbLanguage
                                 End If
                             End If
                         Catch ex As Exception
@@ -928,7 +928,7 @@ Public Class MultiInfo
                 'assign guids
                 Try
                     Base.SharedLogBase.lm = lm
-                    [BRIDAVEX].GUIDS.DataGuide.dg.AssignGUIDs(si, lm)
+                    BRIDAVEX.GUIDS.DataGuide.dg.AssignGUIDs(si, lm)
                 Catch ex As Exception
                     lm.Log(ex)
                     Return False
@@ -942,7 +942,7 @@ Public Class MultiInfo
             pm = Me.ToFileProps(idVar)
             'write props of the file.
             Try
-                [BRIDAVEX].Base.Cad.CadServer.CADMan.WriteAllProps(filepath, pm, True, False)
+                BRIDAVEX.Base.Cad.CadServer.CADMan.WriteAllProps(filepath, pm, True, False)
             Catch ex As Exception
                 lm.Log(ex)
             End Try
@@ -954,8 +954,8 @@ Public Class MultiInfo
                 ' separate CAD connection, and only when it is not empty.
                 mat = pm.Cad(CADTeam.Common.Streams.CAD_ID.CAD_MDL_MATERIAL)
                 If Len(mat) > 0 Then
-                    [BRIDAVEX].Base.Cad.CadServer.CADMan.Connect()
-                    [BRIDAVEX].Base.Cad.CadServer.CADMan.g_SetMaterial(mat, filepath)
+                    BRIDAVEX.Base.Cad.CadServer.CADMan.Connect()
+                    BRIDAVEX.Base.Cad.CadServer.CADMan.g_SetMaterial(mat, filepath)
                 End If
             Catch ex As Exception
                 lm.Log(ex)
@@ -988,21 +988,21 @@ Public Class MultiInfo
 
     Public Function WriteMultiPart(ByVal strVarPath As String, ByVal strSourcePath As String, ByVal ivar As Integer, ByVal strMultiPath As String, ByVal lm As BRIDAVEX.Base.LogMan) As Boolean
         Try
-            Dim strSourceFilePath As String = [BRIDAVEX].Base.FileServer.DownloadForRead(strSourcePath)
+            Dim strSourceFilePath As String = BRIDAVEX.Base.FileServer.DownloadForRead(strSourcePath)
             Dim si As CADTeam.Common.Streams.SMAPInfo = Me.ToMultiStream(strVarPath)
             If si Is Nothing Then Return False
             Dim strWriteFilePath As String = strMultiPath
-            If [BRIDAVEX].Base.Settings.ManagedPlatform Then
-                If [BRIDAVEX].Base.FileServer.FileExists(strMultiPath) Then strWriteFilePath = [BRIDAVEX].Base.FileServer.DownloadForEdit(strMultiPath) Else strWriteFilePath = [BRIDAVEX].Base.FileServer.GetLocalPath(strMultiPath)
+            If BRIDAVEX.Base.Settings.ManagedPlatform Then
+                If BRIDAVEX.Base.FileServer.FileExists(strMultiPath) Then strWriteFilePath = BRIDAVEX.Base.FileServer.DownloadForEdit(strMultiPath) Else strWriteFilePath = BRIDAVEX.Base.FileServer.GetLocalPath(strMultiPath)
             Else
-                strWriteFilePath = [BRIDAVEX].Base.FileServer.DownloadForEdit(strMultiPath)
+                strWriteFilePath = BRIDAVEX.Base.FileServer.DownloadForEdit(strMultiPath)
             End If
 
             'Copy Cad Props
-            Dim pm As [BRIDAVEX].Document.PropMan
+            Dim pm As BRIDAVEX.Document.PropMan
 
-            Dim langDefault As CADTeam.Common.Language = [BRIDAVEX].Base.Settings.DefaultLanguage
-            Dim langCurrent As CADTeam.Common.Language = [BRIDAVEX].Base.Core.DbLanguage
+            Dim langDefault As CADTeam.Common.Language = BRIDAVEX.Base.Settings.DefaultLanguage
+            Dim langCurrent As CADTeam.Common.Language = BRIDAVEX.Base.Core.DbLanguage
 
             If langCurrent <> langDefault Then
                 'synchronize part names
@@ -1026,7 +1026,7 @@ Public Class MultiInfo
                 'assign guids
                 Try
                     Base.SharedLogBase.lm = lm
-                    [BRIDAVEX].GUIDS.DataGuide.dg.AssignGUIDs(si, lm)
+                    BRIDAVEX.GUIDS.DataGuide.dg.AssignGUIDs(si, lm)
                 Catch ex As Exception
                     lm.Log(ex)
                     Return False
@@ -1051,7 +1051,7 @@ Public Class MultiInfo
                                     .setName(langCurrent, ip, p1.Name)
                                     p1.Lang = langDefault
                                     .setName(langDefault, ip, p1.Name)
-                                    p1.Lang = [BRIDAVEX].Base.Core.DbLanguage
+                                    p1.Lang = BRIDAVEX.Base.Core.DbLanguage
                                 End If
                             End If
                         Catch ex As Exception
@@ -1077,7 +1077,7 @@ Public Class MultiInfo
                 'assign guids
                 Try
                     Base.SharedLogBase.lm = lm
-                    [BRIDAVEX].GUIDS.DataGuide.dg.AssignGUIDs(si, lm)
+                    BRIDAVEX.GUIDS.DataGuide.dg.AssignGUIDs(si, lm)
                 Catch ex As Exception
                     lm.Log(ex)
                     Return False
@@ -1115,13 +1115,13 @@ Public Class MultiInfo
             si.Write(strWriteFilePath)
 
             'write props of the file.
-            pm = New [BRIDAVEX].Document.PropMan
+            pm = New BRIDAVEX.Document.PropMan
             ' File props come from the downloaded source file, plus the version and dataset
             ' custom props.
             pm.ReadFile(strSourceFilePath)
             Try
                 pm.NewCustom(CADTeam.Common.Singleton(Of CADTeam.Common.LRS).Instance("strVersion", "Version"), "")
-                If [BRIDAVEX].Base.Settings.TargetPlatform = BRIDAVEX.Base.Settings.eTargetPlatform.Edmt Then pm.NewCustom(CADTeam.Common.Singleton(Of CADTeam.Common.LRS).Instance("strDataSetName", "Dataset Name"), "")
+                If BRIDAVEX.Base.Settings.TargetPlatform = BRIDAVEX.Base.Settings.eTargetPlatform.Edmt Then pm.NewCustom(CADTeam.Common.Singleton(Of CADTeam.Common.LRS).Instance("strDataSetName", "Dataset Name"), "")
                 pm.WriteFile(strWriteFilePath)
             Catch ex As Exception
             End Try
@@ -1170,11 +1170,11 @@ Public Class MultiInfo
                 End Try
             End If
 
-            [BRIDAVEX].Base.FileServer.UploadAfterEdit(strMultiPath, False)
+            BRIDAVEX.Base.FileServer.UploadAfterEdit(strMultiPath, False)
 
             Return True
         Catch ex As Exception
-            [BRIDAVEX].Base.FileServer.DeleteFile(strMultiPath, True)
+            BRIDAVEX.Base.FileServer.DeleteFile(strMultiPath, True)
             Throw ex
         End Try
     End Function
@@ -1185,22 +1185,22 @@ Public Class MultiInfo
 
     Public Shared ReadOnly Property CustomPartsFolder() As String
         Get
-            Return [BRIDAVEX].Base.FileServer.BuildPath([BRIDAVEX].Base.Settings.GenFolder, "Custom_parts")
+            Return BRIDAVEX.Base.FileServer.BuildPath(BRIDAVEX.Base.Settings.GenFolder, "Custom_parts")
         End Get
     End Property
 
     Public Shared ReadOnly Property ParentPartsFolder() As String
         Get
-            If [BRIDAVEX].Base.FileServer.IsURL([BRIDAVEX].Base.Settings.SMAPFolder) Then
+            If BRIDAVEX.Base.FileServer.IsURL(BRIDAVEX.Base.Settings.SMAPFolder) Then
                 ' URL libraries use ParentParts, while other libraries use Parent_Parts.
-                Return [BRIDAVEX].Base.FileServer.BuildPath([BRIDAVEX].Base.Settings.StandardFolder, "Custom_parts", "ParentParts")
+                Return BRIDAVEX.Base.FileServer.BuildPath(BRIDAVEX.Base.Settings.StandardFolder, "Custom_parts", "ParentParts")
             Else
-                Return [BRIDAVEX].Base.FileServer.BuildPath([BRIDAVEX].Base.Settings.StandardFolder, "Custom_parts", "Parent_Parts")
+                Return BRIDAVEX.Base.FileServer.BuildPath(BRIDAVEX.Base.Settings.StandardFolder, "Custom_parts", "Parent_Parts")
             End If
         End Get
     End Property
 
-    Public Function Write(ByVal lm As [BRIDAVEX].Base.LogMan, ByVal map As InputMappingType, Optional ByVal fopdoc As [BRIDAVEX].Document.FileDocument = Nothing) As Boolean
+    Public Function Write(ByVal lm As BRIDAVEX.Base.LogMan, ByVal map As InputMappingType, Optional ByVal fopdoc As BRIDAVEX.Document.FileDocument = Nothing) As Boolean
         Dim bRes As Boolean = True
         ' The progress maximum is the number of variants. VarIncrement fires once per variant,
         ' including skipped ones.
@@ -1209,8 +1209,8 @@ Public Class MultiInfo
             Dim strAsmPath As String
 
             lm.Log(vdr.strPath)
-            If Not [BRIDAVEX].Base.FileServer.FileExists(vdr.strPath) Then
-                lm.Log(New [BRIDAVEX].Base.PathNotFoundException(vdr.strPath))
+            If Not BRIDAVEX.Base.FileServer.FileExists(vdr.strPath) Then
+                lm.Log(New BRIDAVEX.Base.PathNotFoundException(vdr.strPath))
                 bRes = False
                 ' Missing source files mark the whole run as failed, but the loop moves on to
                 ' the next variant.
@@ -1222,18 +1222,18 @@ Public Class MultiInfo
             ' A variant that has already been written reuses its earlier output path and
             ' overwrites that file.
             If Len(strAsmPath) = 0 Then
-                strAsmPath = [BRIDAVEX].Base.FileServer.BuildPath(BulkPartAdder.MultiInfo.CustomPartsFolder, [BRIDAVEX].Base.FileServer.GetFileName(vdr.strPath))
+                strAsmPath = BRIDAVEX.Base.FileServer.BuildPath(BulkPartAdder.MultiInfo.CustomPartsFolder, BRIDAVEX.Base.FileServer.GetFileName(vdr.strPath))
                 Dim i As Int32 = 1
-                While [BRIDAVEX].Base.FileServer.FileExists(strAsmPath)
+                While BRIDAVEX.Base.FileServer.FileExists(strAsmPath)
                     ' An output name that is taken gets a counter. For example, part.prt in
                     ' use becomes part_1.prt, then part_2.prt.
-                    strAsmPath = [BRIDAVEX].Base.FileServer.BuildPath(BulkPartAdder.MultiInfo.CustomPartsFolder, [BRIDAVEX].Base.FileServer.GetFileNameWithoutExtension(vdr.strPath) & "_" & i.ToString & "." & [BRIDAVEX].Base.FileServer.GetExtensionName(vdr.strPath))
+                    strAsmPath = BRIDAVEX.Base.FileServer.BuildPath(BulkPartAdder.MultiInfo.CustomPartsFolder, BRIDAVEX.Base.FileServer.GetFileNameWithoutExtension(vdr.strPath) & "_" & i.ToString & "." & BRIDAVEX.Base.FileServer.GetExtensionName(vdr.strPath))
                     i += 1
                 End While
             End If
 
             Try
-                Select Case [BRIDAVEX].Base.FileServer.GetFileSystem(strAsmPath)
+                Select Case BRIDAVEX.Base.FileServer.GetFileSystem(strAsmPath)
                     Case Base.FILE_SYSTEM.FS_URL
                         Base.FileServer.Copy(vdr.strPath, strAsmPath, True)
                         If WriteVar(vdr.idVar, strAsmPath, lm) Then
@@ -1248,14 +1248,14 @@ Public Class MultiInfo
                         ' written back into the family document's link. fopdoc must be given
                         ' in this case.
                         If map = InputMappingType.FamilyOfParts Then
-                            targetAsmPath = [BRIDAVEX].Base.ConnectWebFileMan.GetUploadPath(strAsmPath)
+                            targetAsmPath = BRIDAVEX.Base.ConnectWebFileMan.GetUploadPath(strAsmPath)
                             fopdoc.InterPLinks(vdr.idVar).FilePath = targetAsmPath
                         End If
                         Base.FileServer.Copy(vdr.strPath, targetAsmPath, True)
                         If WriteVar(vdr.idVar, targetAsmPath, lm) Then
                             If map = InputMappingType.FamilyOfParts Then
                                 'modify FOP links.
-                                Dim masterDoc As [BRIDAVEX].Document.FileDocument = New [BRIDAVEX].Document.FileDocument(targetAsmPath)
+                                Dim masterDoc As BRIDAVEX.Document.FileDocument = New BRIDAVEX.Document.FileDocument(targetAsmPath)
                                 Base.Cad.CadServer.CADMan.rvmGetMainLinks(masterDoc)
                                 masterDoc.Links(0) = fopdoc
                                 Base.Cad.CadServer.CADMan.rvmSaveMainLinks(masterDoc)
@@ -1268,15 +1268,15 @@ Public Class MultiInfo
                         End If
                         Exit Select
                     Case Base.FILE_SYSTEM.FS_BIM360
-                        Dim strAsmLocalPath As String = [BRIDAVEX].Base.FileServer.GetLocalPath(strAsmPath)
-                        [BRIDAVEX].Base.FileServer.Copy(vdr.strPath, strAsmLocalPath, True)
+                        Dim strAsmLocalPath As String = BRIDAVEX.Base.FileServer.GetLocalPath(strAsmPath)
+                        BRIDAVEX.Base.FileServer.Copy(vdr.strPath, strAsmLocalPath, True)
                         ' The file is written locally under the BIM 360 path and uploaded only
                         ' after WriteVar succeeds.
                         If WriteVar(vdr.idVar, strAsmLocalPath, lm) Then
                             'assign to the var path to out path
                             vdr.strOutputPath = strAsmPath
-                            [BRIDAVEX].Base.FileServer.UploadAfterEdit(strAsmPath, True, Base.Settings.GenFolderManage)
-                            lm.Log("  >> " & [BRIDAVEX].Base.FileServer.GetDisplayPath(strAsmPath))
+                            BRIDAVEX.Base.FileServer.UploadAfterEdit(strAsmPath, True, Base.Settings.GenFolderManage)
+                            lm.Log("  >> " & BRIDAVEX.Base.FileServer.GetDisplayPath(strAsmPath))
                         Else
                             bRes = False
                         End If
@@ -1286,13 +1286,13 @@ Public Class MultiInfo
 
                 'special for SW (cfg of assembly)
                 Try
-                    Dim cfgpath As String = [BRIDAVEX].Base.FileServer.ChangeExtension(vdr.strPath, "cfg")
+                    Dim cfgpath As String = BRIDAVEX.Base.FileServer.ChangeExtension(vdr.strPath, "cfg")
                     ' An assembly's cfg file goes along with it. Failures here are ignored and
                     ' do not fail the variant.
-                    If [BRIDAVEX].Base.FileServer.GetExtensionName(vdr.strPath).ToLower = "asm" AndAlso [BRIDAVEX].Base.FileServer.FileExists(cfgpath) Then
-                        Dim cfgpast As String = [BRIDAVEX].Base.FileServer.ChangeExtension(strAsmPath, "cfg")
-                        [BRIDAVEX].Base.FileServer.Copy(cfgpath, cfgpast, True)
-                        [BRIDAVEX].Base.FileServer.CheckIn(cfgpast)
+                    If BRIDAVEX.Base.FileServer.GetExtensionName(vdr.strPath).ToLower = "asm" AndAlso BRIDAVEX.Base.FileServer.FileExists(cfgpath) Then
+                        Dim cfgpast As String = BRIDAVEX.Base.FileServer.ChangeExtension(strAsmPath, "cfg")
+                        BRIDAVEX.Base.FileServer.Copy(cfgpath, cfgpast, True)
+                        BRIDAVEX.Base.FileServer.CheckIn(cfgpast)
                     End If
                 Catch ex As Exception
 
@@ -1301,11 +1301,11 @@ Public Class MultiInfo
                 Try
                     ' Any ssd file beside the source is copied next to the target. Failures
                     ' are ignored.
-                    Dim sourcePath As String = [BRIDAVEX].Base.FileServer.ChangeExtension(vdr.strPath, "ssd")
-                    If [BRIDAVEX].Base.FileServer.FileExists(sourcePath) Then
-                        Dim targetPath As String = [BRIDAVEX].Base.FileServer.ChangeExtension(strAsmPath, "ssd")
-                        [BRIDAVEX].Base.FileServer.Copy(sourcePath, targetPath, True)
-                        [BRIDAVEX].Base.FileServer.CheckIn(targetPath)
+                    Dim sourcePath As String = BRIDAVEX.Base.FileServer.ChangeExtension(vdr.strPath, "ssd")
+                    If BRIDAVEX.Base.FileServer.FileExists(sourcePath) Then
+                        Dim targetPath As String = BRIDAVEX.Base.FileServer.ChangeExtension(strAsmPath, "ssd")
+                        BRIDAVEX.Base.FileServer.Copy(sourcePath, targetPath, True)
+                        BRIDAVEX.Base.FileServer.CheckIn(targetPath)
                     End If
                 Catch ex As Exception
 
@@ -1324,26 +1324,26 @@ Incr:
 
         ' Visual navigation and catalog version changes are committed once, after all
         ' variants, even when some have failed.
-        [BRIDAVEX].Base.VisNavHelper.AcceptChanges()
-        [BRIDAVEX].Base.CatVerAlias.AcceptChanges()
+        BRIDAVEX.Base.VisNavHelper.AcceptChanges()
+        BRIDAVEX.Base.CatVerAlias.AcceptChanges()
         Return bRes
     End Function
 
-    Public Function WriteMulti(ByVal SourceFiles As Hashtable, ByVal TargetFiles As Hashtable, ByVal lm As [BRIDAVEX].Base.LogMan) As Boolean
+    Public Function WriteMulti(ByVal SourceFiles As Hashtable, ByVal TargetFiles As Hashtable, ByVal lm As BRIDAVEX.Base.LogMan) As Boolean
         Dim bRes As Boolean = True
         ' The progress maximum is the number of source keys, with one increment per key.
         RaiseEvent VarStart(SourceFiles.Count)
         For Each strKey As String In SourceFiles.Keys
             lm.Log(strKey)
-            Dim stddoc As [BRIDAVEX].Document.StdDocument = CType(SourceFiles(strKey), [BRIDAVEX].Document.StdDocument)
+            Dim stddoc As BRIDAVEX.Document.StdDocument = CType(SourceFiles(strKey), BRIDAVEX.Document.StdDocument)
             Dim strSource As String = stddoc.SourceFP
             Dim ivar As Int32 = stddoc.iVariant
             ' A source path shorter than two characters counts as missing, and the key is used
             ' as the source.
             If Len(strSource) < 2 Then strSource = strKey
 
-            If Not [BRIDAVEX].Base.FileServer.FileExists(strSource) Then
-                lm.Log(New [BRIDAVEX].Base.PathNotFoundException(strSource))
+            If Not BRIDAVEX.Base.FileServer.FileExists(strSource) Then
+                lm.Log(New BRIDAVEX.Base.PathNotFoundException(strSource))
                 bRes = False
                 GoTo Incr
             End If
@@ -1356,20 +1356,20 @@ Incr:
                     ' the family version, and a counter always starting at 1 is appended. For
                     ' example, the key flange_v2.prt with Version 2 and partVersion 3 gives
                     ' flange_v3_1.prt, then flange_v3_2.prt if that exists.
-                    strMultiPath = [BRIDAVEX].Base.FileServer.BuildPath(BulkPartAdder.MultiInfo.ParentPartsFolder, [BRIDAVEX].Base.FileServer.GetFileNameWithoutExtension(strKey.Replace("_v" & stddoc.Version.ToString, "_v" & Me.rowHeader.partVersion)) & "_" & i.ToString & "." & [BRIDAVEX].Base.FileServer.GetExtensionName(strKey))
+                    strMultiPath = BRIDAVEX.Base.FileServer.BuildPath(BulkPartAdder.MultiInfo.ParentPartsFolder, BRIDAVEX.Base.FileServer.GetFileNameWithoutExtension(strKey.Replace("_v" & stddoc.Version.ToString, "_v" & Me.rowHeader.partVersion)) & "_" & i.ToString & "." & BRIDAVEX.Base.FileServer.GetExtensionName(strKey))
                     i += 1
-                Loop While ([BRIDAVEX].Base.FileServer.FileExists(strMultiPath))
+                Loop While (BRIDAVEX.Base.FileServer.FileExists(strMultiPath))
             End If
             Try
-                Select Case [BRIDAVEX].Base.FileServer.GetFileSystem(strMultiPath)
+                Select Case BRIDAVEX.Base.FileServer.GetFileSystem(strMultiPath)
                     Case Base.FILE_SYSTEM.FS_URL
-                        [BRIDAVEX].Base.FileServer.Copy(strSource, strMultiPath, True)
+                        BRIDAVEX.Base.FileServer.Copy(strSource, strMultiPath, True)
                         If WriteMultiPart(strKey, strSource, ivar, strMultiPath, lm) Then
-                            If [BRIDAVEX].Base.Settings.ManagedPlatform Then
+                            If BRIDAVEX.Base.Settings.ManagedPlatform Then
                                 ' On a managed platform the UID copied along with the source
                                 ' file is cleared, so the new multi file does not keep the
                                 ' source's identity.
-                                [BRIDAVEX].Base.FileServer.mfm.ClearUID(New [BRIDAVEX].Base.UriPath(strMultiPath), False)
+                                BRIDAVEX.Base.FileServer.mfm.ClearUID(New BRIDAVEX.Base.UriPath(strMultiPath), False)
                             End If
                             lm.Log("  >> " & strMultiPath)
                         Else
@@ -1377,7 +1377,7 @@ Incr:
                         End If
                         Exit Select
                     Case Base.FILE_SYSTEM.FS_CNWEB
-                        [BRIDAVEX].Base.FileServer.Copy(strSource, strMultiPath, True)
+                        BRIDAVEX.Base.FileServer.Copy(strSource, strMultiPath, True)
                         If WriteMultiPart(strKey, strSource, ivar, strMultiPath, lm) Then
                             lm.Log("  >> " & strMultiPath)
                         Else
@@ -1385,10 +1385,10 @@ Incr:
                         End If
                         Exit Select
                     Case Base.FILE_SYSTEM.FS_BIM360
-                        Dim strAsmLocalPath As String = [BRIDAVEX].Base.FileServer.GetLocalPath(strMultiPath)
-                        [BRIDAVEX].Base.FileServer.Copy(strSource, strAsmLocalPath, True)
+                        Dim strAsmLocalPath As String = BRIDAVEX.Base.FileServer.GetLocalPath(strMultiPath)
+                        BRIDAVEX.Base.FileServer.Copy(strSource, strAsmLocalPath, True)
                         If WriteMultiPart(strKey, strSource, ivar, strMultiPath, lm) Then
-                            [BRIDAVEX].Base.FileServer.UploadAfterEdit(strMultiPath, True, Base.Settings.GenFolderManage)
+                            BRIDAVEX.Base.FileServer.UploadAfterEdit(strMultiPath, True, Base.Settings.GenFolderManage)
                             lm.Log("  >> " & strMultiPath)
                         Else
                             bRes = False
@@ -1402,22 +1402,22 @@ Incr:
 
                 'special for SW (cfg of assembly)
                 Try
-                    Dim cfgpath As String = [BRIDAVEX].Base.FileServer.ChangeExtension(strSource, "cfg")
-                    If [BRIDAVEX].Base.FileServer.GetExtensionName(strSource).ToLower = "asm" AndAlso [BRIDAVEX].Base.FileServer.FileExists(cfgpath) Then
-                        Dim cfgpast As String = [BRIDAVEX].Base.FileServer.ChangeExtension(strMultiPath, "cfg")
-                        [BRIDAVEX].Base.FileServer.Copy(cfgpath, cfgpast, True)
-                        [BRIDAVEX].Base.FileServer.CheckIn(cfgpast)
+                    Dim cfgpath As String = BRIDAVEX.Base.FileServer.ChangeExtension(strSource, "cfg")
+                    If BRIDAVEX.Base.FileServer.GetExtensionName(strSource).ToLower = "asm" AndAlso BRIDAVEX.Base.FileServer.FileExists(cfgpath) Then
+                        Dim cfgpast As String = BRIDAVEX.Base.FileServer.ChangeExtension(strMultiPath, "cfg")
+                        BRIDAVEX.Base.FileServer.Copy(cfgpath, cfgpast, True)
+                        BRIDAVEX.Base.FileServer.CheckIn(cfgpast)
                     End If
                 Catch ex As Exception
 
                 End Try
                 'special for Solidworks (ssd)
                 Try
-                    Dim sourcePathSSD As String = [BRIDAVEX].Base.FileServer.ChangeExtension(strSource, "ssd")
-                    If [BRIDAVEX].Base.FileServer.FileExists(sourcePathSSD) Then
-                        Dim targetPathSSD As String = [BRIDAVEX].Base.FileServer.ChangeExtension(strMultiPath, "ssd")
-                        [BRIDAVEX].Base.FileServer.Copy(sourcePathSSD, targetPathSSD, True)
-                        [BRIDAVEX].Base.FileServer.CheckIn(targetPathSSD)
+                    Dim sourcePathSSD As String = BRIDAVEX.Base.FileServer.ChangeExtension(strSource, "ssd")
+                    If BRIDAVEX.Base.FileServer.FileExists(sourcePathSSD) Then
+                        Dim targetPathSSD As String = BRIDAVEX.Base.FileServer.ChangeExtension(strMultiPath, "ssd")
+                        BRIDAVEX.Base.FileServer.Copy(sourcePathSSD, targetPathSSD, True)
+                        BRIDAVEX.Base.FileServer.CheckIn(targetPathSSD)
                     End If
                 Catch ex As Exception
 
@@ -1434,8 +1434,8 @@ Incr:
 
         RaiseEvent VarStop()
 
-        [BRIDAVEX].Base.VisNavHelper.AcceptChanges()
-        [BRIDAVEX].Base.CatVerAlias.AcceptChanges()
+        BRIDAVEX.Base.VisNavHelper.AcceptChanges()
+        BRIDAVEX.Base.CatVerAlias.AcceptChanges()
         Return bRes
     End Function
 
