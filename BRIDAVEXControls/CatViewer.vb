@@ -500,7 +500,7 @@ Public Class CatViewer
 
             If prevNode Is Nothing Then
                 ' new category
-                prevNode = New CatNode(strCats(i), "", -1, Guids.EMPTY_GUID, CType(0, NORM_ID), CType(0, CATALOG_ID), 0)
+                prevNode = New CatNode(strCats(i), "", -1, Guids.EMPTY_GUID, NORM_ID.NORM_NONE, CATALOG_ID.STANDARD, 0)
                 ' Nodes added here get ID -1 and are not put in m_PC, so GetSyncNode never finds
                 ' them.
                 prevNode.Tag = "my"
@@ -529,10 +529,6 @@ Public Class CatViewer
         End If
         If Not SelectedNode Is Nothing Then
             SelectedNode.EnsureVisible()
-            Dim n As TreeNode = SelectedNode
-            Do While Not n Is Nothing
-                n = n.Parent
-            Loop
         End If
         Return SelectedNode
     End Function
@@ -548,10 +544,6 @@ Public Class CatViewer
         End If
         If Not SelectedNode Is Nothing Then
             SelectedNode.EnsureVisible()
-            Dim n As TreeNode = SelectedNode
-            Do While Not n Is Nothing
-                n = n.Parent
-            Loop
         End If
         Return SelectedNode
     End Function
@@ -653,7 +645,7 @@ Public Class CatViewer
     Protected WithEvents m_DS As TableReportCat
     Private catBranches As New Dictionary(Of String, String)(StringComparer.InvariantCultureIgnoreCase)
     Protected Overridable Sub LoadDS()
-        Dim T1 As CatNode = Nothing
+        Dim node As CatNode = Nothing
         Dim sName As String = ""
         If SelectedNode IsNot Nothing Then
             sName = SelectedNode.Key
@@ -663,7 +655,7 @@ Public Class CatViewer
         End If
         Nodes.Clear()
         m_PC.Clear()
-        Dim T As dsCatReo.CatDataTable = CType(m_DS.Data, dsCatReo.CatDataTable)
+        Dim catTable As dsCatReo.CatDataTable = CType(m_DS.Data, dsCatReo.CatDataTable)
 
         Dim guidGroups As IGrouping(Of String, dsCatReo.CatRow)() = {}
         Dim minMaxVersions As KeyValuePair(Of dsCatReo.CatRow, MultiVerInfo)() = {}
@@ -679,7 +671,7 @@ Public Class CatViewer
             End Function
 
         If VersionBranchesMode > VersionBranchesModeEnum.Original Then
-            guidGroups = T.GroupBy(Function(row) row.aGUID, StringComparer.InvariantCultureIgnoreCase).ToArray
+            guidGroups = catTable.GroupBy(Function(row) row.aGUID, StringComparer.InvariantCultureIgnoreCase).ToArray
 
             ' Only GUIDs with two or more rows are kept. Rows on the chosen version's branch sort
             ' first (True sorts above False), so Distinct keeps that row when two rows share GUID
@@ -695,7 +687,7 @@ Public Class CatViewer
         ' Rows handled by GUID above are left out here. Rows dropped by Distinct are not in
         ' minMaxVersions, so they land here and are grouped by branch. Except compares rows by
         ' reference.
-        Dim branchGroups As IEnumerable(Of IEnumerable(Of dsCatReo.CatRow)) = T.Except(minMaxVersions.Select(Function(pair) pair.Key)).GroupBy(Function(row) row.Branch, StringComparer.CurrentCultureIgnoreCase)
+        Dim branchGroups As IEnumerable(Of IEnumerable(Of dsCatReo.CatRow)) = catTable.Except(minMaxVersions.Select(Function(pair) pair.Key)).GroupBy(Function(row) row.Branch, StringComparer.CurrentCultureIgnoreCase)
 
         ' ToDictionary throws on a duplicate row. The Except above keeps the GUID and branch sets
         ' apart; a branch shared by several rows makes each of them a version of one category.
@@ -733,94 +725,91 @@ Public Class CatViewer
         ' Rows are walked in DefaultView order, so the view's sort sets sibling order.
         For i As Integer = 0 To m_DS.Data.DefaultView.Count - 1
             dr = CType(m_DS.Data.DefaultView(i).Row, dsCatReo.CatRow)
-            Dim skipThis As Boolean = True
-            If skipThis Then
-                ' Each path prefix is a key in m_PC, so shared folders are built once. For
-                ' example, "A\B\C" uses keys "A", "A\B" and "A\B\C". After the loop T1 is the node
-                ' for the full branch.
-                Dim ss() As String = Split(getBranch(dr), "\")
-                If ss.Length > 0 Then
-                    Dim k As String = ss(0)
-                    For j As Integer = 0 To ss.Length - 1
-                        If m_PC.Contains(k) Then
-                            T1 = m_PC(k)
-                        Else
-                            T1 = New CatNode(ss(j), "", -1, "", CType(0, NORM_ID), CType(0, CATALOG_ID), 0)
-                            m_PC.Add(k, T1)
-                            If j = 0 Then
-                                Nodes.Add(T1)
-                            Else
-                                ' The parent is found by rebuilding the previous prefix key. For
-                                ' example, j = 2 with "A\B\C" looks up "A\B".
-                                CType(m_PC(StrFromArr(j - 1, ss)), TreeNode).Nodes.Add(T1)
-                            End If
-                        End If
-                        If j < ss.Length - 1 Then
-                            k = k + "\" + ss(j + 1)
-                        End If
-                    Next
-
-                End If
-
-                If isMultiVersion(dr) Then
-
-                    Dim N0 As CatNode = T1
-
-                    If isDisplayedVersion(dr) Then
-                        T1.Specification = dr.Spec
-                        T1.ID = dr.id_cat
-                        T1.catGUID = dr.aGUID
-                        T1.Norm = CType(dr.norm, NORM_ID)
-                        T1.Catalog = CType(dr.catalog, CATALOG_ID)
-                        T1.nPartVersion = dr.SortVersion
-                        If Me.m_DocCOunt Then
-                            T1.DocCount = DBCat.GetDocCountByIDCat(T1.ID)
-                        End If
-                    End If
-
-                    'the following code does the adding of the version nodes
-                    If VersionBranchesMode < VersionBranchesModeEnum.Join Then
-
-                        ' In every mode but Join, each version gets its own child node under the
-                        ' category node. Setting subcat to the row's own id makes the block below
-                        ' copy the row data onto that version node.
-                        T1 = New CatNode(CatVerAlias.GetVersionNodeText(dr.aGUID, dr.SortVersion, True), "", -1, "", CType(0, NORM_ID), CType(0, CATALOG_ID), 0)
-                        T1.IsVersionNode = True
-                        N0.Nodes.Add(T1)
-
-                        ' The key is the display branch plus the version text, which is how
-                        ' GetSyncNode and Synchronize find a version node.
-                        m_PC.Add(getBranch(dr) + "\" + T1.Text, T1)
-                        dr.subcat = dr.id_cat
+            ' Each path prefix is a key in m_PC, so shared folders are built once. For
+            ' example, "A\B\C" uses keys "A", "A\B" and "A\B\C". After the loop, node is the one
+            ' for the full branch.
+            Dim branchParts() As String = Split(getBranch(dr), "\")
+            If branchParts.Length > 0 Then
+                Dim pathKey As String = branchParts(0)
+                For j As Integer = 0 To branchParts.Length - 1
+                    If m_PC.Contains(pathKey) Then
+                        node = m_PC(pathKey)
                     Else
-                        ' In Join mode the row data reaches the category node only if the node
-                        ' already carries this row's id. Other versions leave it untouched, and so
-                        ' does any row met before the displayed version is set.
-                        dr.subcat = T1.ID
-                        T1.IsSuperNode = True
+                        node = New CatNode(branchParts(j), "", -1, "", NORM_ID.NORM_NONE, CATALOG_ID.STANDARD, 0)
+                        m_PC.Add(pathKey, node)
+                        If j = 0 Then
+                            Nodes.Add(node)
+                        Else
+                            ' The parent is found by rebuilding the previous prefix key. For
+                            ' example, j = 2 with "A\B\C" looks up "A\B".
+                            m_PC(StrFromArr(j - 1, branchParts)).Nodes.Add(node)
+                        End If
                     End If
+                    If j < branchParts.Length - 1 Then
+                        pathKey = pathKey + "\" + branchParts(j + 1)
+                    End If
+                Next
 
-                Else
-                    dr.subcat = dr.id_cat
+            End If
+
+            If isMultiVersion(dr) Then
+
+                Dim categoryNode As CatNode = node
+
+                If isDisplayedVersion(dr) Then
+                    node.Specification = dr.Spec
+                    node.ID = dr.id_cat
+                    node.catGUID = dr.aGUID
+                    node.Norm = CType(dr.norm, NORM_ID)
+                    node.Catalog = CType(dr.catalog, CATALOG_ID)
+                    node.nPartVersion = dr.SortVersion
+                    If Me.m_DocCOunt Then
+                        node.DocCount = DBCat.GetDocCountByIDCat(node.ID)
+                    End If
                 End If
 
-                ' subcat is written back into the data row, so the table itself is changed by
-                ' every load.
-                If dr.id_cat = dr.subcat Then
-                    T1.Specification = dr.Spec
-                    T1.ID = dr.id_cat
-                    T1.catGUID = dr.aGUID
-                    T1.Norm = CType(dr.norm, NORM_ID)
-                    T1.Catalog = CType(dr.catalog, CATALOG_ID)
-                    T1.nPartVersion = dr.SortVersion
-                    If Me.m_DocCOunt Then
-                        T1.DocCount = DBCat.GetDocCountByIDCat(T1.ID)
-                    End If
+                'the following code does the adding of the version nodes
+                If VersionBranchesMode < VersionBranchesModeEnum.Join Then
+
+                    ' In every mode but Join, each version gets its own child node under the
+                    ' category node. Setting subcat to the row's own id makes the block below
+                    ' copy the row data onto that version node.
+                    node = New CatNode(CatVerAlias.GetVersionNodeText(dr.aGUID, dr.SortVersion, True), "", -1, "", NORM_ID.NORM_NONE, CATALOG_ID.STANDARD, 0)
+                    node.IsVersionNode = True
+                    categoryNode.Nodes.Add(node)
+
+                    ' The key is the display branch plus the version text, which is how
+                    ' GetSyncNode and Synchronize find a version node.
+                    m_PC.Add(getBranch(dr) + "\" + node.Text, node)
+                    dr.subcat = dr.id_cat
+                Else
+                    ' In Join mode the row data reaches the category node only if the node
+                    ' already carries this row's id. Other versions leave it untouched, and so
+                    ' does any row met before the displayed version is set.
+                    dr.subcat = node.ID
+                    node.IsSuperNode = True
+                End If
+
+            Else
+                dr.subcat = dr.id_cat
+            End If
+
+            ' subcat is written back into the data row, so the table itself is changed by
+            ' every load.
+            If dr.id_cat = dr.subcat Then
+                node.Specification = dr.Spec
+                node.ID = dr.id_cat
+                node.catGUID = dr.aGUID
+                node.Norm = CType(dr.norm, NORM_ID)
+                node.Catalog = CType(dr.catalog, CATALOG_ID)
+                node.nPartVersion = dr.SortVersion
+                If Me.m_DocCOunt Then
+                    node.DocCount = DBCat.GetDocCountByIDCat(node.ID)
                 End If
             End If
         Next
         If NodesHT.Contains(sName) Then
-            SelectedNode = CType(NodesHT(sName), CatNode)
+            SelectedNode = NodesHT(sName)
         End If
 
     End Sub

@@ -38,7 +38,7 @@ Partial Public Class DocumentListView
 			Try
 				' The header style is named after the property's SmapType. A failure leaves the
 				' default header style.
-				SetCellStyle(0, col.Index, (Styles(CType(DBCache.Properties, PropsDict)(id_prop).SmapType.ToString)))
+				SetCellStyle(0, col.Index, Styles(DBCache.Properties(id_prop).SmapType.ToString))
 			Catch ex As Exception
 			End Try
 		End If
@@ -109,7 +109,7 @@ Partial Public Class DocumentListView
     ' Walks from the drop position toward the dragged column and stops at the first visible
     ' column, or at the dragged column itself. For example, dragging column 2 to position 6 with
     ' columns 6 and 5 hidden returns 4.
-    While Not CType(Cols(startCol), RowCol).Visible AndAlso breakCol <> startCol
+    While Not Cols(startCol).Visible AndAlso breakCol <> startCol
       startCol += direction
     End While
     Return startCol
@@ -146,8 +146,8 @@ Partial Public Class DocumentListView
     tr.DisplayUnits = True
     tr.SortPropID = DataSource.SortPropID
     tr.DataSource = MDA
-    CType(MDA, DBDocArray).Filter = pag.Filter
-    CType(MDA, DBDocArray).onFilterChanged()
+    MDA.Filter = pag.Filter
+    MDA.onFilterChanged()
     tr.Data.DefaultView.Sort = DataSource.Data.DefaultView.Sort
     Return tr.Data
   End Function

@@ -232,7 +232,6 @@ Public Class EditPropertyGrid
         End If
     End Sub
     Protected Overridable Function ValidateValue(ByVal value As String) As Boolean
-        Dim valCol As Integer = Cols(ValueColumn).Index
         Try
             Dim v As New VAL_FORMAT
             ' The parsed value is thrown away. Only whether the parse throws decides validity.

@@ -24,7 +24,7 @@ Public Class PropsToView
             Me.psStorage = Value
             Me.trProps.DataSource = Value
             Me.plvPropsToView.DataSource = trProps
-            CType(Me.plvPropsToView.Cols(Me.psStorage.Prop.DisplayNameColumn.ColumnName), C1.Win.C1FlexGrid.Column).AllowEditing = False
+            Me.plvPropsToView.Cols(Me.psStorage.Prop.DisplayNameColumn.ColumnName).AllowEditing = False
             Singleton(Of LRS).Instance.Load(Me.lrPropsToView)
         End Set
     End Property

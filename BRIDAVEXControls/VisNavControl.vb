@@ -176,7 +176,7 @@ Public Class VisNavControl : Inherits System.Windows.Forms.UserControl
 
         Dim rowParent As VisNavSet.VisualNodeRow
 
-        rowParent = DirectCast(Me.mDS, VisNavSet).VisualNode.FindByVNCVersion(parentVNC, BRIDAVEX.Base.GUIDVer.EMPTY.Version.ToInteger)
+        rowParent = Me.mDS.VisualNode.FindByVNCVersion(parentVNC, BRIDAVEX.Base.GUIDVer.EMPTY.Version.ToInteger)
         ' An unknown VNC, or Nothing, falls back to the top level.
         If rowParent Is Nothing Then rowParent = Me.mDS.RootVisualNode
         Me.currVNC = rowParent.VNC
@@ -191,9 +191,9 @@ Public Class VisNavControl : Inherits System.Windows.Forms.UserControl
         ' BeginInit/EndInit apply table, filter and sort in one step. The filter keeps rows
         ' whose IsValid column is true; they are listed by Name.
         dvNorm.BeginInit()
-        Me.dvNorm.Table = DirectCast(Me.mDS, VisNavSet).Norm
-        Me.dvNorm.RowFilter = DirectCast(Me.mDS, VisNavSet).Norm.IsValidColumn.ColumnName
-        Me.dvNorm.Sort = DirectCast(Me.mDS, VisNavSet).Norm.NameColumn.ColumnName
+        Me.dvNorm.Table = Me.mDS.Norm
+        Me.dvNorm.RowFilter = Me.mDS.Norm.IsValidColumn.ColumnName
+        Me.dvNorm.Sort = Me.mDS.Norm.NameColumn.ColumnName
         Me.dvNorm.EndInit()
         Dim alSelected As New ArrayList()
         For Each drv As DataRowView In Me.dvNorm
@@ -366,11 +366,11 @@ OrElse Me.SelectedVisualNode.ID_cat > 0 Then Exit Sub
         Me.Rebind()
     End Sub
     Protected Function GetNodeRowByID(ByVal catID As Integer) As VisNavSet.VisualNodeRow
-        Dim CD As CatDict = DirectCast(Me.mDS.DataSource, CatDict)
+        Dim CD As CatDict = Me.mDS.DataSource
         ' Returns Nothing when there is no dictionary or it lacks the ID.
         If CD Is Nothing OrElse Not CD.Contains(catID) Then Return Nothing
         With CD(catID)
-            Return DirectCast(Me.mDS, VisNavSet).VisualNode.FindByVNCVersion(.Navigation, .GUIDVer.Version.ToInteger)
+            Return Me.mDS.VisualNode.FindByVNCVersion(.Navigation, .GUIDVer.Version.ToInteger)
         End With
     End Function
 #End Region
@@ -391,7 +391,7 @@ OrElse Me.SelectedVisualNode.ID_cat > 0 Then Exit Sub
     Public ReadOnly Property SelectedTopBranch() As String
         Get
             If Me.SelectedNodeCatID <= 0 Then Return ""
-            Return DirectCast(Me.mDS.DataSource, CatDict)(Me.SelectedNodeCatID).Branch
+            Return Me.mDS.DataSource(Me.SelectedNodeCatID).Branch
         End Get
     End Property
 
@@ -464,8 +464,8 @@ OrElse Me.SelectedVisualNode.ID_cat > 0 Then Exit Sub
     End Sub
 
     Private Sub lvLevel_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles lvLevel.KeyPress
-        ' Backspace (char 8) moves up one level, like btnLevelUp.
-        If e.KeyChar = Convert.ToChar(8) Then Rebind(VisNavHelper.GetNodeParent(Me.currVNC))
+        ' Backspace moves up one level, like btnLevelUp.
+        If e.KeyChar = ControlChars.Back Then Rebind(VisNavHelper.GetNodeParent(Me.currVNC))
     End Sub
 
 #End Region

@@ -59,7 +59,6 @@ Public Class ctrBrowsePath
     ''' Both dialogs are cleared on each call so an earlier browse leaves nothing behind.
     ''' </summary>
     Public Overridable Sub Fire()
-        Dim fsClass As New FileServer
 
         Dim OldPath As String = Me.txtPath.Text
         Dim strPath As String = ""

@@ -74,7 +74,6 @@ Public Class ctrProgressBarFlat
             Dim sngRatio As Double = 1
 
             Value = CNatural(Value)
-            If Value < 0 Then Value = 0
             iMax = Value
             If Value < iMin Then iMax = iMin
             If iMax < iValue Then iValue = iMax

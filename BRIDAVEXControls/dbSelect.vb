@@ -429,10 +429,8 @@ Public Class dbSelect
     Private Sub OnMigrate()
         Dim aName As String
         Dim errs As String
-        Dim oldVersion As Object
         aName = Me.GetDBName
         If Len(aName) = 0 Then Exit Sub
-        oldVersion = flexDbs.Rows(flexDbs.Row).UserData
         If MsgBox(CADTeam.Common.Singleton(Of CADTeam.Common.LRS).Instance("strAreUSure", "#<strAreUSure>"), CType(MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, MsgBoxStyle), BRIDAVEX.Base.LogMan.strApp) <> MsgBoxResult.Yes Then Exit Sub
         ' The row's UserData, its version prefix, is passed as the source version for the
         ' migration.
@@ -604,15 +602,10 @@ Public Class dbSelect
 
             connection.Open()
 
-            Dim sqldata As New DataSet
-
             Dim cmd As New SqlCommand
-            Dim da As New SqlDataAdapter
 
             cmd.Connection = connection
             cmd.CommandText = queryString
-
-            da.SelectCommand = cmd
 
             Try
                 DocpathColumnValue = cmd.ExecuteScalar()
@@ -771,15 +764,10 @@ Public Class dbSelect
 
             connection.Open()
 
-            Dim sqldata As New DataSet
-
             Dim cmd As New SqlCommand
-            Dim da As New SqlDataAdapter
 
             cmd.Connection = connection
             cmd.CommandText = queryString
-
-            da.SelectCommand = cmd
 
             Try
                 DocpathColumnValue = cmd.ExecuteScalar()

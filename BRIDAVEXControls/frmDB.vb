@@ -16,7 +16,7 @@ Public Class frmDB
   ' designer.
   DbSelect1 = dbSelect.GetControlByType(Base.DB.Administrative.DBInfo.Typ)
 
-  DbSelect1.Anchor = CType (AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right, AnchorStyles)
+  DbSelect1.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
   DbSelect1.DBDefaultLang = Language.German
   DbSelect1.Font = New Font ("Tahoma", 8.25!, FontStyle.Regular, GraphicsUnit.Point, CType (0, Byte))
   DbSelect1.Location = New Point (-4, 4)
@@ -89,7 +89,6 @@ Public Class frmDB
 
 #Region "Fields"
 
- Dim mText As String
     Private pHelp As Utilities.Help
 
 #End Region

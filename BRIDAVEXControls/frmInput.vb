@@ -4,7 +4,7 @@ Public Class frmInput
     ''' types.
     ''' </summary>
     Public notSupportedChars() As Char
-    Public Shared DBNotSuppChars() As Char = {".", "\", "/", "=", "?", "*", "%", "&", "!", "@", "#", "^", "|", ",", "<", ">", "{", "}", "[", "]", "(", ")", ";", "~", "-", "°", ":", "§", "+", CChar(Chr(34)), CChar(Chr(39)), "`"}
+    Public Shared DBNotSuppChars() As Char = {".", "\", "/", "=", "?", "*", "%", "&", "!", "@", "#", "^", "|", ",", "<", ">", "{", "}", "[", "]", "(", ")", ";", "~", "-", "°", ":", "§", "+", ControlChars.Quote, Chr(39), "`"}
     Dim m_MsgHeader As String
 
     Public Sub New(ByVal MSGBoxHeader As String)

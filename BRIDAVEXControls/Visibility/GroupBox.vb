@@ -106,7 +106,7 @@ Namespace Visibility
             AddHandler e.Control.VisibleChanged, AddressOf Me.ctr_VisibleChanged
             Try
                 ' Controls without the interface fail the cast; they only drive ManageVisibility.
-                AddHandler DirectCast(CObj(e.Control), I_VisibilityManageable).VisibleChanging, AddressOf Me.ctr_VisibleChanging
+                AddHandler DirectCast(e.Control, I_VisibilityManageable).VisibleChanging, AddressOf Me.ctr_VisibleChanging
             Catch ex As Exception
             End Try
         End Sub
@@ -115,7 +115,7 @@ Namespace Visibility
             MyBase.OnControlRemoved(e)
             RemoveHandler e.Control.VisibleChanged, AddressOf Me.ctr_VisibleChanged
             Try
-                RemoveHandler DirectCast(CObj(e.Control), I_VisibilityManageable).VisibleChanging, AddressOf Me.ctr_VisibleChanging
+                RemoveHandler DirectCast(e.Control, I_VisibilityManageable).VisibleChanging, AddressOf Me.ctr_VisibleChanging
             Catch ex As Exception
             End Try
         End Sub
