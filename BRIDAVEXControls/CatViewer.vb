@@ -57,12 +57,12 @@ Public Class CatViewer
 #End Region
 
 #Region " Dispose "
-    Protected Overrides Sub Dispose(ByVal d As Boolean)
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
             RemoveHandler m_DS.ReportDataChanged, AddressOf On_ReportDataChanged
         Catch ex As Exception
         End Try
-        MyBase.Dispose(d)
+        MyBase.Dispose(disposing)
     End Sub
 #End Region
 

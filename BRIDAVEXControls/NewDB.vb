@@ -34,9 +34,9 @@ Public Class NewDB
         ' Spaces become underscores only after the character check passes, so "my db" becomes
         ' "my_db". The box keeps the new text even if the prefix check then rejects it.
         Me.txtDBName.Text = Me.txtDBName.Text.Replace(" ", "_")
-        Dim rkt As String = ("xse221_".ToUpper())
+        Dim reservedPrefix As String = "xse221_".ToUpper()
         ' Both sides are upper-cased, so the prefix is rejected in any letter case.
-        If Me.txtDBName.Text.ToUpper.StartsWith(rkt) Then
+        If Me.txtDBName.Text.ToUpper.StartsWith(reservedPrefix) Then
             MessageBox.Show(Singleton(Of LRS).Instance("DBNameWrongPrefix", "#<DBNameWrongPrefix>"), Me.FindForm.Text, MessageBoxButtons.OK, MessageBoxIcon.None)
             Exit Sub
         End If

@@ -149,8 +149,8 @@ Public Class VisNavControl : Inherits System.Windows.Forms.UserControl
             ' A -2 node stands for its first sorted child's category, or 0 when it has no
             ' children.
             If Me.SelectedVisualNode.ID_cat = -2 Then
-                Dim rownode() As VisNavSet.VisualNodeRow = mDS.GetSortedChildNodes(Me.SelectedVisualNode)
-                If rownode.Length > 0 Then Return rownode(0).ID_cat
+                Dim childNodes() As VisNavSet.VisualNodeRow = mDS.GetSortedChildNodes(Me.SelectedVisualNode)
+                If childNodes.Length > 0 Then Return childNodes(0).ID_cat
             End If
             Return 0
         End Get
@@ -232,10 +232,10 @@ OrElse Me.SelectedVisualNode.ID_cat > 0 Then Exit Sub
         ' Only group nodes (ID_cat <= 0) can be entered. Entering a -2 node selects its first
         ' child, if it has one. suspendSelection keeps both the Rebind notification and that
         ' selection from raising events or updating the last-known values.
-        Dim b As Boolean = Me.SelectedVisualNode.ID_cat = -2
-        Me.flags.suspendSelection = b
+        Dim isVersionGroup As Boolean = Me.SelectedVisualNode.ID_cat = -2
+        Me.flags.suspendSelection = isVersionGroup
         Rebind(Me.SelectedVisualNode.VNC)
-        If b AndAlso Me.lvLevel.Items.Count > 0 Then
+        If isVersionGroup AndAlso Me.lvLevel.Items.Count > 0 Then
             Me.lvLevel.Items(0).Selected = True
         End If
         Me.flags.suspendSelection = False

@@ -81,28 +81,28 @@ Public Class ctrCADFilter
     End Function
 
     Public Sub SetByCAD()
-        Dim c() As String = Base.Cad.CadServer.CADMan.strExtensions
-        Dim ilen%
+        Dim extensions() As String = Base.Cad.CadServer.CADMan.strExtensions
+        Dim iType%
 
         ' One slot is added for chkAll. With no extensions this is 1, so every type box is hidden.
-        ChkCounts = c.Length + 1
+        ChkCounts = extensions.Length + 1
         chkAll.Tag = "Y"
 
         ' 設定 Name = ChkType1 ~ ChkType8 的 Text、Visible 與 Tag
-        For ilen = 1 To 8
+        For iType = 1 To 8
             Dim iCount%
             For iCount = 0 To Me.Controls.Count - 1
                 If TypeOf Me.Controls.Item(iCount) Is CheckBox AndAlso _
-                    Me.Controls.Item(iCount).Name.ToUpper = ("CHKTYPE" & CStr(ilen)) Then
+                    Me.Controls.Item(iCount).Name.ToUpper = ("CHKTYPE" & CStr(iType)) Then
 
-                    ' ilen < ChkCounts means ilen <= c.Length, which keeps c(ilen - 1) inside the
-                    ' array.
-                    If ilen < ChkCounts Then
-                        Me.Controls.Item(iCount).Text = c(ilen - 1)
+                    ' iType < ChkCounts means iType <= extensions.Length, which keeps
+                    ' extensions(iType - 1) inside the array.
+                    If iType < ChkCounts Then
+                        Me.Controls.Item(iCount).Text = extensions(iType - 1)
                     End If
 
-                    Me.Controls.Item(iCount).Visible = (ilen < ChkCounts)
-                    Me.Controls.Item(iCount).Tag = IIf((ilen < ChkCounts), "Y", "N")
+                    Me.Controls.Item(iCount).Visible = (iType < ChkCounts)
+                    Me.Controls.Item(iCount).Tag = IIf((iType < ChkCounts), "Y", "N")
 
                     Exit For
                 End If
@@ -152,7 +152,7 @@ Public Class ctrCADFilter
     Private Sub FilterSizeChanged()
         Dim iCount As Int32
         Dim divWidth As Int32
-        Dim H1 As Int32 = 0
+        Dim iSlot As Int32 = 0
         Dim divHeight As Int32
         If eOrientation = OrientationStyle.Horizontal Then
             ' Each slot is Width / ChkCounts, rounded by CInt. For example, 436 / 9 = 48.4, giving
@@ -164,22 +164,22 @@ Public Class ctrCADFilter
             ' is laid out.
             For iCount = Me.Controls.Count - 1 To 0 Step -1
                 If TypeOf Me.Controls.Item(iCount) Is CheckBox And CStr(Me.Controls.Item(iCount).Tag) = "Y" Then
-                    Me.Controls.Item(iCount).Left = (divWidth * H1) + 4
+                    Me.Controls.Item(iCount).Left = (divWidth * iSlot) + 4
                     Me.Controls.Item(iCount).Top = 2
                     Me.Controls.Item(iCount).Width = divWidth - 8
                     Me.Controls.Item(iCount).Height = Me.Height - 4
-                    H1 += 1
+                    iSlot += 1
                 End If
             Next
         Else
             divHeight = CInt(Me.Height / ChkCounts)
             For iCount = Me.Controls.Count - 1 To 0 Step -1
                 If TypeOf Me.Controls.Item(iCount) Is CheckBox And CStr(Me.Controls.Item(iCount).Tag) = "Y" Then
-                    Me.Controls.Item(iCount).Top = (divHeight * H1) + 2
+                    Me.Controls.Item(iCount).Top = (divHeight * iSlot) + 2
                     Me.Controls.Item(iCount).Left = 4
                     Me.Controls.Item(iCount).Height = divHeight - 4
                     Me.Controls.Item(iCount).Width = Me.Width - 8
-                    H1 += 1
+                    iSlot += 1
                 End If
             Next
         End If

@@ -616,17 +616,17 @@ Public Class dbSelect
 
             If Not DocpathColumnValue Is Nothing Then
                 Dim docpath As String = CStr(DocpathColumnValue)
-                Dim T As BRIDAVEX.Base.Settings.eTargetPlatform = BRIDAVEX.Base.Settings.eTargetPlatform.none
+                Dim docPlatform As BRIDAVEX.Base.Settings.eTargetPlatform = BRIDAVEX.Base.Settings.eTargetPlatform.none
                 If docpath.StartsWith("http://", System.StringComparison.InvariantCultureIgnoreCase) Then
-                    T = BRIDAVEX.Base.Settings.eTargetPlatform.Bridavex
+                    docPlatform = BRIDAVEX.Base.Settings.eTargetPlatform.Bridavex
                 ElseIf docpath.StartsWith("tc://", System.StringComparison.InvariantCultureIgnoreCase) Then
-                    T = BRIDAVEX.Base.Settings.eTargetPlatform.TcAdapter
+                    docPlatform = BRIDAVEX.Base.Settings.eTargetPlatform.TcAdapter
                 ElseIf docpath.StartsWith("ixt://", System.StringComparison.InvariantCultureIgnoreCase) Then
-                    T = BRIDAVEX.Base.Settings.eTargetPlatform.Talbetro
+                    docPlatform = BRIDAVEX.Base.Settings.eTargetPlatform.Talbetro
                 Else
-                    T = BRIDAVEX.Base.Settings.eTargetPlatform.localhost
+                    docPlatform = BRIDAVEX.Base.Settings.eTargetPlatform.localhost
                 End If
-                Return Platform = T
+                Return Platform = docPlatform
             End If
             Return True
         Catch ex As Exception
@@ -781,17 +781,17 @@ Public Class dbSelect
             ' outer catch then returns False.
             If Not DocpathColumnValue Is Nothing Then
                 Dim docpath As String = CStr(DocpathColumnValue)
-                Dim T As BRIDAVEX.Base.Settings.eTargetPlatform = BRIDAVEX.Base.Settings.eTargetPlatform.none
+                Dim docPlatform As BRIDAVEX.Base.Settings.eTargetPlatform = BRIDAVEX.Base.Settings.eTargetPlatform.none
                 If docpath.StartsWith("http://", System.StringComparison.InvariantCultureIgnoreCase) Then
-                    T = BRIDAVEX.Base.Settings.eTargetPlatform.Bridavex
+                    docPlatform = BRIDAVEX.Base.Settings.eTargetPlatform.Bridavex
                 ElseIf docpath.StartsWith("tc://", System.StringComparison.InvariantCultureIgnoreCase) Then
-                    T = BRIDAVEX.Base.Settings.eTargetPlatform.TcAdapter
+                    docPlatform = BRIDAVEX.Base.Settings.eTargetPlatform.TcAdapter
                 ElseIf docpath.StartsWith("ixt://", System.StringComparison.InvariantCultureIgnoreCase) Then
-                    T = BRIDAVEX.Base.Settings.eTargetPlatform.Talbetro
+                    docPlatform = BRIDAVEX.Base.Settings.eTargetPlatform.Talbetro
                 Else
-                    T = BRIDAVEX.Base.Settings.eTargetPlatform.localhost
+                    docPlatform = BRIDAVEX.Base.Settings.eTargetPlatform.localhost
                 End If
-                Return Platform = T
+                Return Platform = docPlatform
             End If
             Return True
         Catch ex As Exception

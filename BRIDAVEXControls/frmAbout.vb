@@ -169,7 +169,7 @@ Partial Public Class frmAbout
     '#######################################################################
     '#######################################################################
 
-    Private Sub frmAboutLP_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Trim of Nothing gives "", so values that the shorter constructors leave unset fall back
         ' to the application's own name and version.
         If Trim(sFormTextLocal) = "" Then sFormTextLocal = Singleton(Of LRS).Instance("strAbout", "#<strAbout>") & " " & System.Windows.Forms.Application.ProductName

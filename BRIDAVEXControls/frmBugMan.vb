@@ -56,7 +56,7 @@ Partial Public Class frmBugMan
         SetControls(True)
     End Sub
 
-    Private Sub btnSend_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCreate.Click
+    Private Sub btnCreate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCreate.Click
 
         Dim sTempDirectory As String = FileServer.BuildPath(FileServer.GetTempDirectory, "Reports")
 

@@ -7,9 +7,9 @@ Public Class frmDBSrv
 
 #Region " Windows Form Designer generated code "
 
-    Public Sub New(ByVal xparent As Form)
+    Public Sub New(ByVal parentForm As Form)
         Me.New()
-        Icon = xparent.Icon
+        Icon = parentForm.Icon
     End Sub
     Private Sub New()
         MyBase.New()

@@ -20,10 +20,10 @@ Public Class frmPassword
   End Sub
 
 #End Region
-  Private CancelFlag As Boolean
+  Private bOKClicked As Boolean
   Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
     ' Set before DialogResult closes the form, so Closing keeps the OK or WrongPassword result.
-    CancelFlag = True
+    bOKClicked = True
     ' The comparison ignores case.
     If UCase(txtPassword.Text) = UCase(Password) Then
       PassDialogResult = RESULT.OK
@@ -36,7 +36,7 @@ Public Class frmPassword
   Private Sub frmPassword_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
     ' Any other close reports Cancel, yet DialogResult is still OK, so callers must read
     ' PassDialogResult.
-    If CancelFlag = False Then
+    If bOKClicked = False Then
       PassDialogResult = RESULT.Cancel
       Me.DialogResult = DialogResult.OK
     End If
